@@ -1,0 +1,51 @@
+Imports com.sap.bi.et.wad.wadconst
+
+Partial Class WADpnlErrorsPane
+    Inherits com.sap.bi.et.wad.ui.Forms.UserControl
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+#Region " Vb6FormDesigner created declarations"
+    Protected WithEvents ocxBrowser As com.sap.bi.et.common.BExHTMLBrowser.BExHTMLBrowser2
+
+#End Region
+
+    'NOTE: The following procedure is required by the Vb6FormDesigner
+    'It can be modified using the Vb6FormDesigner.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.ocxBrowser = New com.sap.bi.et.common.BExHTMLBrowser.BExHTMLBrowser2
+        Me.SuspendLayout()
+        '
+        'ocxBrowser
+        '
+        Me.ocxBrowser.AllowDrop = True
+        Me.ocxBrowser.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ocxBrowser.Location = New System.Drawing.Point(0, 24)
+        Me.ocxBrowser.Name = "ocxBrowser"
+        Me.ocxBrowser.Size = New System.Drawing.Size(564, 361)
+        Me.ocxBrowser.TabIndex = 0
+        Me.ocxBrowser.Text = "RichTextBox1" & Constants.vbLf & "and" & Constants.vbLf & "so " & Constants.vbLf & "on"
+        '
+        'ctlView
+        '
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.ocxBrowser})
+        Me.Font = New System.Drawing.Font(GlobalConst.Fonts.StandardFontFamily, 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Location = New System.Drawing.Point(4, 23)
+        Me.Name = "ctlView"
+        Me.Size = New System.Drawing.Size(564, 385)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
