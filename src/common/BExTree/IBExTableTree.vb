@@ -1,0 +1,7 @@
+Namespace Global.com.sap.bi.et.common.BExTree
+    ''' <summary>
+    ''' The tree as a node factory sees it.
+    ''' </summary>
+    Public Interface IBExTableTree
+    End Interface
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Global.com.sap.bi.et.wad.ui.Forms
+    Public Class LinkLabel
+        Inherits System.Windows.Forms.LinkLabel
+    End Class
+End Namespace

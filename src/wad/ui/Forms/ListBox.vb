@@ -1,0 +1,5 @@
+Namespace Global.com.sap.bi.et.wad.ui.Forms
+    Public Class ListBox
+        Inherits System.Windows.Forms.ListBox
+    End Class
+End Namespace

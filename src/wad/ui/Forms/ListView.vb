@@ -1,0 +1,5 @@
+Namespace Global.com.sap.bi.et.wad.ui.Forms
+    Public Class ListView
+        Inherits System.Windows.Forms.ListView
+    End Class
+End Namespace
