@@ -1,11 +1,9 @@
 ' Stands in for Microsoft.VisualBasic.Compatibility (the VB6 compatibility library, not to be had
 ' here): DirListBox, the open folder with its parent folders above it and its subfolders below;
 ' a double click opens an entry.
-Imports System.Windows.Forms
-
 Namespace Microsoft.VisualBasic.Compatibility.VB6
     Public Class DirListBox
-        Inherits ListBox
+        Inherits System.Windows.Forms.ListBox
 
         Public Event Change As EventHandler
         Private mPath As String

@@ -1,13 +1,11 @@
 ' Stands in for Microsoft.VisualBasic.Compatibility (the VB6 compatibility library, not to be had
 ' here): DriveListBox, a drop-down list of the machine's drives.
-Imports System.Windows.Forms
-
 Namespace Microsoft.VisualBasic.Compatibility.VB6
     Public Class DriveListBox
-        Inherits ComboBox
+        Inherits System.Windows.Forms.ComboBox
 
         Public Sub New()
-            DropDownStyle = ComboBoxStyle.DropDownList
+            DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
             Items.AddRange(Environment.GetLogicalDrives())
             Drive = Path.GetPathRoot(Environment.CurrentDirectory)
         End Sub

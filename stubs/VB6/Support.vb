@@ -1,14 +1,11 @@
 ' Stands in for Microsoft.VisualBasic.Compatibility (the VB6 compatibility library, not to be had
 ' here): the Support module's helpers that the program calls.
-Imports System.Drawing
-Imports System.Windows.Forms
-
 Namespace Microsoft.VisualBasic.Compatibility.VB6
     Public Module Support
         Private ReadOnly mDpiX As Single = ScreenDpiX()
 
         Private Function ScreenDpiX() As Single
-            Using lGraphics As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+            Using lGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromHwnd(IntPtr.Zero)
                 Return lGraphics.DpiX
             End Using
         End Function
@@ -26,8 +23,8 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         End Function
 
         ''' <summary>Makes the button its form's default (Enter) button, or stops it being so.</summary>
-        Public Sub SetDefault(ByVal iButton As Button, ByVal iDefault As Boolean)
-            Dim lForm As Form = iButton.FindForm()
+        Public Sub SetDefault(ByVal iButton As System.Windows.Forms.Button, ByVal iDefault As Boolean)
+            Dim lForm As System.Windows.Forms.Form = iButton.FindForm()
             If lForm Is Nothing Then Return
             If iDefault Then
                 lForm.AcceptButton = iButton
@@ -36,8 +33,8 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             End If
         End Sub
 
-        Public Function GetItemString(ByVal iList As Control, ByVal iIndex As Integer) As String
-            Return CType(iList, ListControl).GetItemText(CObj(iList).Items(iIndex))
+        Public Function GetItemString(ByVal iList As System.Windows.Forms.Control, ByVal iIndex As Integer) As String
+            Return CType(iList, System.Windows.Forms.ListControl).GetItemText(CObj(iList).Items(iIndex))
         End Function
     End Module
 End Namespace

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Imports com.sap.bi.et.common.BExControls2
 
 Namespace Global.com.sap.bi.et.wad.ui.Controls
