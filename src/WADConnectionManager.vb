@@ -11,9 +11,9 @@ Public Class WADConnectionManager
     Shared mBackendVersionOk As Boolean = False
 
     ''' <summary>
-    ''' Logs on and checks versions only when not already connected; an existing connection reuses
-    ''' the stored flags. Returns True only if still connected and both flags hold, unless the
-    ''' registry override is set.
+    ''' Logs on when not connected and checks the versions until both flags hold; after that an
+    ''' existing connection reuses the stored flags. Returns True only if still connected and both
+    ''' flags hold, unless the registry override is set.
     ''' </summary>
     Public Shared Function AssureLoggedOn() As Boolean
         Dim lResultCode As Boolean
@@ -27,8 +27,8 @@ Public Class WADConnectionManager
         Dim sStatusCode As String
 
         lResultCode = True
-        If Not (Communication.CommunicationFactory.Connected) Then
-            Communication.CommunicationFactory.LogOn(Nothing, False, False, False, Communication.BExSAPConnection.BExDebugLevel.Normal)
+        If Not (Communication.CommunicationFactory.Connected) OrElse Not (mFrontendVersionOk AndAlso mBackendVersionOk) Then
+            If Not Communication.CommunicationFactory.Connected Then Communication.CommunicationFactory.LogOn(Nothing, False, False, False, Communication.BExSAPConnection.BExDebugLevel.Normal)
             If BExControls.BExSystemProperties.CheckCTOAndGuiAttached(Nothing, Communication.BExSAPConnection.BExDebugLevel.Normal) Then
             End If
             If Not Communication.CommunicationFactory.Connected Then

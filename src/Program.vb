@@ -1,4 +1,0 @@
-Module Program
-    Sub Main()
-    End Sub
-End Module
