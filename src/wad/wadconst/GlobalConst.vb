@@ -81,6 +81,10 @@ Namespace Global.com.sap.bi.et.wad.wadconst
          Public Shared ReadOnly cSpace As New KeyShortCut(Keys.Space)
          Public Shared ReadOnly cApplications As New KeyShortCut(Keys.Apps)
          Public Shared ReadOnly cChangeListViewLayout As New KeyShortCut(Keys.Control Or Keys.L)
+         Public Shared ReadOnly cCopy As New KeyShortCut(Keys.Control Or Keys.C)
+         Public Shared ReadOnly cCut As New KeyShortCut(Keys.Control Or Keys.X)
+         Public Shared ReadOnly cPaste As New KeyShortCut(Keys.Control Or Keys.V)
+         Public Shared ReadOnly cDelete As New KeyShortCut(Keys.Delete)
       End Class
 
    End Class
