@@ -42,6 +42,21 @@ Namespace Global.com.sap.bi.et.wad.wadconst
          Return Document.SelectSingleNode("/metadata/item[@name=" & pageobjects.WebTemplate.XPathLiteral(iType) & "]") IsNot Nothing
       End Function
 
+      ''' <summary>The metadata of an item or data provider type; Nothing when it has none.</summary>
+      Public Shared Function getMItemNode(ByVal iType As String) As XmlElement
+         Return CType(Document.SelectSingleNode("/metadata/*[(self::item or self::dataprovider) and @name=" & pageobjects.WebTemplate.XPathLiteral(iType) & "]"), XmlElement)
+      End Function
+
+      ''' <summary>The definition of a parameter that several types share; Nothing when there is none.</summary>
+      Public Shared Function getParamDefinition(ByVal iName As String) As XmlElement
+         Return CType(Document.SelectSingleNode("/metadata/param[@name=" & pageobjects.WebTemplate.XPathLiteral(iName) & "]"), XmlElement)
+      End Function
+
+      ''' <summary>Every name the metadata knows: types, groups, parameters, their entries and the bi: elements.</summary>
+      Public Shared Function getAllNames() As List(Of String)
+         Return (From lNode As XmlNode In Document.SelectNodes("//@name|//entry/@value") Select lNode.Value).Distinct.ToList
+      End Function
+
       ''' <summary>An entry other than an item type (e.g. an item group); its caption is "" when the metadata has none.</summary>
       Public Shared Function getNonMItem(ByVal iName As String) As MItemEntry
          Dim lNode As XmlElement = CType(Document.SelectSingleNode("/metadata/group[@name=" & pageobjects.WebTemplate.XPathLiteral(iName) & "]"), XmlElement)
