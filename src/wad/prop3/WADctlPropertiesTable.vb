@@ -1,5 +1,4 @@
 Imports System.Xml
-Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
 
 Namespace Global.com.sap.bi.et.wad.prop3
@@ -12,7 +11,7 @@ Namespace Global.com.sap.bi.et.wad.prop3
    ''' </summary>
    Public Class WADctlPropertiesTable
 
-      Protected Const cRowHeight As Integer = 24
+      Private Const cRowHeight As Integer = 24
 
       Private ReadOnly mEditors As New List(Of Control)
       Private mRefreshing As Boolean
