@@ -112,9 +112,11 @@ Namespace Global.com.sap.bi.et.wad.WADServices
          If lParam Is Nothing Then
             lParam = iElement.OwnerDocument.CreateElement("bi", "param", BINamespaceManager.cBINamespace)
             lParam.SetAttribute("name", iName)
+            lParam.SetAttribute("value", iValue)
             iElement.AppendChild(lParam)
+         Else
+            lParam.SetAttribute("value", iValue)
          End If
-         lParam.SetAttribute("value", iValue)
          Return lParam
       End Function
 

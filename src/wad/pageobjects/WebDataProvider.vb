@@ -10,7 +10,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
    ''' parameter's text attribute).
    ''' </summary>
    Public Class WebDataProvider
-      Implements IWebDataProvider
+      Inherits IWebDataProvider
 
       Private Shared ReadOnly cSourceParams() As String = {"QUERY_VIEW", "QUERY", "INFOPROVIDER"}
 
@@ -20,7 +20,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          pNode = iNode
       End Sub
 
-      Public Property ID() As String Implements IWebDataProvider.ID
+      Public Overrides Property ID() As String
          Get
             Return pNode.GetAttribute("name")
          End Get
@@ -38,7 +38,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          End Set
       End Property
 
-      Public ReadOnly Property TypeDescription() As String Implements IWebDataProvider.TypeDescription
+      Public Overrides ReadOnly Property TypeDescription() As String
          Get
             Dim lEntry As WADcMetadata.MItemEntry = WADcMetadata.getAllDPs().Cast(Of WADcMetadata.MItemEntry).FirstOrDefault(Function(e) e.MItemName = DataProviderType)
             Return If(lEntry Is Nothing, DataProviderType, lEntry.Caption)
@@ -75,7 +75,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
       End Property
 
       ''' <summary>The technical name of the query, query view or InfoProvider.</summary>
-      Public Property TechnicalName() As String Implements IWebDataProvider.TechnicalName
+      Public Overrides Property TechnicalName() As String
          Get
             Dim lParam As XmlElement = SourceParam()
             Return If(lParam Is Nothing, "", lParam.GetAttribute("value"))

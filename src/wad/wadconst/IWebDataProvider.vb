@@ -1,7 +1,7 @@
 Namespace Global.com.sap.bi.et.wad.wadconst
 
-   ''' <summary>A data provider of a template.</summary>
-   Public Interface IWebDataProvider
+   ''' <summary>A data provider of a template (a class, so that files can import its enum).</summary>
+   Public MustInherit Class IWebDataProvider
 
       ''' <summary>What a data provider starts from.</summary>
       Enum EnumDataDPInitialStateType
@@ -10,10 +10,10 @@ Namespace Global.com.sap.bi.et.wad.wadconst
          InfoProvider
       End Enum
 
-      Property ID() As String
-      ReadOnly Property TypeDescription() As String
-      Property TechnicalName() As String
+      Public MustOverride Property ID() As String
+      Public MustOverride ReadOnly Property TypeDescription() As String
+      Public MustOverride Property TechnicalName() As String
 
-   End Interface
+   End Class
 
 End Namespace
