@@ -41,7 +41,8 @@ Namespace com.sap.bi.et.Communication
          Return iDefault
       End Function
 
-      Private Function Flag(ByVal iName As String) As Boolean
+      ''' <summary>A setting that is "X" (the default) or blank.</summary>
+      Public Function Flag(ByVal iName As String) As Boolean
          Return Setting(iName, "X").ToUpperInvariant = "X"
       End Function
 
