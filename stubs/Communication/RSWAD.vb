@@ -24,7 +24,7 @@ Namespace com.sap.bi.et.Communication
          Inherits List(Of BICS_PROV_S_MESSAGE)
 
          ''' <summary>Adds a message from the text pool (class RSWAD) with &amp;1, &amp;2 filled; False for an error.</summary>
-         Friend Function Add(ByVal iType As String, ByVal iNo As String, ByVal iDefault As String, ByVal ParamArray iArgs() As String) As Boolean
+         Friend Overloads Function Add(ByVal iType As String, ByVal iNo As String, ByVal iDefault As String, ByVal ParamArray iArgs() As String) As Boolean
             Dim lText As String = BExTextPool.BWMessage("RSWAD", iNo, iDefault)
             For i As Integer = iArgs.Length To 1 Step -1
                lText = lText.Replace("&" & i, iArgs(i - 1))
@@ -215,6 +215,7 @@ Namespace com.sap.bi.et.Communication
                While lNode.HasChildNodes
                   lDiv.AppendChild(lNode.FirstChild)
                End While
+               lDiv.IsEmpty = False
             ElseIf lNode Is lDoc.DocumentElement Then
                Dim lRoot As XmlElement = lNode.ChildNodes.OfType(Of XmlElement).First
                lDoc.ReplaceChild(lRoot, lNode)
