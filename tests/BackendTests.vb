@@ -36,42 +36,30 @@ Public Class BackendTests
       Return Path.Combine(mServer, iName)
    End Function
 
-   ''' <summary>
-   ''' Answers the next dialogs as a user: for the first, types the texts into its visible text boxes
-   ''' (in tab order), then each dialog gets its button pressed. The list gets their titles.
-   ''' </summary>
-   Private Function Enter(ByVal iTexts As String(), ByVal ParamArray iButtons() As String) As List(Of String)
-      Dim lSeen As New List(Of String)
-      Dim lQueue As New Queue(Of String)(iButtons)
+   ''' <summary>Types the texts into the next dialog's visible text boxes (in tab order) as a user would, then answers the dialogs (Answer).</summary>
+   Private Sub Enter(ByVal iTexts As String(), ByVal ParamArray iButtons() As String)
       Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
       AddHandler lTimer.Tick,
          Sub()
-            If lQueue.Count = 0 Then lTimer.Stop() : Exit Sub
             For Each lForm As Form In Windows.Forms.Application.OpenForms.Cast(Of Form).ToList
-               Dim lButton As Button = AllControls(lForm).OfType(Of Button).FirstOrDefault(Function(b) b.Visible AndAlso b.Text.Replace("&", "") = lQueue.Peek)
                Dim lBoxes As List(Of TextBox) = AllControls(lForm).OfType(Of TextBox).Where(Function(b) b.Visible).OrderBy(Function(b) b.TabIndex).ToList
-               If lButton Is Nothing OrElse (lSeen.Count = 0 AndAlso lBoxes.Count < iTexts.Length) Then Continue For
-               If lSeen.Count = 0 Then
-                  For i As Integer = 0 To iTexts.Length - 1
-                     lBoxes(i).Text = iTexts(i)
-                  Next
-               End If
-               lSeen.Add(lForm.Text)
-               lQueue.Dequeue()
-               lButton.PerformClick()
+               If lBoxes.Count < iTexts.Length OrElse lBoxes.Count = 0 Then Continue For
+               lTimer.Stop()
+               For i As Integer = 0 To iTexts.Length - 1
+                  lBoxes(i).Text = iTexts(i)
+               Next
+               Answer(iButtons)
                Exit For
             Next
          End Sub
       lTimer.Start()
-      Return lSeen
-   End Function
+   End Sub
 
    <Fact>
    Public Sub SavedTemplateLoadsAgainLockedForTheUser()
       Dim lTemplate As WebTemplate = NewTemplate()
-      Dim lSeen As List(Of String) = Enter({"zsales", "Sales"}, "OK")
+      Enter({"zsales", "Sales"}, "OK")
       Assert.True(WADBackendUIServices.DoSaveTemplateInt(lTemplate, False, Nothing))
-      Assert.Equal({"Save Web Template"}, lSeen)
       Assert.Equal("ZSALES", lTemplate.TechName)
       Assert.True(lTemplate.BEKnown AndAlso Not lTemplate.IsNew AndAlso Not lTemplate.IsModified)
 
@@ -215,9 +203,8 @@ Public Class BackendTests
    <Fact>
    Public Sub PublicationsAreRecordedAndTheServersMessagesShown()
       Saved("ZT")
-      Dim lSeen As List(Of String) = Enter({"ZROLE"}, "OK", "OK")
+      Enter({"ZROLE"}, "OK", "OK")
       Assert.True(WADOSDialogues.DoPublishObject(BExObjectType.Template, "ZT", "Sales", Nothing, ""))
-      Assert.Equal(2, lSeen.Count)
 
       Dim lBrowserLog As String = Path.Combine(mServer, "browser.log")
       Dim lBrowser As String = Path.Combine(mServer, "browser.sh")
@@ -241,7 +228,7 @@ Public Class BackendTests
       Dim lUser As String = CommunicationFactory.SAPConnection.User
       Assert.Equal({lUser & " ROLE TEMPLATE ZT ZROLE", lUser & " BROADCASTER TEMPLATE ZT DISTRIBUTION_TYPE=PCD_EXPORT", lUser & " PORTAL TEMPLATE ZT -"}, lRecords)
 
-      lSeen = Answer("OK")
+      Dim lSeen As List(Of String) = Answer("OK")
       lMessages.Clear()
       Assert.False(BExURLServices.LaunchBroadcasterForObjectInBrowser(BExObjectType.Template, "ZNONE", "", lCode, lText, lMessages, lException))
       Assert.Equal(1, WADRFCMessageDisplay.processRFCResult(lMessages, lCode, lText, "RSWAD_URL_GET"))

@@ -1,7 +1,6 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.wad.pageobjects
-Imports com.sap.bi.et.wad.wadconst
 
 Namespace Global.com.sap.bi.et.wad.WADBackend
 
@@ -21,14 +20,12 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
       ''' </summary>
       Public Shared Function LoadTemplate35BW(ByVal iTechName As String, ByVal iEnqueueMode As String, ByVal iFactory As WebTemplateFactory, ByVal iTempPath As String, ByVal iShowMessages As Boolean, ByVal iAsCopy As Boolean) As WebTemplate35
          Dim lObject As RSWAD.ServerObject = RSWAD.ObjectRead(cTemplate35, iTechName)
-         Dim lText As String = Nothing
          If lObject Is Nothing Then
-            lText = WADR3Text.WADText("B10", "&1 does not exist on the server.", iTechName)
-         ElseIf iEnqueueMode.Trim <> "" AndAlso Not RSWAD.Enqueue(cTemplate35, iTechName, iEnqueueMode) Then
-            lText = WADR3Text.WADText("666", "&1 is currently locked by user &2.", iTechName, RSWAD.LockOwner(cTemplate35, iTechName))
+            WADBackendTemplateServices.Refuse(WADBackendTemplateServices.MissingText(iTechName), iShowMessages)
+            Return Nothing
          End If
-         If lText IsNot Nothing Then
-            If iShowMessages Then Message.MsgBox(lText, MsgBoxStyle.Critical, Nothing)
+         If iEnqueueMode.Trim <> "" AndAlso Not RSWAD.Enqueue(cTemplate35, iTechName, iEnqueueMode) Then
+            WADBackendTemplateServices.Refuse(WADBackendTemplateServices.LockedText(cTemplate35, iTechName), iShowMessages)
             Return Nothing
          End If
          BExFileServices.StringToFile(iTempPath & lObject.TechName & ".htm", lObject.Content)

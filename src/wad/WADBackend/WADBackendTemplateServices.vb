@@ -27,16 +27,16 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
          Return True
       End Function
 
-      Private Shared Function Refuse(ByVal iText As String, ByVal iShowMessages As Boolean) As Boolean
+      Friend Shared Function Refuse(ByVal iText As String, ByVal iShowMessages As Boolean) As Boolean
          If iShowMessages Then Message.MsgBox(iText, MsgBoxStyle.Critical, Nothing)
          Return False
       End Function
 
-      Private Shared Function LockedText(ByVal iType As String, ByVal iTechName As String) As String
+      Friend Shared Function LockedText(ByVal iType As String, ByVal iTechName As String) As String
          Return WADR3Text.WADText("666", "&1 is currently locked by user &2.", iTechName, RSWAD.LockOwner(iType, iTechName))
       End Function
 
-      Private Shared Function MissingText(ByVal iTechName As String) As String
+      Friend Shared Function MissingText(ByVal iTechName As String) As String
          Return WADR3Text.WADText("B10", "&1 does not exist on the server.", iTechName)
       End Function
 
@@ -75,13 +75,13 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
       ''' is open. Nothing, with a message, when it does not exist or another user holds it.
       ''' </summary>
       Public Shared Function LoadTemplateBW(ByVal iTechName As String, ByVal iEnqueueMode As String, ByVal iFactory As WebTemplateFactory, ByVal iTempPath As String, ByVal iShowMessages As Boolean, ByVal iAsCopy As Boolean) As WebTemplate
-         If iEnqueueMode.Trim <> "" AndAlso Not RSWAD.Enqueue(cTemplate, iTechName, iEnqueueMode) Then
-            Refuse(LockedText(cTemplate, iTechName), iShowMessages)
-            Return Nothing
-         End If
          Dim lObject As RSWAD.ServerObject = RSWAD.ObjectRead(cTemplate, iTechName)
          If lObject Is Nothing Then
             Refuse(MissingText(iTechName), iShowMessages)
+            Return Nothing
+         End If
+         If iEnqueueMode.Trim <> "" AndAlso Not RSWAD.Enqueue(cTemplate, iTechName, iEnqueueMode) Then
+            Refuse(LockedText(cTemplate, iTechName), iShowMessages)
             Return Nothing
          End If
          BExFileServices.StringToFile(iTempPath & lObject.TechName & ".htm", lObject.Content)
@@ -237,20 +237,19 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
 
       ''' <summary>The item from the server, locked in the mode and open; Nothing, with a message, when that fails.</summary>
       Public Shared Function LoadWebLibItem(ByVal iTechName As String, ByVal iEnqueueMode As String, ByVal iShowMessages As Boolean) As WebLibItem
+         Dim lItem As WebLibItem = ReadItem(iTechName, iShowMessages)
+         If lItem Is Nothing Then Return Nothing
          If iEnqueueMode.Trim <> "" AndAlso Not RSWAD.Enqueue(cItem, iTechName, iEnqueueMode) Then
             Refuse(LockedText(cItem, iTechName), iShowMessages)
             Return Nothing
          End If
-         Dim lItem As WebLibItem = ReadItem(iTechName, iShowMessages)
-         If lItem Is Nothing Then Return Nothing
          Return WebLibItemFactory.AssureRegisteredAndAligned(lItem)
       End Function
 
       ''' <summary>The item as stored now, locked for a change ("E"); Nothing when another user holds it.</summary>
       Public Shared Function OpenAndLockItemForModify(ByVal iItem As WebLibItem) As WebLibItem
-         If Not RSWAD.Enqueue(cItem, iItem.TechName, "E") Then Return Nothing
          Dim lItem As WebLibItem = ReadItem(iItem.TechName, True)
-         If lItem Is Nothing Then RSWAD.Dequeue(cItem, iItem.TechName, "E")
+         If lItem Is Nothing OrElse Not RSWAD.Enqueue(cItem, iItem.TechName, "E") Then Return Nothing
          Return lItem
       End Function
 
