@@ -6,6 +6,9 @@ Namespace Global.com.sap.bi.et.wad.WADServices
    ''' <summary>The pictures of the items in the Layout view: plain boxes of the items' sizes.</summary>
    Public Class WADPreviewImageGeneration
 
+      Private Const cDefaultWidth As Integer = 100
+      Private Const cDefaultHeight As Integer = 30
+
       ''' <summary>True for an element within the part of the page that an included template shows (marked withinTNT="X").</summary>
       Public Shared Function isWithinTnT(ByVal iElement As mshtml.IHTMLElement) As Boolean
          Dim lElement As mshtml.IHTMLElement = iElement
@@ -16,25 +19,28 @@ Namespace Global.com.sap.bi.et.wad.WADServices
          Return False
       End Function
 
+      ''' <summary>The picture file of an item type at a size (a size of 0 takes the default).</summary>
+      Public Shared Function LayoutImageFile(ByVal iType As String, ByVal iWidth As Integer, ByVal iHeight As Integer) As String
+         Return BExFileServices.GetTempPathFN() & "MDITEM_" & System.Text.RegularExpressions.Regex.Replace(iType, "\W", "") & "_" &
+                If(iWidth > 0, iWidth, cDefaultWidth) & "x" & If(iHeight > 0, iHeight, cDefaultHeight) & ".png"
+      End Function
+
       ''' <summary>
-      ''' Makes the picture of the element's item (its osrc or src names the type as "MDITEM/TYPE"):
-      ''' a box of its size (owidth, oheight) in a file per type and size, made anew with iRenew;
-      ''' with iShow the file becomes the element's src. False when the element names no type.
+      ''' Makes the picture file of the element's item (its osrc or src names the type as
+      ''' "MDITEM/TYPE"): a box of its size (owidth, oheight), made anew with iRenew; with iShow it
+      ''' becomes the element's src. False when the element names no type.
       ''' </summary>
       Public Shared Function MakeLayoutImage(ByVal iElement As mshtml.IHTMLElement, ByVal iRenew As Boolean, ByVal iShow As Boolean) As Boolean
          Dim lSource As String = HTMLDOMServices.GetAttributeSafeString(iElement, "osrc", HTMLDOMServices.GetAttributeSafeString(iElement, "src", ""))
          Dim lAt As Integer = lSource.IndexOf("MDITEM")
          If lAt < 0 Then Return False
-         Dim lType As String = System.Text.RegularExpressions.Regex.Replace(lSource.Substring(lAt + 6), "\W", "")
          Dim lWidth As Integer = HTMLDOMServices.GetAttributeSafeInt(iElement, "owidth", 0)
          Dim lHeight As Integer = HTMLDOMServices.GetAttributeSafeInt(iElement, "oheight", 0)
-         If lWidth <= 0 Then lWidth = 100
-         If lHeight <= 0 Then lHeight = 30
-         Dim lFile As String = BExFileServices.GetTempPathFN() & "MDITEM_" & lType & "_" & lWidth & "x" & lHeight & ".png"
+         Dim lFile As String = LayoutImageFile(lSource.Substring(lAt + 6), lWidth, lHeight)
          If iRenew OrElse Not IO.File.Exists(lFile) Then
-            Using lImage As New Bitmap(lWidth, lHeight), lGraphics As Graphics = Graphics.FromImage(lImage)
+            Using lImage As New Bitmap(If(lWidth > 0, lWidth, cDefaultWidth), If(lHeight > 0, lHeight, cDefaultHeight)), lGraphics As Graphics = Graphics.FromImage(lImage)
                lGraphics.Clear(Color.WhiteSmoke)
-               lGraphics.DrawRectangle(Pens.Gray, 0, 0, lWidth - 1, lHeight - 1)
+               lGraphics.DrawRectangle(Pens.Gray, 0, 0, lImage.Width - 1, lImage.Height - 1)
                lImage.Save(lFile, Imaging.ImageFormat.Png)
             End Using
          End If

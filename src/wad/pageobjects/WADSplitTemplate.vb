@@ -68,18 +68,23 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          mHTMLText = lPage.DocumentElement.OuterXml
       End Sub
 
-      ''' <summary>A box of the item's size (WIDTH, HEIGHT) showing its name, with its XML and its type's image source "MDITEM/TYPE".</summary>
+      ''' <summary>
+      ''' A box of the item's size (WIDTH, HEIGHT) showing its name, with its XML, its type's image
+      ''' source "MDITEM/TYPE" and as background the picture that MakeLayoutImage makes for it.
+      ''' </summary>
       Private Shared Function Placeholder(ByVal iItem As XmlElement) As XmlElement
          Dim lDiv As XmlElement = iItem.OwnerDocument.CreateElement("div", iItem.ParentNode.NamespaceURI)
          Dim lWidth As String = WADsBIXDoc.GetParamValue(iItem, "WIDTH")
          Dim lHeight As String = WADsBIXDoc.GetParamValue(iItem, "HEIGHT")
          lDiv.SetAttribute("id", cHTMLItemKeyPrefix & iItem.GetAttribute("name"))
          lDiv.SetAttribute("osrc", "MDITEM/" & iItem.GetAttribute("type"))
+         Dim lStyle As String = "background-image:url('file://" & WADPreviewImageGeneration.LayoutImageFile(iItem.GetAttribute("type"), CInt(Val(lWidth)), CInt(Val(lHeight))) & "')"
          If lWidth <> "" AndAlso lHeight <> "" Then
             lDiv.SetAttribute("owidth", lWidth)
             lDiv.SetAttribute("oheight", lHeight)
-            lDiv.SetAttribute("style", "width:" & lWidth & "px;height:" & lHeight & "px")
+            lStyle = "width:" & lWidth & "px;height:" & lHeight & "px;" & lStyle
          End If
+         lDiv.SetAttribute("style", lStyle)
          lDiv.SetAttribute("bixml", WADsBIXDoc.StripBINSPDeclaration(iItem.OuterXml))
          lDiv.InnerText = iItem.GetAttribute("name")
          Return lDiv

@@ -5,9 +5,11 @@ Namespace Global.com.sap.bi.et.wad.wadrtfservices
 
       ''' <summary>
       ''' Selects the start tag of the bi: element named by the location ("NAME" or "kind:NAME",
-      ''' e.g. "item:CHART_1") and scrolls to it; returns the tag, Nothing when the text has none.
+      ''' e.g. "item:CHART_1") and scrolls to it; returns the tag, Nothing when the text has none
+      ''' or no location is given.
       ''' </summary>
       Public Shared Function PositionCursorOnTag(ByVal iTagLocation As String, ByVal iEditor As RichTextBox) As WADTLSimpleParseToken
+         If String.IsNullOrEmpty(iTagLocation) Then Return Nothing
          Dim lParts() As String = iTagLocation.Split(":"c)
          Dim lName As String = lParts(lParts.Length - 1)
          Dim lKind As String = If(lParts.Length > 1, lParts(0), Nothing)
