@@ -46,7 +46,7 @@ Friend Class SelDirDlg
 		' Everything up to and including the first backslash is the drive, so "d:\reports" gives
 		' "d:\"; with no backslash InStr returns 0 and the drive is empty.
 		int_end = InStr(dir_Renamed, "\")
-		drive_string = Left(dir_Renamed, int_end)
+		drive_string = Microsoft.VisualBasic.Left(dir_Renamed, int_end)
 		If dir_Renamed = "" Then
 			dir_Renamed = "c:\"
 		End If

@@ -1,7 +1,7 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.appl
-Imports com.sap.bi.et.common.sb
-Imports com.sap.bi.et.common.sb.BExSBMsg
+Imports com.sap.bi.et.common.BExSB
+Imports com.sap.bi.et.common.BExSB.BExSBMsg
 
 Imports com.sap.bi.et.wad.pageobjects
 
@@ -290,7 +290,7 @@ Public Class WADTemplateController
 
         ' Fixed skeleton document. dir="rtl" is added to the html element only when the
         ' RTLHTML setting is on.
-        lTmpl.SetXMLFromStringDirect("<bi:bisp xmlns:bi=""http://xml.vendor.example/2005/01/bi/wad/bisp"" xmlns:jsp=""http://java.sun.com/JSP/Page"" xmlns=""http://www.w3.org/TR/REC-html40"">" & _
+        lTmpl.SetXMLFromStringDirect("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" xmlns:jsp=""http://java.sun.com/JSP/Page"" xmlns=""http://www.w3.org/TR/REC-html40"">" & _
                                 "<html " & HelperFunctions.IIfString(PubSettings.AppSettings.RTLHTML, "dir=""rtl""", "") & "><head>" & _
                                 "<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8""/>" & _
                                 "<title>BEx Web Application</title></head><body>" & _
@@ -347,7 +347,7 @@ Public Class WADTemplateController
         End Select
 
         lSuccess = WADOSDialogues.DoPublishObject(BExObjects.BExObjectType.Template, WebTemplateFactory.CurTemplate.TechName, WebTemplateFactory.CurTemplate.TxtLG, WADWindowController.MainForm, String.Empty)
-        If Not lSuccess Then Return False
+        Return lSuccess
     End Function
 
     ''' <summary>
@@ -530,7 +530,7 @@ Public Class WADTemplateController
             ' Backend templates keep theirs.
             If Not WebTemplateFactory.CurTemplate.BEKnown Then
                 Log.Push("Setting TechName to filename " & lOldTechname & " -> " & lFilename)
-                WebTemplateFactory.CurTemplate.TechName = lFilename
+                WebTemplateFactory.CurTemplate.TechName = BExFileServices.ExtractFileNameWithoutExtension(lFilename)
             End If
 
         End SyncLock
@@ -643,7 +643,8 @@ Public Class WADTemplateController
                 ' Portal publishing here goes through the broadcaster wizard with the PCD
                 ' export distribution type.
                 Dim lMoreParams As String = "START_WIZARD=X&DISTRIBUTION_TYPE=PCD_EXPORT"
-                lSuccess = ET.Communication.BExURLServices.LaunchBroadcasterForObjectInBrowser(BExObjects.BExObjectType.Template, lTempl.TechName, lMoreParams)
+                Dim lException As Exception = Nothing
+                lSuccess = ET.Communication.BExURLServices.LaunchBroadcasterForObjectInBrowser(BExObjects.BExObjectType.Template, lTempl.TechName, lMoreParams, lErrorCode, lErrorText, lRFC_Messages, lException)
                 lErrorCode = WADRFCMessageDisplay.processRFCResult(lRFC_Messages, lErrorCode, lErrorText, "RSWAD_URL_GET")
             Catch lRFCException As Exception
                 lErrorCode = WADRFCMessageDisplay.ProcessRFCException(lRFCException, lErrorCode, "RSWAD_URL_GET")
@@ -790,7 +791,7 @@ Public Class WADTemplateController
                 Dim lPortalReturnCode As String = "", lErrorMsg As ET.Communication.RSWAD.BICS_PROV_T_MESSAGE = Nothing, lInternalMessages As Exception = Nothing
                 ' Exports the template directly into the portal content directory instead of
                 ' going through the broadcaster wizard.
-                lSuccess = ET.Communication.BExURLServices.ExportObjectIntoPortalContentDirectory(BExObjects.BExObjectType.Template, lTempl.TechName, String.Empty, lObjectGUID, lPortalReturnCode, lErrorMsg, lInternalMessages)
+                lSuccess = ET.Communication.BExURLServices.ExportObjectIntoPortalContentDirectory(BExObjects.BExObjectType.Template, lTempl.TechName, String.Empty, lObjectGUID, lPortalReturnCode, lRFC_Messages, lInternalMessages)
                 lErrorCode = WADRFCMessageDisplay.processRFCResult(lRFC_Messages, lErrorCode, lErrorText, "RSWAD_URL_GET")
             Catch lRFCException As Exception
                 lErrorCode = WADRFCMessageDisplay.ProcessRFCException(lRFCException, lErrorCode, "RSWAD_URL_GET")
@@ -810,7 +811,7 @@ Public Class WADTemplateController
     Friend Shared Function DoCallOpenDialogAndLaunchViewSaveWebDialogFor(ByVal iObjType As String) As Boolean
         Dim res As Boolean
 
-        WADBackendUIServices.CallOpenDialogAndLaunchViewSaveWebDialogFor(iObjType, WADWindowController.MainForm)
+        res = WADBackendUIServices.CallOpenDialogAndLaunchViewSaveWebDialogFor(iObjType, WADWindowController.MainForm)
 
         Return res
     End Function
@@ -1043,8 +1044,7 @@ Public Class WADTemplateController
         ' 3. remove out of cache, and out of disk, too [out of scope]
 
         SyncLock WebTemplateFactory.CurTemplate.TransActionOperationLock
-            If Not WADBackendTemplateServices.DeleteTemplate(WebTemplateFactory.CurTemplate, True) Then
-            End If
+            If Not WADBackendTemplateServices.DeleteTemplate(WebTemplateFactory.CurTemplate, True) Then Return
         End SyncLock
 
         ' The tech name is read after the backend delete, from the still-current template, for
@@ -1057,7 +1057,9 @@ Public Class WADTemplateController
         ' FORCED_WO_QUESTION closes the window without a save prompt, because the template has
         ' already been deleted.
         lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+        WADfrmTemplateMDIWindow.lExplicitCloseonDelete = True
         lWindow.Close()
+        WADfrmTemplateMDIWindow.lExplicitCloseonDelete = False
         BExOH.BExOpenHistory.RecordDocumentDelete(lTechName, BExObjects.BExObjectType.Template)
     End Sub
 
@@ -1193,6 +1195,7 @@ Public Class WADTemplateController
                     Message.Error(WADR3Text.WADText("X27", "Execute"), WADR3Text.WADText("X28", "Web Template cannot be executed because it has not yet been saved."))
                 Else
                     lURL = DoDeployTemplate()
+                    If lURL Is Nothing Then Return
                     ' The DUMMY parameter makes every launch URL differ, e.g. "...&DUMMY=0"
                     ' and then "...&DUMMY=1".
                     ET.Communication.BExURLServices.LaunchWebBrowser(lURL & "&DUMMY=" & mSharedDummyValue, ET.Communication.BExURLServices.BExURLBrowserMode.IgnoreAndCreateNew)
@@ -1208,6 +1211,7 @@ Public Class WADTemplateController
                     Message.Error(WADR3Text.WADText("X27", "Execute"), WADR3Text.WADText("X28", "Web Template cannot be executed because it has not yet been saved."))
                 Else
                     lURL = DoDeployTemplate()
+                    If lURL Is Nothing Then Return
                     ET.Communication.BExURLServices.LaunchWebBrowser(lURL & "&DUMMY=" & mSharedDummyValue, ET.Communication.BExURLServices.BExURLBrowserMode.IgnoreAndCreateNew)
                     mSharedDummyValue = mSharedDummyValue + 1
                     If mSharedDummyValue > 100000000 Then mSharedDummyValue = 0

@@ -81,10 +81,11 @@ Public Class WADWebLibItemController
         Dim lTechName As String = iWebLibItem.TechName
         Dim lDescription As String = iWebLibItem.Text
 
-        ' The rename dialog is one shared instance, so its title is set again before each use.
-        WADWindowController.WebLibItemRenameForm.Text = WADR3Text.R3Text("ID_WP_TITLE_CHANGE_DESC", "Change description")
-        ' open dialog
-        If WADWindowController.WebLibItemRenameForm.Run(lTechName, lDescription) <> System.Windows.Forms.DialogResult.None Then Exit Sub
+        Dim lForm As New PubRenameForm
+        lForm.Title = WADR3Text.R3Text("ID_WP_TITLE_CHANGE_DESC", "Change description")
+        ' open dialog; only Save (OKCode 0) renames
+        lForm.Run(lTechName, lDescription)
+        If lForm.OKCode <> 0 Then Exit Sub
 
         WADBackendTemplateServices.RenameWebLibItem(iWebLibItem, lDescription)
     End Sub
@@ -241,6 +242,7 @@ Exit_Method:
         ' Raises the update event on the template that holds the tag, so listeners pick up the
         ' newly registered item.
         CType(pageobjects.WebItemTag.Template(iWebItemTag), WebTemplate).RaiseEventItemTagUpdated(iWebItemTag)
+        Return True
 
     End Function
 

@@ -77,6 +77,13 @@ Public MustInherit Class WADctlBaseView
         oInitialized = True
     End Sub
 
+    ''' <summary>These views work on the template's document itself.</summary>
+    Public ReadOnly Property WATR() As IWADAlternativeTemplateRepresentation Implements IWADctlView.WATR
+        Get
+            Return Nothing
+        End Get
+    End Property
+
 #End Region
 #End Region
 

@@ -39,7 +39,7 @@ Public Class WADctlEditViewLayout
     End Sub
 
     Protected WithEvents oMyTemplate As com.sap.bi.et.wad.pageobjects.WebTemplate
-    Public Property MyTemplate() As com.sap.bi.et.wad.pageobjects.WebTemplate
+    Public Property MyTemplate() As com.sap.bi.et.wad.pageobjects.WebTemplate Implements com.sap.bi.et.wad.pageobjects.IWADctlView.MyTemplate
 
         Get
             Return oMyTemplate
@@ -61,7 +61,7 @@ Public Class WADctlEditViewLayout
 
     Protected oInitialized As Boolean = False
 
-    Public Overridable Sub Init()
+    Public Overridable Sub Init() Implements com.sap.bi.et.wad.pageobjects.IWADctlView.Init
 
         oInitialized = True
     End Sub
@@ -987,6 +987,27 @@ Public Class WADctlEditViewLayout
 
     Public Sub RepositionObject(ByVal iImg As mshtml.IHTMLElement)
         mWADST.RepositionObject(iImg)
+    End Sub
+
+    ''' <summary>
+    ''' The mouse is released after an item's placeholder was moved or resized: the item moves to
+    ''' the placeholder's place in the template, and a new size (against owidth/oheight, the size
+    ''' it was drawn with) goes into its WIDTH and HEIGHT.
+    ''' </summary>
+    Private Sub WADBrowserControl_HandlesDocOnMouseUp(ByVal sender As Object, ByVal e As mshtml.IHTMLEventObj)
+        Dim lElement As mshtml.IHTMLElement = e.srcElement
+        If lElement Is Nothing OrElse Not ContainsPointerForObject(lElement) Then Exit Sub
+        RepositionObject(lElement)
+        If lElement.offsetWidth <> HTMLDOMServices.GetAttributeSafeInt(lElement, "owidth", 0) OrElse lElement.offsetHeight <> HTMLDOMServices.GetAttributeSafeInt(lElement, "oheight", 0) Then
+            lElement.setAttribute("owidth", lElement.offsetWidth.ToString)
+            lElement.setAttribute("oheight", lElement.offsetHeight.ToString)
+            WADTemplateManipulator.ResizeItemFromImageResize(mWADST.MDItemKeyFromHTMLKey(lElement.id).Substring("item:".Length), lElement.offsetWidth.ToString, lElement.offsetHeight.ToString)
+        End If
+    End Sub
+
+    ''' <summary>Something was dropped into the page: as after a paste, the new element is taken as selected (a new item gets its node, a data provider goes to the list).</summary>
+    Private Sub WADBrowserControl_HandlesOnDrop(ByVal sender As Object, ByVal e As mshtml.IHTMLEventObj)
+        If e.srcElement IsNot Nothing Then WADBrowserControl_HandlesSelectionChanged(Nothing, e.srcElement)
     End Sub
 
     Private Sub AttachEventToWebItem(ByRef iDroppedItemId As String)

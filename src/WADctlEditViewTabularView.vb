@@ -459,7 +459,7 @@ Public Class WADctlEditViewTabularView
     End Sub
     Private Sub mnuRename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRename.Click
         ' The dialog result is not checked. The row is refreshed from its node in every case.
-        Dim retval As WADdlgRenameObject.EnumRenameObjectDialogResult = WADdlgRenameObject.RenameObject(CType(mSelectedMItem.Tag, System.Xml.XmlElement), WADdlgRenameObject.EnumRenameObjectMode.OptionalRename, wad.WADServices.WADsBIXDoc.EnumNameType.IDMapping, False)
+        Dim retval As System.Xml.XmlElement = WADdlgRenameObject.RenameObject(CType(mSelectedMItem.Tag, System.Xml.XmlElement), WADdlgRenameObject.EnumRenameObjectMode.OptionalRename, wad.WADServices.WADsBIXDoc.EnumNameType.IDMapping, False)
 
         mSelectedMItem.UpdateInformationFromNode()
     End Sub
@@ -509,6 +509,19 @@ Public Class WADctlEditViewTabularView
     Private mDDStartLVItemUnderMouseToDrag As com.sap.bi.et.wad.ui.Forms.ListViewItem
     Private indexOfItemUnderMouseToDrag As Integer
     Private mDragBoxFromMouseDown As Rectangle
+
+    ''' <summary>
+    ''' A press on a row remembers it and a box of the system's drag size around the pointer; a
+    ''' move out of that box with the button held starts the drag (ListDragSource_MouseMove).
+    ''' </summary>
+    Private Sub ListDragSource_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        mDDStartLVItemUnderMouseToDrag = TryCast(lsvMItems.GetItemAt(e.X, e.Y), com.sap.bi.et.wad.ui.Forms.ListViewItem)
+        If mDDStartLVItemUnderMouseToDrag Is Nothing Then
+            mDragBoxFromMouseDown = Rectangle.Empty
+        Else
+            mDragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+        End If
+    End Sub
 
     Private Sub DP_List_OnKeypress(ByVal sender As Object, ByVal iArgs As System.Windows.Forms.KeyEventArgs) Handles lsvMItems.KeyDown
     End Sub

@@ -453,6 +453,19 @@ Public Class WADctlViewDPList
     ' Is needed for multiple selection ;-)
     Private mDragBoxFromMouseDown As Rectangle
     Private mDDStartLVItemUnderMouseToDrag As ListViewItem
+
+    ''' <summary>
+    ''' A press on a row remembers it and a box of the system's drag size around the pointer; a
+    ''' move out of that box with the button held starts the drag (ListDragSource_MouseMove).
+    ''' </summary>
+    Private Sub ListDragSource_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        mDDStartLVItemUnderMouseToDrag = lsvLayouts.GetItemAt(e.X, e.Y)
+        If mDDStartLVItemUnderMouseToDrag Is Nothing Then
+            mDragBoxFromMouseDown = Rectangle.Empty
+        Else
+            mDragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+        End If
+    End Sub
     Private indexOfItemUnderMouseToDrag As Integer
 
     Private Sub ListDragSource_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) _

@@ -43,6 +43,9 @@ Partial Public Class WADdlgMaintainDP
         OK
         Cancel
         Deleted
+        ActionSave = OK
+        ActionAbort = Cancel
+        ActionRemoveAll = Deleted
     End Enum
 
     Public Sub New()

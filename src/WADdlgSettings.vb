@@ -97,8 +97,8 @@ Friend Class WADdlgSettings
 				' The trailing backslash is stripped for display, and UpdateToSettings adds it
 				' back. For example, "C:\tmpl\" is shown as "C:\tmpl" and stored again as
 				' "C:\tmpl\".
-				If Right(.TemplateFilePath, 1) = "\" Then
-					edtTmplFilePath.Text = Left(.TemplateFilePath, Len(.TemplateFilePath) - 1)
+				If Microsoft.VisualBasic.Right(.TemplateFilePath, 1) = "\" Then
+					edtTmplFilePath.Text = Microsoft.VisualBasic.Left(.TemplateFilePath, Len(.TemplateFilePath) - 1)
 				Else
 					edtTmplFilePath.Text = .TemplateFilePath
 				End If
@@ -183,7 +183,7 @@ Friend Class WADdlgSettings
 			    ' An empty template path stays empty, and only a non-empty one gets the backslash.
 			    ' The box text itself is changed as well.
 			    If Len(edtTmplFilePath.Text) > 0 Then
-				    If Right(edtTmplFilePath.Text, 1) <> "\" Then
+				    If Microsoft.VisualBasic.Right(edtTmplFilePath.Text, 1) <> "\" Then
 					    edtTmplFilePath.Text = edtTmplFilePath.Text & "\"
 				    End If
 			    End If

@@ -228,6 +228,19 @@ Partial Public Class WADpnlItemPane
     Private indexOfItemUnderMouseToDrag As Integer
     Private mDragBoxFromMouseDown As Rectangle
 
+    ''' <summary>
+    ''' A press on a Web item of a group remembers it and a box of the system's drag size around the pointer; a
+    ''' move out of that box with the button held starts the drag (ListDragSource_MouseMove).
+    ''' </summary>
+    Private Sub ListDragSource_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        mDDStartLVItemUnderMouseToDrag = If(TypeOf sender Is GroupView, TryCast(CType(sender, GroupView).GetItemAt(e.X, e.Y), GroupViewItem), Nothing)
+        If mDDStartLVItemUnderMouseToDrag Is Nothing Then
+            mDragBoxFromMouseDown = Rectangle.Empty
+        Else
+            mDragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+        End If
+    End Sub
+
 
     Private Sub grpWebItems_DragDrop(ByVal sender As Object, _
          ByVal e As System.Windows.Forms.DragEventArgs) _

@@ -65,8 +65,13 @@ Namespace Global.com.sap.bi.et.common
          Return Path.GetFileNameWithoutExtension(iFileName)
       End Function
 
-      ''' <summary>Starts a program on a file; with iWait it waits up to iTimeoutMS for it to end.</summary>
+      ''' <summary>
+      ''' Starts a program on a file; with iWait it waits up to iTimeoutMS for it to end. The text editor
+      ''' ("notepad") is the one the settings name (HTMLEditorPath), where they name one.
+      ''' </summary>
       Public Shared Sub ExecuteBatchFN(ByVal iProgram As String, ByVal iArguments As String, ByVal iWait As Boolean, ByVal iTimeoutMS As Integer)
+         Dim lEditor As String = com.sap.bi.et.wad.wadconst.PubSettings.AppSettings.HTMLEditorPath
+         If iProgram = "notepad" AndAlso lEditor <> "" Then iProgram = lEditor
          Dim lProcess As Process = Process.Start(New ProcessStartInfo(iProgram, """" & iArguments & """") With {.UseShellExecute = False})
          If iWait AndAlso lProcess IsNot Nothing Then lProcess.WaitForExit(iTimeoutMS)
       End Sub

@@ -18,11 +18,11 @@ Namespace Global.com.sap.bi.et.common
          Get
             If mSmallImageList Is Nothing Then
                mSmallImageList = New ImageList With {.ImageSize = New Size(16, 16), .ColorDepth = ColorDepth.Depth32Bit}
-               Using lBlank As New Bitmap(16, 16)
-                  For i As Integer = 0 To cHighestFixedIndex
-                     mSmallImageList.Images.Add(lBlank)
-                  Next
-               End Using
+               ' The list keeps the images it is given (Mono draws from them later), so none is disposed.
+               Dim lBlank As New Bitmap(16, 16)
+               For i As Integer = 0 To cHighestFixedIndex
+                  mSmallImageList.Images.Add(lBlank)
+               Next
             End If
             Return mSmallImageList
          End Get
@@ -34,7 +34,7 @@ Namespace Global.com.sap.bi.et.common
          Dim lIndex As Integer
          If Not mLoaded.TryGetValue(lFile, lIndex) Then
             Using lStream As FileStream = File.OpenRead(lFile), lImage As Image = Image.FromStream(lStream)
-               SmallImageList.Images.Add(lImage)
+               SmallImageList.Images.Add(New Bitmap(lImage))
             End Using
             lIndex = SmallImageList.Images.Count - 1
             mLoaded(lFile) = lIndex

@@ -45,8 +45,8 @@ Namespace Global.com.sap.bi.et.common
          If TrcApp.TraceVerbose Then WriteLine(iText)
       End Sub
 
-      Public Shared Sub WriteLineADMIN(ByVal iText As String)
-         WriteLine("ADMIN " & iText)
+      Public Shared Sub WriteLineADMIN(ByVal iText As String, Optional ByVal iDetail As String = "")
+         WriteLine("ADMIN " & iText & " " & iDetail)
       End Sub
 
       ''' <summary>Writes the text with a line number before each line.</summary>

@@ -21,7 +21,7 @@ Namespace Global.com.sap.bi.et.common.BExSB
          SetSBMessage(New BExSBMsg(iState, iText))
       End Sub
 
-      Public Shared Sub SetStatusBarWAD(ByVal iState As BExSBMsg.EnumBEXSBState, ByVal iText As String, ByVal iFocus As BExSBMsg.EnumBEXSBFocusBehaviour)
+      Public Shared Sub SetStatusBarWAD(ByVal iState As BExSBMsg.EnumBEXSBState, ByVal iText As String, Optional ByVal iFocus As BExSBMsg.EnumBEXSBFocusBehaviour = BExSBMsg.EnumBEXSBFocusBehaviour.None)
          SetSBMessage(New BExSBMsg(iState, iText))
          If iFocus = BExSBMsg.EnumBEXSBFocusBehaviour.esBlinking Then SetFocusOnSB()
       End Sub

@@ -319,6 +319,11 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          End Set
       End Property
 
+      ''' <summary>Checks the template's errors now (see WebTemplateFactory.ForceErrorsUpdate).</summary>
+      Public Sub ForceErrorsUpdate()
+         WebTemplateFactory.ForceErrorsUpdate(Me)
+      End Sub
+
       Public Sub SetTemplateStateXMLInvalid()
          TemplateState.XMLValid = False
       End Sub
