@@ -6,8 +6,9 @@ Public Class StartTests
 
    <Fact>
    Public Sub StartOpensMainWindowAndClosingEndsWithZero()
+      Dim lOthers As List(Of Long) = VisibleWindows("Web Application Designer")
       Dim lProgram As Process = StartProgram(NewServer())
-      Dim lWindow As Long = WaitForWindow("Web Application Designer")
+      Dim lWindow As Long = WaitForWindow("Web Application Designer", lOthers)
       Assert.NotEqual(0L, lWindow)
       CloseWindow(lWindow)
       Assert.True(lProgram.WaitForExit(20000))
@@ -18,8 +19,9 @@ Public Class StartTests
    <InlineData("StartAuth=", 256 - 12)>
    <InlineData("Release=30A00", 256 - 13)>
    Public Sub StartRefusedShowsMessageAndExits(ByVal iSetting As String, ByVal iExitCode As Integer)
+      Dim lOthers As List(Of Long) = VisibleWindows("Web")
       Dim lProgram As Process = StartProgram(NewServer(iSetting))
-      Dim lBox As Long = WaitForWindow("Web")
+      Dim lBox As Long = WaitForWindow("Web", lOthers)
       Assert.NotEqual(0L, lBox)
       PressKeys(lBox, "Return")
       Assert.True(lProgram.WaitForExit(20000))

@@ -52,14 +52,19 @@ Public Module TestSupport
       Return Process.Start(lInfo)
    End Function
 
-   ''' <summary>The visible X window with this title, waited for up to 30 seconds; 0 if none came.</summary>
-   Public Function WaitForWindow(ByVal iTitle As String) As Long
+   ''' <summary>A visible X window with this title that is not among iOthers, waited for up to 30 seconds; 0 if none came.</summary>
+   Public Function WaitForWindow(ByVal iTitle As String, Optional ByVal iOthers As IEnumerable(Of Long) = Nothing) As Long
       For i As Integer = 1 To 60
-         Dim lOut As String = Run("xdotool", "search --onlyvisible --name """ & iTitle & """").Trim
-         If lOut <> "" Then Return CLng(lOut.Split(ChrW(10)).Last)
+         Dim lNew As Long = VisibleWindows(iTitle).Except(If(iOthers, {})).LastOrDefault
+         If lNew <> 0 Then Return lNew
          Thread.Sleep(500)
       Next
       Return 0
+   End Function
+
+   ''' <summary>The visible X windows with this title.</summary>
+   Public Function VisibleWindows(ByVal iTitle As String) As List(Of Long)
+      Return Run("xdotool", "search --onlyvisible --name """ & iTitle & """").Split(ChrW(10)).Where(Function(l) l.Trim <> "").Select(Function(l) CLng(l)).ToList
    End Function
 
    ''' <summary>Presses keys in the given window, as a user at the keyboard.</summary>
