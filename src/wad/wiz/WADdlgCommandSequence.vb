@@ -12,8 +12,8 @@ Namespace Global.com.sap.bi.et.wad.wiz
          ButtonOKPressed
          ButtonCancelPressed
          NoButtonPressed
-         ERCancel = ButtonCancelPressed
          ERDeleteAll
+         ERCancel = ButtonCancelPressed
       End Enum
 
       Private mSequence As XmlElement
