@@ -1,3 +1,4 @@
+Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADSnapShots
@@ -54,7 +55,7 @@ Public Class TemplateModelTests
       AddHandler lTemplate.DataproviderRenamed, Sub(n, iNew, iOld) lRenamed.Add(iOld & ">" & iNew)
       Dim lDP As XmlElement = lTemplate.FindDataProvByName("DP_1").pNode
       Assert.False(lTemplate.IsUniqueName(WADsBIXDoc.EnumNameType.DP, "table_1", lDP))
-      CType(lTemplate, IWebTemplateControllerCalls).RenameDataprovider(lDP, "SALES", "DP_1", True)
+      WADTemplateManipulator.RenameDataprovider(lDP, "SALES", "DP_1")
       Assert.Equal({"DP_1>SALES"}, lRenamed)
       Assert.Equal("SALES", WADsBIXDoc.GetParamValue(lTemplate.GetItemTag("TABLE_1"), "DATA_PROVIDER_REF"))
    End Sub
@@ -96,6 +97,16 @@ Public Class TemplateModelTests
       Assert.Equal("300", WADsBIXDoc.GetParamValue(lTemplate.GetItemTag("TABLE_1"), "WIDTH"))
       Assert.Equal(New Object() {"first", "first", "first"}, lRestored.ToArray)
       Assert.True(lTemplate.IsModified)
+   End Sub
+
+   <Theory>
+   <InlineData(Skeleton, IWebTemplate.EnumTemplateType.BISP_New)>
+   <InlineData("<html><body><object><param name=""OWNER"" value=""SAP_BW""/></object></body></html>", IWebTemplate.EnumTemplateType.InHTML)>
+   <InlineData("<html><body><% out.print(1); %></body></html>", IWebTemplate.EnumTemplateType.JSP)>
+   Public Sub CategorizeTellsTheKindByTheMarkup(ByVal iText As String, ByVal iType As IWebTemplate.EnumTemplateType)
+      Dim lTemplate As WebTemplate = OpenTemplate(iText)
+      WADConvert.Categorize(lTemplate)
+      Assert.Equal(iType, lTemplate.TemplateType)
    End Sub
 
 End Class
