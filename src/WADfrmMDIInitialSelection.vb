@@ -56,19 +56,8 @@ Partial Public Class WADfrmMDIInitialSelection
         Try
             'create history by successor of pnlhistory
 
+            ' renderHistory also builds the favourites group.
             renderHistory()
-            mSelectNewTemplate = New wiz.WADctlSelectFavouriteLayouts()
-            ' Initialize always runs first. The pattern group is shown only when it returns
-            ' nonzero and the setting allows it.
-            If 0 <> mSelectNewTemplate.Initialize() AndAlso wadconst.PubSettings.AppSettings.ShowInitialLayoutSelection Then
-                mSelectNewTemplate.Visible = True
-                mSelectNewTemplate.Dock = DockStyle.Fill
-                grpPattern.Visible = True
-                grpPattern.Controls.Add(mSelectNewTemplate)
-            Else
-                mSelectNewTemplate.Visible = False
-                grpPattern.Visible = False
-            End If
             mMaximizeTimer = New ui.Forms.Timer
             mMaximizeTimer.Interval = 500
             mMaximizeTimer.Start()
@@ -76,6 +65,12 @@ Partial Public Class WADfrmMDIInitialSelection
             Log.Trace.Exception(ex, "History initialisation failed")
         End Try
 
+    End Sub
+
+    ''' <summary>The start page is maximized once it shows in the main window.</summary>
+    Private Sub mMaximizeTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mMaximizeTimer.Tick
+        mMaximizeTimer.Stop()
+        WindowState = FormWindowState.Maximized
     End Sub
 
     Private Sub renderHistory()
@@ -107,7 +102,8 @@ Partial Public Class WADfrmMDIInitialSelection
         Next
 
 
-        'Create layouts
+        'Create layouts; the favourites shown before are replaced, so the handled one is the one shown
+        If mSelectNewTemplate IsNot Nothing Then grpPattern.Controls.Remove(mSelectNewTemplate)
         mSelectNewTemplate = New wiz.WADctlSelectFavouriteLayouts()
         If 0 <> mSelectNewTemplate.Initialize() AndAlso wadconst.PubSettings.AppSettings.ShowInitialLayoutSelection Then
             mSelectNewTemplate.Visible = True

@@ -36,6 +36,15 @@ Public Class WADfrmMainWindow
       AddHandler WADfrmTemplateMDIWindow.MDIStateChanged, AddressOf Template_MDIStateChanged
    End Sub
 
+   ''' <summary>The shared events of the factory, the history and the template windows reach this window no longer.</summary>
+   Private Sub WADfrmMainWindow_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+      RemoveHandler WebTemplateFactory.TemplateOpened, AddressOf Factory_TemplateOpened
+      RemoveHandler WebTemplateFactory.CurTemplateChanged, AddressOf Factory_CurTemplateChanged
+      RemoveHandler BExOpenHistory.SelectOpenEntry, AddressOf History_SelectOpenEntry
+      RemoveHandler WADfrmTemplateMDIWindow.MDIStateChanged, AddressOf Template_MDIStateChanged
+      If mDefInstance Is Me Then mDefInstance = Nothing
+   End Sub
+
    Private Sub WADfrmMainWindow_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
       Text = GlobalConst.AppTitle
       InitTexts()

@@ -246,6 +246,12 @@ Friend Class WADpnlErrorsPane
 #End Region
 
 
+    ''' <summary>A disposed pane leaves the shared factory events, which would reach it after its window is gone.</summary>
+    Private Sub Me_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler WebTemplateFactory.CurTemplateChanged, AddressOf WTF_TemplateChanged
+        RemoveHandler WebTemplateFactory.ErrorsUpdate, AddressOf WTF_ErrorsUpdate
+    End Sub
+
     Private Sub WTF_TemplateChanged(ByVal iTemplate As com.sap.bi.et.wad.pageobjects.WebTemplate)
         MyTemplate = iTemplate
     End Sub
