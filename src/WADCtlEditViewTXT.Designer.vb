@@ -46,7 +46,6 @@ Partial Class WADCtlEditViewTXT
         Me.ocxTXTHTML.Name = "ocxtxthtml"
         Me.ocxTXTHTML.Size = New System.Drawing.Size(564, 361)
         Me.ocxTXTHTML.TabIndex = 0
-        Me.ocxTXTHTML.Text = "RichTextBox1" & Microsoft.VisualBasic.ChrW(10) & "and" & Microsoft.VisualBasic.ChrW(10) & "so " & Microsoft.VisualBasic.ChrW(10) & "on"
         '
         'btnCheckEdits
         '

@@ -47,7 +47,6 @@ Partial Class frmCalendar
 		Me.cmdOK = New com.sap.bi.et.wad.ui.Forms.Button()
 		Me.cmdClearDate = New com.sap.bi.et.wad.ui.Forms.Button()
 		Me.ocxMonthView = New System.Windows.Forms.DateTimePicker()
-		CType(Me.ocxMonthView, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
 		Me.Text = "Calendar"
 		Me.ClientSize = New System.Drawing.Size(622, 196)
@@ -118,7 +117,6 @@ Partial Class frmCalendar
 		Me.Controls.Add(cmdOK)
 		Me.Controls.Add(cmdClearDate)
 		Me.Controls.Add(ocxMonthView)
-		CType(Me.ocxMonthView, System.ComponentModel.ISupportInitialize).EndInit()
 	End Sub
 #End Region 
 End Class

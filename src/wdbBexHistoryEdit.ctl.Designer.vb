@@ -4,6 +4,7 @@ Partial Public Class wdbBexHistoryEdit
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        UserControl_Initialize()
     End Sub
 
     Friend WithEvents ocxCombo As com.sap.bi.et.wad.ui.Forms.ComboBox

@@ -98,7 +98,8 @@ Partial Public Class wdbBexHistoryEdit
             If KeyNo < gHistoryLength Then
                 Entry = Data(KeyNo, 0)
 
-                Entry = Data(KeyNo, 1)
+                ' Read by key number: the registry need not list the values in the order written.
+                Entry = GetSetting(gcRegistryAppName, SectionID(), CStr(KeyNo + 1))
                 ocxCombo.Items.Add(Entry)
             End If
         Next KeyNo
