@@ -99,4 +99,27 @@ Public Class MainWindowTests
       Assert.Equal(4, TemplateWindows.Count)
    End Sub
 
+   <Fact>
+   Public Sub TemplateWindowKeepsEditsAcrossTabsAndUndoGivesBackTabAndDocument()
+      mMain = StartMainWindow()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      Assert.Equal(GlobalConst.ToolbarStatus.RTFONLY, lWindow.CurrentView)
+      Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+      lEditor.Text = lEditor.Text.Replace("<body>", "<body><bi:data_provider name=""DP_9"" type=""QUERY_VIEW_DATA_PROVIDER""/>")
+      lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Application.DoEvents()
+      Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
+      Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+      Assert.Contains(lWindow.ctlTabularView.lsvMItems.Items.Cast(Of ListViewItem), Function(i) i.Text = "DP_9")
+      Assert.Equal(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST, com.sap.bi.et.common.BExRegistryServices.RegistryGetInt("WAD", "MDIINITIALTAB", 0))
+      mMain.mnuUndo.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.RTFONLY, lWindow.CurrentView)
+      Assert.Null(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+      mMain.mnuRedo.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
+      Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+   End Sub
+
 End Class

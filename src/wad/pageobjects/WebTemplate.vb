@@ -244,10 +244,10 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          End Get
       End Property
 
-      ''' <summary>The template can only be edited as text (it is no well-formed Web template).</summary>
+      ''' <summary>The template can only be edited as text (kept as text, or never loaded as XML).</summary>
       Public ReadOnly Property isTexteditonly() As Boolean
          Get
-            Return TextMode OrElse mXML Is Nothing OrElse Not TemplateState.XMLValid
+            Return TextMode OrElse mXML Is Nothing
          End Get
       End Property
 
