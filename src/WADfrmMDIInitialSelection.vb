@@ -67,10 +67,10 @@ Partial Public Class WADfrmMDIInitialSelection
 
     End Sub
 
-    ''' <summary>The start page is maximized once it shows in the main window.</summary>
+    ''' <summary>The start page is maximized once it shows in the main window (not when a template window came first, which maximizing would deactivate).</summary>
     Private Sub mMaximizeTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mMaximizeTimer.Tick
         mMaximizeTimer.Stop()
-        WindowState = FormWindowState.Maximized
+        If MdiParent Is Nothing OrElse MdiParent.ActiveMdiChild Is Me Then WindowState = FormWindowState.Maximized
     End Sub
 
     Private Sub renderHistory()

@@ -54,6 +54,20 @@ Public Class MainWindowTests
       Application.DoEvents()
    End Sub
 
+   ''' <summary>Fills the next object dialog (open or save) with the name (and description) and presses OK.</summary>
+   Private Shared Sub AnswerObjectDialog(ByVal iTechName As String, Optional ByVal iText As String = Nothing)
+      Dim lTimer As New Timer With {.Interval = 200}
+      AddHandler lTimer.Tick, Sub()
+                                 Dim lDialog As WADdlgObjectOpenSave = Application.OpenForms.OfType(Of WADdlgObjectOpenSave).FirstOrDefault
+                                 If lDialog Is Nothing Then Exit Sub
+                                 lTimer.Stop()
+                                 lDialog.txtName.Text = iTechName
+                                 If iText IsNot Nothing Then lDialog.txtText.Text = iText
+                                 lDialog.btnOK.PerformClick()
+                              End Sub
+      lTimer.Start()
+   End Sub
+
    Private Function Link(ByVal iName As String) As LinkLabel
       Return AllControls(StartPage).OfType(Of LinkLabel).First(Function(l) l.Name = iName)
    End Function
@@ -85,15 +99,7 @@ Public Class MainWindowTests
       Dim lFavourite As LinkLabel = AllControls(StartPage).OfType(Of LinkLabel).Last(Function(l) l.Text = "Chart Pattern")
       ClickLink(lFavourite)
       Assert.NotNull(TemplateWindows.Last.MyTemplate.XML.SelectSingleNode("//bi:pattern[@type='CHART_PATTERN']", BINamespaceManager.xmlnsmgr))
-      Dim lOpen As New Timer With {.Interval = 200}
-      AddHandler lOpen.Tick, Sub()
-                                Dim lDialog As WADdlgObjectOpenSave = Application.OpenForms.OfType(Of WADdlgObjectOpenSave).FirstOrDefault
-                                If lDialog Is Nothing Then Exit Sub
-                                lOpen.Stop()
-                                lDialog.txtName.Text = "ZSALES"
-                                lDialog.btnOK.PerformClick()
-                             End Sub
-      lOpen.Start()
+      AnswerObjectDialog("ZSALES")
       ClickLink(Link("linkOpenTemplate"))
       Assert.Equal("ZSALES", TemplateWindows.Last.MyTemplate.TechName)
       Assert.Equal(4, TemplateWindows.Count)
@@ -120,6 +126,34 @@ Public Class MainWindowTests
       mMain.mnuRedo.PerformClick()
       Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
       Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+   End Sub
+
+   <Fact>
+   Public Sub PatternWizardSavesAndTheNavigatorEditsAndConvertsThePattern()
+      mMain = StartMainWindow()
+      Answer("OK")
+      WADTemplateController.DoNewTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      Assert.Equal(GlobalConst.ToolbarStatus.TEMPLATEWIZARD, lWindow.CurrentView)
+      AnswerObjectDialog("ZPAT", "Pattern")
+      lWindow.ctlWizard.btnFinish.PerformClick()
+      Assert.Equal("ZPAT", lWindow.MyTemplate.TechName)
+      Assert.False(lWindow.MyTemplate.IsModified)
+      Assert.Equal(GlobalConst.ToolbarStatus.PATTERN_NAVIGATOR, lWindow.CurrentView)
+      lWindow.btnExecuteAction.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.TEMPLATEWIZARD, lWindow.CurrentView)
+      lWindow.ctlWizard.btnFinish.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.PATTERN_NAVIGATOR, lWindow.CurrentView)
+      Answer("Yes")
+      lWindow.btnConvert.PerformClick()
+      Assert.False(lWindow.MyTemplate.isPattern)
+      Assert.Equal(IWebTemplate.EnumTemplateType.WEBTEMPLATE, lWindow.MyTemplate.TemplateType)
+      Assert.Equal(GlobalConst.ToolbarStatus.LAYOUT, lWindow.CurrentView)
+      ' Aborting the wizard of a pattern closes its window (after the question about its changes).
+      Answer("OK", "No")
+      WADTemplateController.DoNewTemplate()
+      TemplateWindows.Last.ctlWizard.btnCancel.PerformClick()
+      Assert.Single(TemplateWindows)
    End Sub
 
 End Class

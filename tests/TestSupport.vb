@@ -8,6 +8,11 @@ Public Module TestSupport
 
    ''' <summary>A new, empty server stand-in folder with the given server.ini lines; the program uses it from now on.</summary>
    Public Function NewServer(ParamArray iSettings() As String) As String
+      ' An exception in an event handler fails the test instead of waiting in an error dialog.
+      Try
+         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+      Catch ex As InvalidOperationException
+      End Try
       Dim lFolder As String = Path.Combine(Path.GetTempPath(), "wadtest_" & Guid.NewGuid.ToString("N"))
       Directory.CreateDirectory(lFolder)
       File.WriteAllLines(Path.Combine(lFolder, "server.ini"), iSettings)
