@@ -17,11 +17,18 @@ Namespace Global.com.sap.bi.et.wad.wadconst
          No = 7
       End Enum
 
-      ''' <summary>Shows a form or a common dialog modally; the last two arguments are not used.</summary>
+      ''' <summary>
+      ''' Shows a form or a common dialog modally; the last two arguments are not used. The windows
+      ''' enabled before are enabled again after it: Mono leaves them disabled when a dialog ends by
+      ''' hiding itself (as the rename and settings dialogs do).
+      ''' </summary>
       Public Shared Function ShowDialog(ByVal iDialog As Object, Optional ByVal iOwner As Object = Nothing, Optional ByVal iReserved1 As Object = Nothing, Optional ByVal iReserved2 As Object = Nothing) As DialogResultPlusLess
          Dim lOwner As Windows.Forms.IWin32Window = If(TypeOf iOwner Is Windows.Forms.Control, CType(iOwner, Windows.Forms.Control).FindForm(), Nothing)
          If TypeOf iDialog Is Windows.Forms.CommonDialog Then Return CType(CType(iDialog, Windows.Forms.CommonDialog).ShowDialog(lOwner), DialogResultPlusLess)
-         Return CType(CType(iDialog, Windows.Forms.Form).ShowDialog(lOwner), DialogResultPlusLess)
+         Dim lEnabled As List(Of Windows.Forms.Form) = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.Enabled).ToList
+         Dim lResult As Windows.Forms.DialogResult = CType(iDialog, Windows.Forms.Form).ShowDialog(lOwner)
+         lEnabled.ForEach(Sub(f) f.Enabled = True)
+         Return CType(lResult, DialogResultPlusLess)
       End Function
 
       ''' <summary>The height nearest to iHeight that fits on the screen below iTop.</summary>
