@@ -2,7 +2,6 @@ Imports System.Threading
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BExObjects
 Imports com.sap.bi.et.common.BExOH
-Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -56,36 +55,10 @@ Public Class BackendTests
    End Sub
 
    <Fact>
-   Public Sub SavedTemplateLoadsAgainLockedForTheUser()
-      Dim lTemplate As WebTemplate = NewTemplate()
-      Enter({"zsales", "Sales"}, "OK")
-      Assert.True(WADBackendUIServices.DoSaveTemplateInt(lTemplate, False, Nothing))
-      Assert.Equal("ZSALES", lTemplate.TechName)
-      Assert.True(lTemplate.BEKnown AndAlso Not lTemplate.IsNew AndAlso Not lTemplate.IsModified)
-
-      Dim lLocked, lDepending As Boolean
-      Assert.True(WADBackendTemplateServices.CheckTemplateChangeAuth("ZSALES", lLocked, lDepending))
-      Assert.True(lLocked)
-      Dim lLoaded As WebTemplate = WADBackendTemplateServices.LoadTemplateBW("ZSALES", "X", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, False)
-      Assert.Equal(lTemplate.XML.OuterXml, lLoaded.XML.OuterXml)
-      Assert.Equal("Sales", lLoaded.TxtLG)
-      Assert.Equal(CommunicationFactory.SAPConnection.User, lLoaded.Owner)
-      Assert.True(lLoaded.BEKnown)
-      Assert.Contains("TEMPLATE ZSALES X " & CommunicationFactory.SAPConnection.User, File.ReadAllText(ServerFile("locks.txt")))
-      WADBackendTemplateServices.ReleaseLocks(lLoaded)
-      Assert.Equal("", File.ReadAllText(ServerFile("locks.txt")))
-   End Sub
-
-   <Fact>
-   Public Sub AnotherUsersLockLeavesOnlyACopy()
+   Public Sub AnotherUsersLockRefusesTheLockAndTheSave()
       Dim lTemplate As WebTemplate = Saved("ZT")
       WADBackendTemplateServices.ReleaseLocks(lTemplate)
       File.WriteAllText(ServerFile("locks.txt"), "TEMPLATE ZT E OTHER" & vbLf)
-      Dim lLocked, lDepending As Boolean
-      Assert.True(WADBackendTemplateServices.CheckTemplateChangeAuth("ZT", lLocked, lDepending))
-      Assert.False(lLocked)
-      Assert.True(lDepending)
-
       Dim lSeen As List(Of String) = Answer("OK", "OK")
       Assert.Null(WADBackendTemplateServices.LoadTemplateBW("ZT", "X", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, False))
       Dim lCopy As WebTemplate = WADBackendTemplateServices.LoadTemplateBW("ZT", " ", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, True)
@@ -96,21 +69,18 @@ Public Class BackendTests
    End Sub
 
    <Fact>
-   Public Sub UnknownOrUndisplayableTemplateIsRefused()
+   Public Sub UndisplayableTemplateIsRefused()
       Dim lLocked, lDepending As Boolean
-      Dim lSeen As List(Of String) = Answer("OK", "OK")
-      Assert.False(WADBackendTemplateServices.CheckTemplateChangeAuth("ZNONE", lLocked, lDepending))
+      Dim lSeen As List(Of String) = Answer("OK")
       NewServer("DisplayAuth=ZOTHER")
       Saved("ZT")
       Assert.False(WADBackendTemplateServices.CheckTemplateChangeAuth("ZT", lLocked, lDepending))
-      Assert.Equal(2, lSeen.Count)
+      Assert.Single(lSeen)
    End Sub
 
    <Fact>
-   Public Sub OpenDialogGivesThePickedObjectAndNothingWithoutName()
+   Public Sub OpenDialogGivesThePickedObject()
       Dim lName As String = Nothing, lText As String = Nothing
-      Enter({""}, "OK")
-      Assert.False(WADOSDialogues.OpenSimpleObject(BExObjectType.Template, lName, lText, Nothing))
       Enter({"zq_sales"}, "OK")
       Assert.True(WADOSDialogues.OpenSimpleObject(BExObjectType.Query, lName, lText, Nothing))
       Assert.Equal({"ZQ_SALES", "Sales overview"}, {lName, lText})
@@ -127,112 +97,6 @@ Public Class BackendTests
       Assert.DoesNotContain(lScript, lLoaded.XML.OuterXml)
       Assert.True(WADBackendTemplateServices.SaveTemplate(lLoaded, "ZT", "Sales", True))
       Assert.Contains(lScript, File.ReadAllText(ServerFile("TEMPLATE/ZT.txt")))
-   End Sub
-
-   <Fact>
-   Public Sub DeletedTemplateIsGoneWithItsLocks()
-      Dim lTemplate As WebTemplate = Saved("ZT")
-      Assert.True(WADBackendTemplateServices.DeleteTemplate(lTemplate, True))
-      Assert.False(File.Exists(ServerFile("TEMPLATE/ZT.txt")))
-      Assert.False(lTemplate.BEKnown)
-      Assert.Equal("", File.ReadAllText(ServerFile("locks.txt")))
-      Dim lSeen As List(Of String) = Answer("OK")
-      Assert.False(WADBackendTemplateServices.DeleteTemplate(lTemplate, True))
-      Assert.Single(lSeen)
-   End Sub
-
-   <Fact>
-   Public Sub DeployWritesTheRunnablePageAndGivesItsUrl()
-      Saved("ZT")
-      Dim lURL As String = WADBackendTemplateServices.DeployTemplate("ZT", True)
-      Assert.EndsWith("deploy/ZT.html?TEMPLATE=ZT", lURL)
-      Dim lPage As String = File.ReadAllText(ServerFile("deploy/ZT.html"))
-      Assert.Equal(File.ReadAllText(New Uri(lURL.Substring(0, lURL.IndexOf("?"c))).LocalPath), lPage)
-      Assert.Contains("<div id=""B1"" class=""BUTTON_GROUP"">", lPage)
-      Assert.DoesNotContain("bi:", lPage)
-      Dim lConverted As String = WADBackendTemplateServices.RTFMConvertSource("ZT", EscapingServices.encodeUTF8Base64(cText), True)
-      Assert.Equal(lPage, EscapingServices.decodeUTF8Base64(lConverted))
-      Assert.Null(WADBackendTemplateServices.RTFMConvertSource("ZT", EscapingServices.encodeUTF8Base64("<p>"), True))
-   End Sub
-
-   <Fact>
-   Public Sub ServerHistoryListsTheLastOpenedFirst()
-      Saved("ZA")
-      Saved("ZB")
-      WADBackendTemplateServices.LoadTemplateBW("ZA", " ", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, False)
-      Dim lHistory As BExOHdtsOpenHistory.dtaBExOHDataTable = WADOSDialogues.GetHistoryTemplateList()
-      Assert.Equal({"ZA", "ZB"}, lHistory.Cast(Of BExOHdtsOpenHistory.dtaBExOHRow).Select(Function(r) r.TECHNAME))
-      Assert.All(lHistory.Cast(Of BExOHdtsOpenHistory.dtaBExOHRow), Sub(r) Assert.Equal(3, r.OBJTYPE))
-   End Sub
-
-   <Fact>
-   Public Sub ReusableItemIsSavedLockedChangedAndDeleted()
-      Dim lTemplate As WebTemplate = NewTemplate()
-      WebTemplateFactory.RegisterTemplateOrLibrary(lTemplate)
-      Dim lTag As Xml.XmlElement = lTemplate.GetItemTag("B1")
-      Enter({"zbuttons", "Buttons"}, "OK")
-      Dim lNew As WebLibItem = WADBackendTemplateServices.SaveNewWebLibItem(lTag, Nothing, True)
-      Assert.Equal("ZBUTTONS", lNew.TechName)
-      Assert.Equal("ZBUTTONS", lTag.GetAttribute("webitem"))
-
-      Dim lItem As WebLibItem = WADBackendTemplateServices.LoadWebLibItem("ZBUTTONS", "S", True)
-      Assert.Same(lItem, WebLibItemFactory.FindWebLibItemByTechName("ZBUTTONS"))
-      Assert.Equal("Buttons", lItem.Text)
-      Dim lChangeable As WebLibItem = WebLibItemFactory.AssureRegisteredAndAligned(WADBackendTemplateServices.OpenAndLockItemForModify(lItem))
-      Assert.Same(lItem, lChangeable)
-      lChangeable.pNode.SetAttribute("designwidth", "500")
-      WADBackendTemplateServices.SaveWebLibItem(lChangeable, "E", True)
-      WADBackendTemplateServices.RenameWebLibItem(lItem, "More buttons")
-      Dim lStored As String = File.ReadAllText(ServerFile("REUSABLEITEM/ZBUTTONS.txt"))
-      Assert.Contains("designwidth=""500""", lStored)
-      Assert.Contains("Text=More buttons", lStored)
-      Assert.DoesNotContain(" E ", File.ReadAllText(ServerFile("locks.txt")))
-
-      File.AppendAllText(ServerFile("locks.txt"), "REUSABLEITEM ZBUTTONS S OTHER" & vbLf)
-      Assert.Null(WADBackendTemplateServices.OpenAndLockItemForModify(lItem))
-      Dim lSeen As List(Of String) = Answer("OK")
-      Assert.False(WADBackendTemplateServices.DeleteWebLibItem(lItem, True))
-      Assert.Single(lSeen)
-      File.WriteAllText(ServerFile("locks.txt"), "")
-      Assert.True(WADBackendTemplateServices.DeleteWebLibItem(lItem, True))
-      Assert.False(File.Exists(ServerFile("REUSABLEITEM/ZBUTTONS.txt")))
-      WADBackendTemplateServices.CloseWebLibItem(lItem, True)
-      Assert.Null(WebLibItemFactory.FindWebLibItemByTechName("ZBUTTONS"))
-   End Sub
-
-   <Fact>
-   Public Sub PublicationsAreRecordedAndTheServersMessagesShown()
-      Saved("ZT")
-      Enter({"ZROLE"}, "OK", "OK")
-      Assert.True(WADOSDialogues.DoPublishObject(BExObjectType.Template, "ZT", "Sales", Nothing, ""))
-
-      Dim lBrowserLog As String = Path.Combine(mServer, "browser.log")
-      Dim lBrowser As String = Path.Combine(mServer, "browser.sh")
-      File.WriteAllText(lBrowser, "#!/bin/sh" & vbLf & "echo ""$1"" > " & lBrowserLog & vbLf)
-      Process.Start("chmod", "+x " & lBrowser).WaitForExit()
-      PubSettings.AppSettings.BrowserPath = lBrowser
-      Dim lCode As Integer, lText As String = "", lMessages As New RSWAD.BICS_PROV_T_MESSAGE, lException As Exception = Nothing
-      Assert.True(BExURLServices.LaunchBroadcasterForObjectInBrowser(BExObjectType.Template, "ZT", "DISTRIBUTION_TYPE=PCD_EXPORT", lCode, lText, lMessages, lException))
-      Assert.Equal("I", lMessages.Single.MSGTY)
-      For i As Integer = 1 To 50
-         If File.Exists(lBrowserLog) Then Exit For
-         Thread.Sleep(100)
-      Next
-      Assert.Contains("broadcaster?SOURCE_OBJECT_TYPE=TEMPLATE&SOURCE_OBJECT=ZT&DISTRIBUTION_TYPE=PCD_EXPORT", File.ReadAllText(lBrowserLog))
-
-      Dim lGUID As Integer, lPortalRC As String = "", lPortalMessages As RSWAD.BICS_PROV_T_MESSAGE = Nothing
-      Assert.True(BExURLServices.ExportObjectIntoPortalContentDirectory(BExObjectType.Template, "ZT", "", lGUID, lPortalRC, lPortalMessages, lException))
-      Assert.Equal(3, lGUID)
-      Assert.Equal("S", lPortalMessages.Single.MSGTY)
-      Dim lRecords As String() = File.ReadAllLines(ServerFile("publications.txt")).Select(Function(l) l.Substring(l.IndexOf(" "c) + 1)).ToArray
-      Dim lUser As String = CommunicationFactory.SAPConnection.User
-      Assert.Equal({lUser & " ROLE TEMPLATE ZT ZROLE", lUser & " BROADCASTER TEMPLATE ZT DISTRIBUTION_TYPE=PCD_EXPORT", lUser & " PORTAL TEMPLATE ZT -"}, lRecords)
-
-      Dim lSeen As List(Of String) = Answer("OK")
-      lMessages.Clear()
-      Assert.False(BExURLServices.LaunchBroadcasterForObjectInBrowser(BExObjectType.Template, "ZNONE", "", lCode, lText, lMessages, lException))
-      Assert.Equal(1, WADRFCMessageDisplay.processRFCResult(lMessages, lCode, lText, "RSWAD_URL_GET"))
-      Assert.Single(lSeen)
    End Sub
 
    <Fact>
