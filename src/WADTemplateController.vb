@@ -830,8 +830,11 @@ Public Class WADTemplateController
             lMsg = WADR3Text.R3Text("ID_WP_TMPL_ALREADY_OPEN", "Template &1 is already open.", lTemplate.TechName) & _
                vbNewLine & WADR3Text.R3Text("ID_WP_OVERWRITE_CHANGES", "If you continue, your changes will get lost. Do you want to continue?")
             If Message.MsgBox(lMsg, MsgBoxStyle.YesNo, GlobalConst.AppTitle) = MsgBoxResult.Yes Then
-                ' Closes without any save prompt, as the message above warned.
-                CloseTemplate(lTemplate, True)
+                ' Its window closes without any save prompt, as the message above warned, and
+                ' closes the template.
+                Dim lWindow As WADfrmTemplateMDIWindow = WADWindowController.MainForm.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).First(Function(w) w.MyTemplate Is lTemplate)
+                lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+                lWindow.Close()
             Else
                 Return False
             End If

@@ -142,6 +142,10 @@ Public Class ControllerTests
       Assert.Equal({"ZT", "Sales"}, {lOpened.TechName, lOpened.TxtLG})
       Assert.True(lOpened.BEKnown AndAlso Not lOpened.IsNew AndAlso Not lOpened.IsModified)
       Assert.Contains("TEMPLATE ZT X " & CommunicationFactory.SAPConnection.User, File.ReadAllText(ServerFile("locks.txt")))
+      Reply({}, "Yes")
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZT"))
+      Assert.NotSame(lOpened, TemplateWindows.Single.MyTemplate)
+      Assert.Contains("TEMPLATE ZT X ", File.ReadAllText(ServerFile("locks.txt")))
 
       Reply({"ZO"}, "OK", "Yes")
       Assert.True(WADTemplateController.DoLoadTemplateFromBW())
