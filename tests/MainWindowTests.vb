@@ -156,4 +156,33 @@ Public Class MainWindowTests
       Assert.Single(TemplateWindows)
    End Sub
 
+   <Fact>
+   Public Sub ClosingAModifiedTemplateAsksAndTheMainWindowAsksFirst()
+      mMain = StartMainWindow()
+      ServerTemplate("ZCLOSE")
+      Dim lWidth As Func(Of String) = Function() WADBackendTemplateServices.LoadTemplateBW("ZCLOSE", " ", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, False).XML.SelectSingleNode("//bi:param[@name='WIDTH']/@value", BINamespaceManager.xmlnsmgr)?.Value
+      For Each lAnswer As String In {"Cancel", "No", "Yes"}
+         If TemplateWindows.Count = 0 Then WADTemplateController.DoLoadTemplateFromBW("ZCLOSE")
+         Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+         lWindow.MyTemplate.TouchItemTagNodeSize("TABLE_1", 321, 0)
+         Dim lSeen As List(Of String) = Answer(lAnswer)
+         lWindow.Close()
+         Assert.Single(lSeen)
+         Assert.Equal(lAnswer = "Cancel", TemplateWindows.Count = 1)
+         Assert.Equal(If(lAnswer = "Yes", "321", Nothing), lWidth())
+      Next
+      ' The main window asks first for all modified templates; then their windows close without asking.
+      WADTemplateController.DoLoadTemplateFromBW("ZCLOSE")
+      TemplateWindows.Single.MyTemplate.TouchItemTagNodeSize("TABLE_1", 500, 0)
+      Dim lAsked As List(Of String) = Answer("No")
+      mMain.Close()
+      Assert.Single(lAsked)
+      Assert.True(mMain.Visible)
+      lAsked = Answer("Yes")
+      mMain.Close()
+      Assert.Single(lAsked)
+      Assert.True(mMain.IsDisposed OrElse Not mMain.Visible)
+      Assert.Equal("321", lWidth())
+   End Sub
+
 End Class
