@@ -88,6 +88,7 @@ Namespace Global.com.sap.bi.et.common.BExXMLServices
          Dim lOut As New IO.StringWriter
          iTransform.Transform(Me, iArgs, lOut)
          LoadXml(lOut.ToString)
+         If TypeOf FirstChild Is XmlDeclaration Then RemoveChild(FirstChild)
       End Sub
 
    End Class
