@@ -185,7 +185,7 @@ Friend Class WADpnlErrorsPane
     ''' "applytransform:" value is applied to the template, "key:" carries a key code, "doparse"
     ''' only shows a message, and any other value becomes a goto-line request.
     ''' </summary>
-    Private Function OnHTMLUpdate(ByVal e As mshtml.IHTMLEventObj) As Boolean
+    Private Function OnHTMLUpdate(ByVal e As mshtml.IHTMLEventObj) As Boolean Handles mHTMLInputTextElement_exchangeupdate.onchange
         mdoc = CType(ocxBrowser.Document, HTMLDocument)
 
         If Not mdoc Is Nothing Then

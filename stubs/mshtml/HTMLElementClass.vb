@@ -164,9 +164,17 @@ Namespace mshtml
       Inherits HTMLGenericElementClass
       Implements HTMLInputElement, HTMLInputTextElementEvents2_Event
 
+      Public Event onchange(ByVal pEvtObj As IHTMLEventObj) Implements HTMLInputTextElementEvents2_Event.onchange
+
       Friend Sub New(ByVal iDocument As HTMLDocumentClass, ByVal iNode As HtmlNode)
          MyBase.New(iDocument, iNode)
       End Sub
+
+      ''' <summary>What the page's script does to signal a change: the element's onchange handlers run.</summary>
+      Public Function fireEvent(ByVal bstrEventName As String) As Boolean
+         If bstrEventName = "onchange" Then RaiseEvent onchange(New HTMLEventObjClass(Me, 0, 0))
+         Return True
+      End Function
 
       Public Property value() As String
          Get

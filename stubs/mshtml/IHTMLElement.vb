@@ -35,6 +35,7 @@ Namespace mshtml
    End Interface
 
    Public Interface HTMLInputTextElementEvents2_Event
+      Event onchange(ByVal pEvtObj As IHTMLEventObj)
    End Interface
 
    Public Delegate Function HTMLInputTextElementEvents2_onchangeEventHandler(ByVal pEvtObj As IHTMLEventObj) As Boolean
