@@ -12,12 +12,15 @@ Namespace Global.com.sap.bi.et.wad.WADServices
          QUERY_VIEW_DATA_PROVIDER
       End Enum
 
-      ''' <summary>The element's text; an item with a picture also carries it as HTML of the given size.</summary>
+      ''' <summary>
+      ''' The element's text; an item with a picture also carries it as HTML: the picture of the given
+      ''' size as a new placeholder of the Layout view (id SAPBI:NEWID, the element in bixml).
+      ''' </summary>
       Public Shared Function GetDataObject(ByVal iXml As String, ByVal iType As EnumCBTypes, ByVal iImagePath As String, ByVal iWidth As Integer, ByVal iHeight As Integer) As DataObject
          Dim lData As New DataObject
          lData.SetData(DataFormats.Text, True, iXml)
          If iType = EnumCBTypes.eCBType_Item AndAlso iImagePath <> "" Then
-            lData.SetData(DataFormats.Html, False, "<img src=""" & New Uri(common.BExFileServices.ResolveFilename(iImagePath)).AbsoluteUri & """ width=""" & iWidth & """ height=""" & iHeight & """/>")
+            lData.SetData(DataFormats.Html, False, "<img id=""" & pageobjects.WADSplitTemplate.cNewID & """ bixml=""" & Net.WebUtility.HtmlEncode(iXml) & """ src=""" & New Uri(common.BExFileServices.ResolveFilename(iImagePath)).AbsoluteUri & """ width=""" & iWidth & """ height=""" & iHeight & """/>")
          End If
          Return lData
       End Function
