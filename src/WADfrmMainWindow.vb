@@ -187,6 +187,14 @@ Public Class WADfrmMainWindow
       UpdateMenus()
    End Sub
 
+   ''' <summary>The template of the window the user brings to the front becomes the current one (Mono raises no Activated for an MDI child).</summary>
+   Private Sub WADfrmMainWindow_MdiChildActivate(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MdiChildActivate
+      Dim lWindow As WADfrmTemplateMDIWindow = TryCast(ActiveMdiChild, WADfrmTemplateMDIWindow)
+      If lWindow Is Nothing OrElse lWindow.MyTemplate Is Nothing Then Exit Sub
+      WADWindowController.ActiveTemplateForm = lWindow
+      WebTemplateFactory.ActivateTemplateIfNotCurrent(lWindow.MyTemplate)
+   End Sub
+
    Private Sub History_SelectOpenEntry(ByVal iRow As BExOHdtsOpenHistory.dtaBExOHRow)
       WADTemplateController.DoLoadTemplateFromBW(iRow.TECHNAME)
    End Sub
