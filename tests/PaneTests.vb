@@ -11,8 +11,9 @@ Public Class PaneTests
 
 #Region "What the user does"
 
-   ''' <summary>A new blank template shown in its Layout view, which the user has clicked into.</summary>
+   ''' <summary>A new blank template shown in its Layout view (the view the user had last), which the user has clicked into.</summary>
    Private Shared Function NewTemplateInLayout(ByVal iMain As WADfrmMainWindow) As WADctlEditViewLayout
+      BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
       WADTemplateController.CreateNewBlankTemplate()
       Dim lWindow As WADfrmTemplateMDIWindow = iMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).Last
       lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
@@ -35,6 +36,15 @@ Public Class PaneTests
    Private Shared Function InsertMenu(ByVal iMain As WADfrmMainWindow) As MenuItem
       Return iMain.Menu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "&Insert")
    End Function
+
+   ''' <summary>Closes the template windows without asking (their templates leave the factory), then the main window.</summary>
+   Private Shared Sub Quit(ByVal iMain As WADfrmMainWindow)
+      For Each lWindow As WADfrmTemplateMDIWindow In iMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow)()
+         lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+         lWindow.Close()
+      Next
+      iMain.Dispose()
+   End Sub
 
    Private Shared Sub Pump(ByVal iMilliseconds As Integer)
       Dim lEnd As DateTime = DateTime.Now.AddMilliseconds(iMilliseconds)
@@ -118,7 +128,7 @@ Public Class PaneTests
          Assert.All(lCharts, Sub(c) Assert.Matches("^CHART_\d+$", c.GetAttribute("name")))
          Assert.NotEqual(lCharts(0).GetAttribute("name"), lCharts(1).GetAttribute("name"))
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -136,7 +146,7 @@ Public Class PaneTests
          Dim lItem As XmlElement = Items("TEXT_ITEM").Single
          Assert.NotNull(Placeholder(lLayout, lItem.GetAttribute("name")))
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -177,7 +187,7 @@ Public Class PaneTests
          Assert.Equal({"TEMPLATE_PARAMETERS", lChart}, ComboKeys(lPane))
          Assert.NotEqual(lText, lPane.ctlItemPropGeneral.ActWebItemTag.GetAttribute("name"))
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -208,7 +218,7 @@ Public Class PaneTests
          Assert.Equal("DP_1", WADsBIXDoc.GetParamValue(Items("ANALYSIS_ITEM").Single, "DATA_PROVIDER_REF"))
          Assert.Equal("Data provider: DP_1", lGeneral.grpDP.Text)
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -238,7 +248,7 @@ Public Class PaneTests
          Assert.Equal("SALES_CHART", lChart.GetAttribute("name"))
          Assert.Equal("SALES_CHART", lPane.cmbItemTags.SelectedItem.Key)
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -247,13 +257,13 @@ Public Class PaneTests
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
       Try
          NewTemplateInLayout(lMain)
-         Fill("OK", "txtName", "ZSALES", "txtText", "Sales")
+         Fill("OK", "txtName", "ZPROPS", "txtText", "Sales")
          WADTemplateController.DoSaveTemplate()
          Dim lPane As WADpnlItemPropertiesPane = lMain.ctlProperties
          Dim lProps As WADctlWebTemplatePropertiesGeneral = lPane.ctlTemplateProps
          Assert.Equal("TEMPLATE_PARAMETERS", lPane.cmbItemTags.SelectedItem.Key)
          Assert.True(lProps.Visible)
-         Assert.Equal("ZSALES", lProps.txtTechName.Text)
+         Assert.Equal("ZPROPS", lProps.txtTechName.Text)
          Assert.Equal("Sales", lProps.txtDescription.Text)
          Assert.False(lProps.txtDescription.ReadOnly)
          lProps.txtDescription.Focus()
@@ -261,7 +271,7 @@ Public Class PaneTests
          lPane.cmbItemTags.Focus()
          Assert.Equal("Sales by region", WebTemplateFactory.CurTemplate.TxtLG)
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -277,7 +287,7 @@ Public Class PaneTests
          Assert.Same(WebTemplateFactory.CurTemplate, lMain.ctlProperties.MyTemplate)
          Assert.Null(lPane.MyTemplate)
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -320,7 +330,7 @@ Public Class PaneTests
          Choose(lMain, 0)
          Assert.StartsWith("<!-- a -- b -->", lEditor.Text.Substring(lEditor.SelectionStart))
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -358,7 +368,7 @@ Public Class PaneTests
          Assert.Equal(New Uri(lFirst.LastErrorURLFN).AbsoluteUri, Report(lMain).LocationURL)
       Finally
          WebTemplateFactory.ErrorUpdateWaitTimeMS = lWait
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -412,7 +422,7 @@ Public Class PaneTests
          Assert.Equal({"<Context menu>"}, TreeTexts(lPane))
          Assert.False(File.Exists(lServerFile))
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
@@ -434,7 +444,7 @@ Public Class PaneTests
          Assert.NotNull(Placeholder(lLayout, lItem.GetAttribute("name")))
          lMain.ctlReusable.mnuItemClose.PerformClick()
       Finally
-         lMain.Dispose()
+         Quit(lMain)
       End Try
    End Sub
 
