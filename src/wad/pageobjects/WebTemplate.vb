@@ -645,12 +645,13 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          RaiseEventTemplateChanged()
       End Sub
 
-      ''' <summary>Writes a new size into the item's WIDTH and HEIGHT parameters.</summary>
+      ''' <summary>Writes a new size into the item's WIDTH and HEIGHT parameters (those its type has).</summary>
       Public Sub TouchItemTagNodeSize(ByVal iItemName As String, ByVal iWidth As Integer, ByVal iHeight As Integer)
          Dim lItem As XmlElement = GetItemTag(iItemName)
          If lItem Is Nothing Then Exit Sub
-         If iWidth > 0 Then WADsBIXDoc.CreateOverwriteParam(lItem, "WIDTH", iWidth.ToString, Nothing)
-         If iHeight > 0 Then WADsBIXDoc.CreateOverwriteParam(lItem, "HEIGHT", iHeight.ToString, Nothing)
+         Dim lType As WADsMDItemMetaDataParameter.MDItem = WADsMDItemMetaDataParameter.GetMDItem(lItem.GetAttribute("type"))
+         If iWidth > 0 AndAlso lType IsNot Nothing AndAlso lType.hasWidth Then WADsBIXDoc.CreateOverwriteParam(lItem, "WIDTH", iWidth.ToString, Nothing)
+         If iHeight > 0 AndAlso lType IsNot Nothing AndAlso lType.hasHeight Then WADsBIXDoc.CreateOverwriteParam(lItem, "HEIGHT", iHeight.ToString, Nothing)
          TouchItemTagNode(iItemName)
       End Sub
 
