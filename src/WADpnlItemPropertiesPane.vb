@@ -666,7 +666,7 @@ Partial Public Class WADpnlItemPropertiesPane
                 If iArgs.NewWidth >= 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasWidth Then
                     lChanged = WADsBIXDoc.Simple.setParameterIfDistinct(mActWebItemTag, "WIDTH", iArgs.NewWidth.ToString())
                 End If
-                If iArgs.NewHeight > 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasWidth Then
+                If iArgs.NewHeight > 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasHeight Then
                     lChanged = lChanged Or WADsBIXDoc.Simple.setParameterIfDistinct(mActWebItemTag, "HEIGHT", iArgs.NewHeight.ToString())
                 End If
                 If lChanged Then OnTemplateChanged(True)

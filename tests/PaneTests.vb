@@ -253,6 +253,24 @@ Public Class PaneTests
    End Sub
 
    <Fact>
+   Public Sub AnItemResizedInTheLayoutGetsOnlyTheSizesItsTypeHas()
+      Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Try
+         Dim lLayout As WADctlEditViewLayout = NewTemplateInLayout(lMain)
+         Insert(lMain, "Text")
+         Dim lText As XmlElement = Items("TEXT_ITEM").Single
+         Dim lPlaceholder As mshtml.IHTMLElement = Placeholder(lLayout, lText.GetAttribute("name"))
+         lPlaceholder.setAttribute("style", "width:350px;height:40px")
+         lLayout.ocxDHTMLEdit.AxCWADMXBrowser21.MouseUpOn(lPlaceholder, 350, 40)
+         Assert.Equal(lText.GetAttribute("name"), lMain.ctlProperties.cmbItemTags.SelectedItem.Key)
+         Assert.Equal("350", WADsBIXDoc.GetParamValue(lText, "WIDTH"))
+         Assert.Null(lText.SelectSingleNode("bi:param[@name='HEIGHT']", BINamespaceManager.xmlnsmgr))
+      Finally
+         Quit(lMain)
+      End Try
+   End Sub
+
+   <Fact>
    Public Sub WithoutAnItemTheTemplatesOwnPropertiesShowAndChange()
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
       Try
