@@ -199,15 +199,19 @@ Public Class WADfrmMainWindow
       WADTemplateController.DoLoadTemplateFromBW(iRow.TECHNAME)
    End Sub
 
-   ''' <summary>Closing asks first when templates are modified; the windows then close without asking again.</summary>
-   Private Sub WADfrmMainWindow_Closing(ByVal sender As Object, ByVal e As ComponentModel.CancelEventArgs) Handles MyBase.Closing
-      If Not WADTemplateController.PromptApplicationClose() Then
-         e.Cancel = True
-         Exit Sub
+   ''' <summary>
+   ''' A close request asks first when templates are modified (before the template windows close,
+   ''' which would each ask about their own changes); the windows then close without asking.
+   ''' </summary>
+   Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+      Const WM_CLOSE As Integer = &H10
+      If m.Msg = WM_CLOSE Then
+         If Not WADTemplateController.PromptApplicationClose() Then Exit Sub
+         For Each lWindow As WADfrmTemplateMDIWindow In MdiChildren.OfType(Of WADfrmTemplateMDIWindow)()
+            lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+         Next
       End If
-      For Each lWindow As WADfrmTemplateMDIWindow In MdiChildren.OfType(Of WADfrmTemplateMDIWindow)()
-         lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
-      Next
+      MyBase.WndProc(m)
    End Sub
 
 #End Region

@@ -26,6 +26,8 @@ Public Class MainWindowTests
          lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
          lWindow.Close()
       Next
+      ' A template window that refused to close leaves the main window's question.
+      Answer("Yes")
       mMain.Dispose()
    End Sub
 

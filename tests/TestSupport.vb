@@ -7,7 +7,14 @@ Imports System.Threading
 Public Module TestSupport
 
    ''' <summary>A new, empty server stand-in folder with the given server.ini lines; the program uses it from now on.</summary>
+   ''' <summary>The answer timers not yet done; a new test stops them, so no answer reaches another test's dialog.</summary>
+   Private ReadOnly mAnswerTimers As New List(Of Windows.Forms.Timer)
+
    Public Function NewServer(ParamArray iSettings() As String) As String
+      For Each lTimer As Windows.Forms.Timer In mAnswerTimers
+         lTimer.Stop()
+      Next
+      mAnswerTimers.Clear()
       ' An exception in an event handler fails the test instead of waiting in an error dialog.
       Try
          Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
@@ -29,6 +36,7 @@ Public Module TestSupport
       Dim lSeen As New List(Of String)
       Dim lQueue As New Queue(Of String)(iButtons)
       Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
+      mAnswerTimers.Add(lTimer)
       AddHandler lTimer.Tick,
          Sub()
             If lQueue.Count = 0 Then lTimer.Stop() : Exit Sub
