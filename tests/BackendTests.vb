@@ -71,8 +71,8 @@ Public Class BackendTests
    <Fact>
    Public Sub UndisplayableTemplateIsRefused()
       Dim lLocked, lDepending As Boolean
-      Dim lSeen As List(Of String) = Answer("OK")
       NewServer("DisplayAuth=ZOTHER")
+      Dim lSeen As List(Of String) = Answer("OK")
       Saved("ZT")
       Assert.False(WADBackendTemplateServices.CheckTemplateChangeAuth("ZT", lLocked, lDepending))
       Assert.Single(lSeen)
