@@ -64,9 +64,7 @@ Friend Class WADdlgMaintainInitialItem : Inherits com.sap.bi.et.wad.ui.Forms.For
                 Me.txtName.Text = WADsBIXDoc.GenerateInitialName(mNode.OwnerDocument, WADsBIXDoc.EnumNameType.UID, sType)
                 If WADsMDItemMetaDataParameter.IsDataproviderBoundItem(sType) Then
                     Dim oENode As XmlElement
-                    ' The leading // searches the whole owner document from its root, not only
-                    ' this item, so the first matching DATA_PROVIDER_REF param is used.
-                    Dim oDPParamNode As XmlNode = mNode.SelectSingleNode("//bi:param[@name='DATA_PROVIDER_REF']", BINamespaceManager.xmlnsmgr)
+                    Dim oDPParamNode As XmlNode = mNode.SelectSingleNode("bi:param[@name='DATA_PROVIDER_REF']", BINamespaceManager.xmlnsmgr)
                     Dim bErr As Boolean = False
                     If oDPParamNode Is Nothing Then
                         bErr = True

@@ -1,3 +1,4 @@
+Imports com.sap.bi.et.common
 Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -23,12 +24,12 @@ Public Class DialogTests
    End Sub
 
    ''' <summary>When a visible form of the type opens, acts on it as a user would; a failure closes it.</summary>
-   Private Sub OnDialog(Of T As Form)(ByVal iAct As Action(Of T))
+   Private Sub OnDialog(Of T As Form)(ByVal iAct As Action(Of T), Optional ByVal iWhich As Func(Of T, Boolean) = Nothing)
       Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
       mTimers.Add(lTimer)
       AddHandler lTimer.Tick,
          Sub()
-            Dim lForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+            Dim lForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (iWhich Is Nothing OrElse iWhich(f)))
             If lForm Is Nothing Then Exit Sub
             lTimer.Stop()
             Try
@@ -40,6 +41,17 @@ Public Class DialogTests
          End Sub
       lTimer.Start()
    End Sub
+
+   ''' <summary>Answers the next message box with the button; the list gets its title.</summary>
+   Private Function AnswerMessage(ByVal iButton As String) As List(Of String)
+      Dim lTexts As New List(Of String)
+      OnDialog(Of Form)(
+         Sub(f)
+            lTexts.Add(f.Text)
+            AllControls(f).OfType(Of Button).Single(Function(b) b.Text.Replace("&", "") = iButton).PerformClick()
+         End Sub, Function(f) f.GetType.Name = "MessageBoxForm")
+      Return lTexts
+   End Function
 
    ''' <summary>Picks the object from the server's open dialog (the next one that opens).</summary>
    Private Sub PickFromServer(ByVal iTechName As String)
@@ -126,6 +138,72 @@ Public Class DialogTests
          lCombo = lAssignment.Controls.OfType(Of WADctlTSDDListBox).Single
          Assert.Equal("DP_2", lCombo.SelectedItem)
       End Using
+   End Sub
+
+   <Fact>
+   Public Sub NewItemGetsAGeneratedNameAndTheDefaultDataProviderOfItsKind()
+      Dim lTemplate As WebTemplate = TemplateModelTests.OpenTemplate(TemplateModelTests.Skeleton.Replace("<bi:item", "<bi:data_provider type=""SELECTOR_DATA_PROVIDER"" name=""FILTER""/><bi:item"))
+      Dim lDataProviders As New List(Of String)
+      For Each lType As String In {"CHART_ITEM", "DROPDOWN_ITEM"}
+         Dim lItem As XmlElement = lTemplate.InjectMDItem(CType(BExXMLServices.WADRTFIntellisense.WADRTFIntellisenseServices.resolveToMIMENode(lType), XmlElement))
+         Dim lDialog As New WADdlgMaintainInitialItem With {.Node = lItem}
+         lDialog.ProcessSilent()
+         Assert.Matches("^" & lType.Replace("_ITEM", "_\d+$"), lItem.GetAttribute("name"))
+         Assert.Empty(lTemplate.CheckItemAndDataproviderNamesAllowed())
+         lDataProviders.Add(WADsBIXDoc.GetParamValue(lItem, "DATA_PROVIDER_REF"))
+      Next
+      Assert.Equal({"DP_1", "FILTER"}, lDataProviders)
+   End Sub
+
+   ''' <summary>Types the width into the Edit Web Item dialog's grid (its second row) and leaves the box, then presses the button.</summary>
+   Private Sub EditWidth(ByVal iWidth As String, ByVal iButton As String)
+      OnDialog(Of WADdlgMaintainMItem)(
+         Sub(d)
+            Dim lRows As List(Of Control) = d.ctlMDItemParameter.Controls.Cast(Of Control).OrderBy(Function(c) c.Top).ThenBy(Function(c) c.Left).ToList
+            Assert.Equal({"Data Provider", "Width in Pixels", "Height in Pixels", "Visibility", "Rows per Page", "Hide Repeated Key Values"}, lRows.OfType(Of Label).Select(Function(l) l.Text))
+            Dim lWidth As Control = lRows.Where(Function(c) Not TypeOf c Is Label).ElementAt(1)
+            lWidth.Focus()
+            lWidth.Text = iWidth
+            d.btnOK.Focus()
+            If iButton = "OK" Then d.btnOK.PerformClick() Else d.btnCancel.PerformClick()
+         End Sub)
+   End Sub
+
+   <Fact>
+   Public Sub EditWebItemMergesTheChangedParametersOnOKOnly()
+      Dim lTemplate As WebTemplate = TemplateModelTests.OpenTemplate()
+      Dim lItem As XmlElement = lTemplate.GetItemTag("TABLE_1")
+      Dim lBefore As String = lItem.OuterXml
+      EditWidth("500", "Cancel")
+      Assert.False(WADdlgMaintainMItem.MaintainItem(lItem, Nothing))
+      Assert.Equal(lBefore, lItem.OuterXml)
+      EditWidth("500", "OK")
+      Assert.True(WADdlgMaintainMItem.MaintainItem(lItem, Nothing))
+      Assert.Same(lTemplate.GetItemTag("TABLE_1"), lItem)
+      Assert.Equal("500", WADsBIXDoc.GetParamValue(lItem, "WIDTH"))
+      Assert.Equal("500", lItem.GetAttribute("designwidth"))
+   End Sub
+
+   <Fact>
+   Public Sub ReusableWebItemIsEditedWithItsDescription()
+      Dim lDoc As New XmlDocument
+      lDoc.LoadXml(TemplateModelTests.Skeleton.Replace("<bi:item ", "<bi:item islibitem=""X"" "))
+      Dim lItem As XmlElement = lDoc.SelectSingleNode("//bi:item", BINamespaceManager.xmlnsmgr)
+      Dim lRefused As New List(Of String)
+      OnDialog(Of WADdlgMaintainMItem)(
+         Sub(d)
+            Assert.Equal("Edit Reusable Web Item", d.Text)
+            lRefused = AnswerMessage("OK")
+            d.btnOK.PerformClick()
+            Assert.True(d.Visible)
+            d.txtItemDescription.Text = "Sales table"
+            d.btnOK.PerformClick()
+         End Sub)
+      Using lHost As New WADdlgMaintainReusableWebItem
+         Assert.Equal(DialogResult.OK, lHost.Run(lItem))
+      End Using
+      Assert.Single(lRefused)
+      Assert.Equal("Sales table", lItem.GetAttribute("text"))
    End Sub
 
 End Class
