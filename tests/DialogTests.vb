@@ -206,4 +206,48 @@ Public Class DialogTests
       Assert.Equal("Sales table", lItem.GetAttribute("text"))
    End Sub
 
+   ''' <summary>Types the names into the next rename dialog (noting whether OK is offered for each), then presses the button.</summary>
+   Private Function Rename(ByVal iButton As String, ByVal ParamArray iNames() As String) As List(Of Boolean)
+      Dim lOffered As New List(Of Boolean)
+      OnDialog(Of WADdlgRenameObject)(
+         Sub(d)
+            For Each lName As String In iNames
+               d.txtNewName.Text = lName
+               lOffered.Add(d.btnOK.Enabled)
+            Next
+            If iButton = "OK" Then d.btnOK.PerformClick() Else d.btnCancel.PerformClick()
+         End Sub)
+      Return lOffered
+   End Function
+
+   <Fact>
+   Public Sub RenameChecksTheNameAsTypedAndRenamesOnOK()
+      Dim lTemplate As WebTemplate = TemplateModelTests.OpenTemplate()
+      Dim lItem As XmlElement = lTemplate.GetItemTag("TABLE_1")
+      Dim lOffered As List(Of Boolean) = Rename("Cancel", "DP_1", "", "SALES_TABLE")
+      Assert.Null(WADdlgRenameObject.RenameObject(lItem, WADdlgRenameObject.EnumRenameObjectMode.DisableDelete, WADsBIXDoc.EnumNameType.BI_WEBITEM))
+      Assert.Equal({False, False, True}, lOffered)
+      Assert.Equal("TABLE_1", lItem.GetAttribute("name"))
+
+      Rename("OK", "SALES_TABLE")
+      Assert.Same(lItem, WADdlgRenameObject.RenameObject(lItem, WADdlgRenameObject.EnumRenameObjectMode.DisableDelete, WADsBIXDoc.EnumNameType.BI_WEBITEM))
+      Assert.Same(lItem, lTemplate.GetItemTag("SALES_TABLE"))
+
+      Rename("OK", "SALES")
+      WADdlgRenameObject.RenameObject(lTemplate.FindDataProvByName("DP_1").pNode, WADdlgRenameObject.EnumRenameObjectMode.DisableDelete, WADsBIXDoc.EnumNameType.DP)
+      Assert.Equal("SALES", WADsBIXDoc.GetParamValue(lItem, "DATA_PROVIDER_REF"))
+   End Sub
+
+   <Fact>
+   Public Sub ANameClashIsRenamedBeforeInjection()
+      Dim lTemplate As WebTemplate = TemplateModelTests.OpenTemplate()
+      Dim lCopy As XmlElement = lTemplate.FindDataProvByName("DP_1").pNode.CloneNode(True)
+      Dim lOffered As List(Of Boolean) = Rename("OK", "DP_1", "DP_COPY")
+      Assert.Same(lCopy, WADdlgRenameObject.ForceRenameObjectPriorInjection(lTemplate, lCopy))
+      Assert.Equal({False, True}, lOffered)
+      Assert.Equal("DP_COPY", lCopy.GetAttribute("name"))
+      Rename("Cancel")
+      Assert.Null(WADdlgRenameObject.ForceRenameObjectPriorInjection(lTemplate, lCopy))
+   End Sub
+
 End Class
