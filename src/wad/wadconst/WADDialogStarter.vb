@@ -21,7 +21,13 @@ Namespace Global.com.sap.bi.et.wad.wadconst
       Public Shared Function ShowDialog(ByVal iDialog As Object, Optional ByVal iOwner As Object = Nothing, Optional ByVal iReserved1 As Object = Nothing, Optional ByVal iReserved2 As Object = Nothing) As DialogResultPlusLess
          Dim lOwner As Windows.Forms.IWin32Window = If(TypeOf iOwner Is Windows.Forms.Control, CType(iOwner, Windows.Forms.Control).FindForm(), Nothing)
          If TypeOf iDialog Is Windows.Forms.CommonDialog Then Return CType(CType(iDialog, Windows.Forms.CommonDialog).ShowDialog(lOwner), DialogResultPlusLess)
-         Return CType(CType(iDialog, Windows.Forms.Form).ShowDialog(lOwner), DialogResultPlusLess)
+         ' Mono enables the other windows again only when the dialog is closed, not when it is hidden (as the dialogs' OK does).
+         Dim lEnabled As List(Of Windows.Forms.Form) = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.Enabled).ToList
+         Try
+            Return CType(CType(iDialog, Windows.Forms.Form).ShowDialog(lOwner), DialogResultPlusLess)
+         Finally
+            lEnabled.ForEach(Sub(f) f.Enabled = True)
+         End Try
       End Function
 
       ''' <summary>The height nearest to iHeight that fits on the screen below iTop.</summary>
