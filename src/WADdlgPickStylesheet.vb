@@ -26,8 +26,7 @@ Public Class WADdlgPickStylesheet
     Private Shared m_InitializingDefInstance As Boolean
     Public Shared Property DefInstance() As WADdlgPickStylesheet
         Get
-            ' The form is rebuilt when missing or disposed; Run closes the form, so each later
-            ' use of DefInstance gets a fresh one.
+            ' The form is rebuilt when missing or disposed.
             If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
                 m_InitializingDefInstance = True
                 m_vb6FormDefInstance = New WADdlgPickStylesheet
@@ -54,7 +53,7 @@ Public Class WADdlgPickStylesheet
     Const lPathToMIMES As String = "MIME/Customer/Images/"
     Dim lURL As String
 
-    Dim gLogic As IPublisherLogic
+    Dim gLogic As IPublisherLogic = New WADStyleSheetServices.WADMimeServer
 
     Private Sub Check1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check1.CheckStateChanged
         ' A value of 1 is Checked; the URL box and the list are never enabled at the same
@@ -152,6 +151,7 @@ Public Class WADdlgPickStylesheet
         Call InitR3Texts()
 
         lList = lstStylesheets
+        lList.Items.Clear()
         Select Case gWhat
             Case "Images"
                 '**************************
@@ -168,6 +168,7 @@ Public Class WADdlgPickStylesheet
                 '***************************
                 Dim oSS As WebStyleSheet
                 For Each oSS In gLogic.Stylesheets
+                    lList.Items.Add(oSS.Name)
                 Next
                 If idefValue Then
                 Else
@@ -177,6 +178,7 @@ Public Class WADdlgPickStylesheet
             Case "Stylesheets"
                 Dim oSS As WebStyleSheet
                 For Each oSS In gLogic.Stylesheets
+                    lList.Items.Add(oSS.Name)
                 Next
                 If Not idefValue Then
                 Else
@@ -242,10 +244,6 @@ Public Class WADdlgPickStylesheet
                 lRet = ""
             End If
         End If
-
-
-        ' Keine Benutzer Aktionen nach dem Close zulassen
-        Me.Close()
 
         Return lRet
 

@@ -361,9 +361,10 @@ Friend Class WADdlgSettings
         ' *** ^^^ Exchange Site *** ^^^
         ' If the registry value "ShowFullOptions" is set, the window is made larger
         If BExRegistryServices.RegistryGetBool("WAD", "ShowFullOptions", False) Then
-            ' Only the height is enlarged. The tab control lies at y=335, below the 290-pixel
-            ' client area, so it cannot be reached at the normal size.
+            ' The tab control lies at y=335, below the 290-pixel client area, so it is shown
+            ' only in the enlarged window.
             Me.Height = 910
+            tbcTab.Visible = True
         End If
         cmdOK.Focus()
     End Sub

@@ -1,4 +1,5 @@
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.common.appl
 Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -248,6 +249,111 @@ Public Class DialogTests
       Assert.Equal("DP_COPY", lCopy.GetAttribute("name"))
       Rename("Cancel")
       Assert.Null(WADdlgRenameObject.ForceRenameObjectPriorInjection(lTemplate, lCopy))
+   End Sub
+
+   ''' <summary>Opens the settings as the main window's Tools > Settings does, and acts in the dialog as a user.</summary>
+   Private Sub Settings(ByVal iAct As Action(Of WADdlgSettings))
+      OnDialog(iAct)
+      WADdlgSettings.DefInstance.UpdateFromSettings()
+      WADDialogStarter.ShowDialog(WADdlgSettings.DefInstance)
+   End Sub
+
+   <Fact>
+   Public Sub SettingsShowTheCurrentValuesAndOKKeepsThemForTheNextStart()
+      WADExtendedSettings.InitSettings()
+      Using lOther As New Form
+         lOther.Show()
+         PubSettings.AppSettings.ErrorUpdateWaitTime = 7
+         Dim lShown As New List(Of String)
+         For Each lTyped As String In {"500", "9", "0"}
+            Settings(
+               Sub(d)
+                  lShown.Add(d.txtErrorUpdateWaitTime.Text & " " & d.cmbTrace.SelectedKey.ToString)
+                  d.txtErrorUpdateWaitTime.Text = lTyped
+                  If lTyped = "9" Then d.cmdCancel.PerformClick() Else d.cmdOK.PerformClick()
+               End Sub)
+            lShown.Add(PubSettings.AppSettings.ErrorUpdateWaitTime)
+         Next
+         Assert.Equal({"7 " & BExTrace.TrcApp.Level.ToString, "200", "200 " & BExTrace.TrcApp.Level.ToString, "200", "200 " & BExTrace.TrcApp.Level.ToString, "1"}, lShown)
+         PubSettings.AppSettings.ErrorUpdateWaitTime = 50
+         WADExtendedSettings.InitSettings()
+         Assert.Equal(1, PubSettings.AppSettings.ErrorUpdateWaitTime)
+         Assert.True(lOther.Enabled)
+      End Using
+   End Sub
+
+   ''' <summary>A server with two stylesheets in its MIME repository.</summary>
+   Private Shared Sub ServerStylesheets()
+      Dim lFolder As String = Directory.CreateDirectory(Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "MIME", "StyleSheets")).FullName
+      File.WriteAllText(Path.Combine(lFolder, "corp.css"), "body {color: navy}")
+      File.WriteAllText(Path.Combine(lFolder, "blue.css"), "body {color: blue}")
+   End Sub
+
+   ''' <summary>In the next stylesheet picker, notes its list, then picks the entry or types the URL and presses OK.</summary>
+   Private Function PickStylesheet(ByVal iName As String, Optional ByVal iURL As String = Nothing) As List(Of String)
+      Dim lListed As New List(Of String)
+      OnDialog(Of WADdlgPickStylesheet)(
+         Sub(p)
+            lListed.AddRange(p.lstStylesheets.Items.Cast(Of String))
+            If iURL Is Nothing Then
+               p.lstStylesheets.SelectedItem = iName
+            Else
+               p.Check1.Checked = True
+               p.txtURL.Text = iURL
+            End If
+            p.cmdOK.PerformClick()
+         End Sub)
+      Return lListed
+   End Function
+
+   <Fact>
+   Public Sub StylesheetPickerListsTheServersStylesheetsOrTakesAURL()
+      ServerStylesheets()
+      Dim lListed As List(Of String) = PickStylesheet("corp.css")
+      Assert.Equal("corp.css", WADdlgPickStylesheet.DefInstance.Run("Stylesheets", False))
+      Assert.True(WADdlgPickStylesheet.DefInstance.OK)
+      Assert.Equal({"blue.css", "corp.css"}, lListed)
+      lListed = PickStylesheet(Nothing, "http://host/my.css")
+      Assert.Equal("http://host/my.css", WADdlgPickStylesheet.DefInstance.Run("Stylesheets", False))
+      Assert.Equal(2, lListed.Count)
+   End Sub
+
+   <Fact>
+   Public Sub FullSettingsRefreshMetadataAndChooseProgramAndStylesheet()
+      WADExtendedSettings.InitSettings()
+      ServerStylesheets()
+      BExRegistryServices.RegistrySetBool("WAD", "ShowFullOptions", True)
+      Dim lStamp As String = BExFileServices.ResolveFilename(Resources.TimeStampFile)
+      File.WriteAllText(lStamp, "20240101")
+      Dim lProgram As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "browser.exe")
+      File.WriteAllText(lProgram, "")
+      Dim lSeen As New List(Of String)
+      Try
+         Settings(
+            Sub(d)
+               lSeen = AnswerMessage("OK")
+               d.btnDownloadMD.PerformClick()
+               Assert.True(d.tbcTab.Visible)
+               d.tbcTab.SelectedTab = d.tpgExpert
+               OnDialog(Of Form)(
+                  Sub(f)
+                     AllControls(f).OfType(Of ComboBox).First(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = lProgram
+                     AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                  End Sub, Function(f) f.GetType.Namespace = "System.Windows.Forms" AndAlso f.Text = "Open")
+               d.cmdBrowserPath.PerformClick()
+               d.tbcTab.SelectedTab = d.tpgDocBehaviour
+               PickStylesheet("blue.css")
+               d.cmdStylesheet.PerformClick()
+               Assert.True(d.Enabled)
+               d.cmdOK.PerformClick()
+            End Sub)
+         Assert.Single(lSeen)
+         Assert.False(File.Exists(lStamp))
+         Assert.Equal(lProgram, PubSettings.AppSettings.BrowserPath)
+         Assert.Equal("blue.css", PubSettings.AppSettings.DefStyleSheet)
+      Finally
+         BExRegistryServices.RegistrySetBool("WAD", "ShowFullOptions", False)
+      End Try
    End Sub
 
 End Class
