@@ -166,9 +166,8 @@ Partial Public Class dlgConversionView
                 aWebTemplate = Nothing
             End If
         Catch ex As Exception
-        Finally
-            ' Reached when an exception skipped the release above. Such exceptions are caught
-            ' without a message, and this still frees the "S" lock held through aWebTemplate.
+            ' An exception skipped the release above. Such exceptions are caught without a
+            ' message, and this still frees the "S" lock held through aWebTemplate.
             If Not aWebTemplate Is Nothing Then
                 wadBackend.WADBackendTemplate35Services.ReleaseLocks(aWebTemplate, "S")
             End If
@@ -251,8 +250,11 @@ Partial Public Class dlgConversionView
 
 
         ' Starting from step 1 clears the name labels and old names before a new selection is
-        ' made.
+        ' made. The template chosen before is given up with its lock.
         SetStep(1)
+        If Not aWebTemplate Is Nothing Then WADBackendTemplate35Services.ReleaseLocks(aWebTemplate, "S")
+        aWebTemplate = Nothing
+        Template = Nothing
 
         Dim mCurrentTechName As String = ""
         ' This local shadows the field of the same name, so the text returned by the open dialog
@@ -416,6 +418,8 @@ Partial Public Class dlgConversionView
 
         BExRegistryServices.RegistrySetBool("WAD", "MigrationConvertSourceToXMLAutomatically", Me.cbPrepareXMLAuto.Checked)
         BExRegistryServices.RegistrySetBool("WAD", "MigrationShowConversionInput", Me.cbShowConversionInput.Checked)
+        ' Closed before the conversion ran: the chosen template's lock is released.
+        If Not aWebTemplate Is Nothing Then WADBackendTemplate35Services.ReleaseLocks(aWebTemplate, "S")
     End Sub
 
 End Class

@@ -1,5 +1,6 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.appl
+Imports com.sap.bi.et.wad
 Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -354,6 +355,121 @@ Public Class DialogTests
       Finally
          BExRegistryServices.RegistrySetBool("WAD", "ShowFullOptions", False)
       End Try
+   End Sub
+
+   <Fact>
+   Public Sub DiffShowsTheChangedOrAllLinesAndAcceptReturnsOK()
+      Dim lPages As New List(Of String)
+      OnDialog(Of WADdlgDiff)(
+         Sub(d)
+            For Each lStep As Action In {Sub() d.rbtAll.Checked = True, Sub() d.rbtDelta.Checked = True, Sub() d.cmbDiff.SelectedIndex = 1}
+               lStep()
+               lPages.Add(CType(d.ctlDifference.Document, mshtml.HTMLDocumentClass).body.outerHTML)
+            Next
+            d.Button1.PerformClick()
+         End Sub)
+      Dim lDiff As New WADdlgDiff With {.sOrig = "a" & vbLf & "same" & vbLf & "old", .sEdit = "a" & vbLf & "same" & vbLf & "<b>edited", .sParse = "a" & vbLf & "same" & vbLf & "parsed"}
+      Assert.Equal(WADDialogStarter.DialogResultPlusLess.OK, WADDialogStarter.ShowDialog(lDiff))
+      Assert.Contains("same", lPages(0))
+      Assert.DoesNotContain("same", lPages(1))
+      Assert.Matches("background-color:Moccasin""><td>3</td><td></td><td[^>]*>&lt;b&gt;edited<", lPages(1))
+      Assert.Matches("background-color:PaleGreen""><td></td><td>3</td><td[^>]*>parsed<", lPages(1))
+      Assert.Matches("background-color:PaleTurquoise""><td></td><td>3</td><td[^>]*>old<", lPages(2))
+      Assert.DoesNotContain("parsed", lPages(2))
+   End Sub
+
+   ''' <summary>A 3.x Web template ZT35 on the server; the locks file as it is after each step of the wizard is noted.</summary>
+   Private Shared Function Server3xTemplate() As String
+      Dim lServer As String = Environment.GetEnvironmentVariable("BEX_SERVER_DIR")
+      Directory.CreateDirectory(Path.Combine(lServer, "TEMPLATE35"))
+      File.WriteAllText(Path.Combine(lServer, "TEMPLATE35", "ZT35.txt"), "Text=Sales 3.x" & vbLf & "Owner=U" & vbLf & "ChangedBy=U" & vbLf & "ChangedOn=20240101120000" & vbLf & vbLf & ConversionTests.Template3x)
+      Return Path.Combine(lServer, "locks.txt")
+   End Function
+
+   <Fact>
+   Public Sub A3xTemplateIsConvertedToANewWebTemplateAndItsLockReleased()
+      Dim lLocks As String = Server3xTemplate()
+      If WebTemplateFactory.DefInstance Is Nothing Then WebTemplateFactory.DefInstance = New WebTemplateFactory(New com.sap.bi.et.wad.WADSnapShots.UDController)
+      Dim lLocked As New List(Of String)
+      OnDialog(Of dlgConversionView)(
+         Sub(d)
+            PickFromServer("ZT35")
+            d.btnContinue.PerformClick()
+            lLocked.Add(File.ReadAllText(lLocks))
+            d.cbShowConversionInput.Checked = True
+            d.btnContinue.PerformClick()
+            lLocked.Add(File.ReadAllText(lLocks))
+            Assert.Contains("<object>", File.ReadAllText(d.llbusedXSLSource.Text))
+            Assert.True(File.Exists(d.llbUsedXSLT.Text))
+            d.btnOK.PerformClick()
+         End Sub)
+      Dim lTemplate As WebTemplate = WADConvert.Open35ConversionWizard()
+      Assert.Equal({"TEMPLATE35 ZT35 S", ""}, lLocked.Select(Function(l) String.Join(" ", l.Split(" "c).Take(3))))
+      Assert.Equal("ZT35", lTemplate.TechName)
+      Assert.Equal("Sales 3.x", lTemplate.TxtLG)
+      ConversionTests.AssertHasDPAndItem(lTemplate)
+   End Sub
+
+   <Fact>
+   Public Sub A3xTemplateOpenOrLockedIsRefusedAndAnotherChoiceOrCancelReleasesTheLock()
+      Dim lLocks As String = Server3xTemplate()
+      File.Copy(Path.Combine(Path.GetDirectoryName(lLocks), "TEMPLATE35", "ZT35.txt"), Path.Combine(Path.GetDirectoryName(lLocks), "TEMPLATE35", "ZT36.txt"))
+      File.WriteAllText(lLocks, "")
+      Dim lOpen As WebTemplate = TemplateModelTests.OpenTemplate()
+      lOpen.TechName = "ZT35"
+      Dim lOthersLock As String = "TEMPLATE35 ZT35 X OTHER" & vbLf
+      Dim lSeen As New List(Of String)
+      Dim lMessages As New List(Of List(Of String))
+      OnDialog(Of dlgConversionView)(
+         Sub(d)
+            Dim lChoose As Action(Of String, Control, Boolean) =
+               Sub(iName, iButton, iRefused)
+                  PickFromServer(iName)
+                  If iRefused Then lMessages.Add(AnswerMessage("OK"))
+                  CType(iButton, Button).PerformClick()
+                  lSeen.Add(d.txtTemplateName.Text & ":" & String.Join(",", File.ReadAllLines(lLocks).Where(Function(l) Not l.EndsWith("OTHER")).Select(Function(l) l.Split(" "c)(1) & l.Split(" "c)(2))))
+               End Sub
+            lChoose("ZT35", d.btnContinue, True)
+            lOpen.TechName = "ZT_OTHER"
+            File.WriteAllText(lLocks, lOthersLock)
+            lChoose("ZT35", d.btnContinue, True)
+            File.WriteAllText(lLocks, "")
+            lChoose("ZT35", d.btnContinue, False)
+            lChoose("ZT36", d.btnOpen3XWebTemplate, False)
+            File.AppendAllText(lLocks, lOthersLock)
+            lChoose("ZT35", d.btnOpen3XWebTemplate, True)
+            OnDialog(Of OpenSave)(Sub(o) o.btnCancel.PerformClick())
+            d.btnContinue.PerformClick()
+            lSeen.Add(d.btnContinue.Visible.ToString)
+            File.WriteAllText(lLocks, "")
+            lChoose("ZT36", d.btnContinue, False)
+            d.btnCancel.PerformClick()
+         End Sub)
+      Assert.Null(WADConvert.Open35ConversionWizard())
+      Assert.Equal({1, 1, 1}, lMessages.Select(Function(m) m.Count))
+      Assert.Equal({":", ":", "ZT35:ZT35S", "ZT36:ZT36S", ":", "True", "ZT36:ZT36S"}, lSeen)
+      Assert.Equal("", File.ReadAllText(lLocks))
+   End Sub
+
+   <Fact>
+   Public Sub JSPTemplateIsConvertedOnYesKeptAsTextOnNoAndCancelReturnsMinusOne()
+      If WebTemplateFactory.DefInstance Is Nothing Then WebTemplateFactory.DefInstance = New WebTemplateFactory(New com.sap.bi.et.wad.WADSnapShots.UDController)
+      Dim lTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "ZJSP", "JSP")
+      lTemplate.SetXMLFromStringDirect(ConversionTests.TemplateJSP)
+      AnswerMessage("Cancel")
+      Assert.Equal(-1, WADConvert.OptionalConvertJSPtoBISP(lTemplate))
+      AnswerMessage("No")
+      Assert.Equal(0, WADConvert.OptionalConvertJSPtoBISP(lTemplate))
+      Assert.True(lTemplate.TEXTMODE)
+      Assert.Equal(IWebTemplate.EnumTemplateType.OldJSP, lTemplate.TemplateType)
+      Assert.False(lTemplate.TemplateState.XMLValid)
+
+      AnswerMessage("Yes")
+      OnDialog(Of conv.WADdlgConversionIn)(Sub(d) AllControls(d).OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick())
+      Assert.Equal(0, WADConvert.OptionalConvertJSPtoBISP(lTemplate))
+      Assert.True(lTemplate.TemplateState.XMLValid)
+      ConversionTests.AssertHasDPAndItem(lTemplate)
+      Assert.Contains("<p>Note</p>", lTemplate.XML.OuterXml)
    End Sub
 
 End Class
