@@ -821,10 +821,9 @@ Partial Public Class WADdlgMaintainDP
             If lDocNode.NodeType = XmlNodeType.Document Then lDocNode = lDocNode.FirstChild
             Log.Push(Log.Level.Info, "$AddDroppedNode " + lDocNode.OuterXml, Nothing)
 
-            ' The node is injected and announced before the dialog opens. In Create mode a Cancel
-            ' removes it again through RevertDPInjection.
+            ' The node is injected before the dialog opens and announced by its OK (CommitData).
+            ' In Create mode a Cancel removes it again through RevertDPInjection.
             lNewGridItemNode = Tmpl.InjectMDItem(lDocNode)
-            WADTemplateManipulator.AnnounceNewDataprovider(lNewGridItemNode)
 
             If Not lNewGridItemNode Is Nothing Then
                 lMDI = lNewGridItemNode

@@ -76,10 +76,13 @@ Public Class DialogTests
             Assert.Equal("ZQ_SALES", d.txtQueryName.Text)
             d.btnOK.PerformClick()
          End Sub)
+      Dim lAdded As New List(Of String)
+      AddHandler lTemplate.DataproviderAdded, Sub(t, n) lAdded.Add(n.GetAttribute("name"))
       Dim lNew As XmlElement = WADdlgMaintainDP.CreateDP(lTemplate, WADdlgMaintainDP.EnumFrmMaintainDPMode.Create)
       Assert.Same(lNew, lTemplate.FindDataProvByName("DP_2").pNode)
       Assert.Equal("QUERY_VIEW_DATA_PROVIDER", lNew.GetAttribute("type"))
       Assert.Equal("ZQ_SALES", WADsBIXDoc.GetParamValue(lNew, "QUERY"))
+      Assert.Equal({"DP_2"}, lAdded)
 
       Answer("Cancel")
       Assert.Null(WADdlgMaintainDP.CreateDP(lTemplate, WADdlgMaintainDP.EnumFrmMaintainDPMode.Create))
