@@ -185,7 +185,7 @@ Friend Class WADpnlErrorsPane
     ''' "applytransform:" value is applied to the template, "key:" carries a key code, "doparse"
     ''' only shows a message, and any other value becomes a goto-line request.
     ''' </summary>
-    Private Function OnHTMLUpdate(ByVal e As mshtml.IHTMLEventObj) As Boolean
+    Private Function OnHTMLUpdate(ByVal e As mshtml.IHTMLEventObj) As Boolean Handles mHTMLInputTextElement_exchangeupdate.onchange
         mdoc = CType(ocxBrowser.Document, HTMLDocument)
 
         If Not mdoc Is Nothing Then
@@ -245,6 +245,12 @@ Friend Class WADpnlErrorsPane
 
 #End Region
 
+
+    ''' <summary>A disposed pane leaves the shared factory events, which would reach it after its window is gone.</summary>
+    Private Sub Me_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        RemoveHandler WebTemplateFactory.CurTemplateChanged, AddressOf WTF_TemplateChanged
+        RemoveHandler WebTemplateFactory.ErrorsUpdate, AddressOf WTF_ErrorsUpdate
+    End Sub
 
     Private Sub WTF_TemplateChanged(ByVal iTemplate As com.sap.bi.et.wad.pageobjects.WebTemplate)
         MyTemplate = iTemplate

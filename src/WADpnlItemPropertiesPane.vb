@@ -619,7 +619,7 @@ Partial Public Class WADpnlItemPropertiesPane
     End Sub
 
     Private Sub WADCtlPropertyTable_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        If Me.Disposing Or  Me.IsDisposed Then Exit Sub
+        RemoveHandler WAI.WebTemplateFactory.CurTemplateChanged, AddressOf WTF_CurTemplateChanged
         RemoveHandler WAI.WebTemplateFactory.CurtemplateChanged, AddressOf WTF_CurrentTemplateChanged
         RemoveHandler WAI.WebTemplateFactory.BeforeTemplateClose, AddressOf WTF_BeforeTemplateGone
         RemoveHandler WAI.WebTemplateFactory.BeforeTemplateDelete, AddressOf WTF_BeforeTemplateGone
@@ -666,7 +666,7 @@ Partial Public Class WADpnlItemPropertiesPane
                 If iArgs.NewWidth >= 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasWidth Then
                     lChanged = WADsBIXDoc.Simple.setParameterIfDistinct(mActWebItemTag, "WIDTH", iArgs.NewWidth.ToString())
                 End If
-                If iArgs.NewHeight > 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasWidth Then
+                If iArgs.NewHeight > 0 AndAlso WADsMDItemMetaDataParameter.GetMDItem(liTag).hasHeight Then
                     lChanged = lChanged Or WADsBIXDoc.Simple.setParameterIfDistinct(mActWebItemTag, "HEIGHT", iArgs.NewHeight.ToString())
                 End If
                 If lChanged Then OnTemplateChanged(True)

@@ -1,8 +1,13 @@
+Imports System.Reflection
 Imports com.sap.bi.et.wad.man
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.WADBackend
 
 Public Class MainWindowTests
+   Implements IDisposable
+
+   Private mMain As WADfrmMainWindow
 
    ''' <summary>The program as its start leaves it: settings, logon, start-up checks and the main window shown.</summary>
    Friend Shared Function StartMainWindow(ParamArray iSettings() As String) As WADfrmMainWindow
@@ -15,19 +20,169 @@ Public Class MainWindowTests
       Return lMain
    End Function
 
+   Public Sub Dispose() Implements IDisposable.Dispose
+      If mMain Is Nothing Then Exit Sub
+      For Each lWindow As WADfrmTemplateMDIWindow In mMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow)()
+         lWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+         lWindow.Close()
+      Next
+      mMain.Dispose()
+   End Sub
+
+   Private ReadOnly Property StartPage() As WADfrmMDIInitialSelection
+      Get
+         Return mMain.MdiChildren.OfType(Of WADfrmMDIInitialSelection).Single
+      End Get
+   End Property
+
+   Private Function TemplateWindows() As List(Of WADfrmTemplateMDIWindow)
+      Application.DoEvents()
+      Return mMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).ToList
+   End Function
+
+   ''' <summary>A template on the server (which records it in its history).</summary>
+   Private Shared Sub ServerTemplate(ByVal iTechName As String, Optional ByVal iText As String = TemplateModelTests.Skeleton)
+      Dim lTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "")
+      lTemplate.SetXMLFromStringDirect(iText)
+      Assert.True(WADBackendTemplateServices.SaveTemplate(lTemplate, iTechName, iTechName & " text", True))
+      WADBackendTemplateServices.ReleaseLocks(lTemplate)
+   End Sub
+
+   ''' <summary>Clicks the link as the user does.</summary>
+   Private Shared Sub ClickLink(ByVal iLink As LinkLabel)
+      GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(iLink, {New LinkLabelLinkClickedEventArgs(iLink.Links(0))})
+      Application.DoEvents()
+   End Sub
+
+   ''' <summary>Fills the next object dialog (open or save) with the name (and description) and presses OK.</summary>
+   Private Shared Sub AnswerObjectDialog(ByVal iTechName As String, Optional ByVal iText As String = Nothing)
+      Dim lTimer As New Timer With {.Interval = 200}
+      AddHandler lTimer.Tick, Sub()
+                                 Dim lDialog As WADdlgObjectOpenSave = Application.OpenForms.OfType(Of WADdlgObjectOpenSave).FirstOrDefault
+                                 If lDialog Is Nothing Then Exit Sub
+                                 lTimer.Stop()
+                                 lDialog.txtName.Text = iTechName
+                                 If iText IsNot Nothing Then lDialog.txtText.Text = iText
+                                 lDialog.btnOK.PerformClick()
+                              End Sub
+      lTimer.Start()
+   End Sub
+
+   Private Function Link(ByVal iName As String) As LinkLabel
+      Return AllControls(StartPage).OfType(Of LinkLabel).First(Function(l) l.Name = iName)
+   End Function
+
    <Fact>
-   Public Sub NewBlankTemplateOpensItsWindow()
-      Dim lMain As WADfrmMainWindow = StartMainWindow()
-      Try
-         WADTemplateController.CreateNewBlankTemplate()
-         Application.DoEvents()
-         Dim lWindow As WADfrmTemplateMDIWindow = lMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).Single
-         Assert.Same(WebTemplateFactory.CurTemplate, lWindow.MyTemplate)
-         Assert.False(lWindow.MyTemplate.IsModified)
-         Assert.NotNull(lWindow.MyTemplate.XML.SelectSingleNode("//bi:item[@type='TEMPLATE_PARAMETERS']", BINamespaceManager.xmlnsmgr))
-      Finally
-         lMain.Dispose()
-      End Try
+   Public Sub StartPageListsTheRecentTemplatesNewestFirstAndOpensThem()
+      mMain = StartMainWindow()
+      ServerTemplate("ZOLD")
+      ServerTemplate("ZNEW")
+      ' The server's history alone (the client's keeps the opens of other tests).
+      com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Server")
+      WADfrmMainWindow.RefreshInitialTemplateList()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Mixed")
+      Dim lRows As List(Of HistorySelectionLabel) = AllControls(StartPage).OfType(Of HistorySelectionLabel).OrderBy(Function(r) r.Top).ToList
+      Assert.Equal({"ZNEW", "ZOLD"}, lRows.Select(Function(r) CType(r.Tag, com.sap.bi.et.common.BExOH.BExOHdtsOpenHistory.dtaBExOHRow).TECHNAME).ToArray)
+      lRows(1).btnOpenTemplate.PerformClick()
+      Assert.Equal("ZOLD", TemplateWindows.Single.MyTemplate.TechName)
+   End Sub
+
+   <Fact>
+   Public Sub StartPageLinksCreateAndOpenTemplates()
+      mMain = StartMainWindow()
+      ServerTemplate("ZSALES")
+      ClickLink(Link("linkNewBlank"))
+      Assert.Single(TemplateWindows())
+      Answer("OK")
+      ClickLink(Link("linkNewWithDialog"))
+      Assert.True(TemplateWindows.Last.MyTemplate.isPattern)
+      Dim lFavourite As LinkLabel = AllControls(StartPage).OfType(Of LinkLabel).Last(Function(l) l.Text = "Chart Pattern")
+      ClickLink(lFavourite)
+      Assert.NotNull(TemplateWindows.Last.MyTemplate.XML.SelectSingleNode("//bi:pattern[@type='CHART_PATTERN']", BINamespaceManager.xmlnsmgr))
+      AnswerObjectDialog("ZSALES")
+      ClickLink(Link("linkOpenTemplate"))
+      Assert.Equal("ZSALES", TemplateWindows.Last.MyTemplate.TechName)
+      Assert.Equal(4, TemplateWindows.Count)
+   End Sub
+
+   <Fact>
+   Public Sub TemplateWindowKeepsEditsAcrossTabsAndUndoGivesBackTabAndDocument()
+      mMain = StartMainWindow()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      Assert.Equal(GlobalConst.ToolbarStatus.RTFONLY, lWindow.CurrentView)
+      Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+      lEditor.Text = lEditor.Text.Replace("<body>", "<body><bi:data_provider name=""DP_9"" type=""QUERY_VIEW_DATA_PROVIDER""/>")
+      lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Application.DoEvents()
+      Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
+      Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+      Assert.Contains(lWindow.ctlTabularView.lsvMItems.Items.Cast(Of ListViewItem), Function(i) i.Text = "DP_9")
+      Assert.Equal(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST, com.sap.bi.et.common.BExRegistryServices.RegistryGetInt("WAD", "MDIINITIALTAB", 0))
+      mMain.mnuUndo.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.RTFONLY, lWindow.CurrentView)
+      Assert.Null(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+      mMain.mnuRedo.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
+      Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+   End Sub
+
+   <Fact>
+   Public Sub PatternWizardSavesAndTheNavigatorEditsAndConvertsThePattern()
+      mMain = StartMainWindow()
+      Answer("OK")
+      WADTemplateController.DoNewTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      Assert.Equal(GlobalConst.ToolbarStatus.TEMPLATEWIZARD, lWindow.CurrentView)
+      AnswerObjectDialog("ZPAT", "Pattern")
+      lWindow.ctlWizard.btnFinish.PerformClick()
+      Assert.Equal("ZPAT", lWindow.MyTemplate.TechName)
+      Assert.False(lWindow.MyTemplate.IsModified)
+      Assert.Equal(GlobalConst.ToolbarStatus.PATTERN_NAVIGATOR, lWindow.CurrentView)
+      lWindow.btnExecuteAction.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.TEMPLATEWIZARD, lWindow.CurrentView)
+      lWindow.ctlWizard.btnFinish.PerformClick()
+      Assert.Equal(GlobalConst.ToolbarStatus.PATTERN_NAVIGATOR, lWindow.CurrentView)
+      Answer("Yes")
+      lWindow.btnConvert.PerformClick()
+      Assert.False(lWindow.MyTemplate.isPattern)
+      Assert.Equal(IWebTemplate.EnumTemplateType.WEBTEMPLATE, lWindow.MyTemplate.TemplateType)
+      Assert.Equal(GlobalConst.ToolbarStatus.LAYOUT, lWindow.CurrentView)
+      ' Aborting the wizard of a pattern closes its window (after the question about its changes).
+      Answer("OK", "No")
+      WADTemplateController.DoNewTemplate()
+      TemplateWindows.Last.ctlWizard.btnCancel.PerformClick()
+      Assert.Single(TemplateWindows)
+   End Sub
+
+   <Fact>
+   Public Sub ClosingAModifiedTemplateAsksAndTheMainWindowAsksFirst()
+      mMain = StartMainWindow()
+      ServerTemplate("ZCLOSE")
+      Dim lWidth As Func(Of String) = Function() WADBackendTemplateServices.LoadTemplateBW("ZCLOSE", " ", WebTemplateFactory.DefInstance, GlobalConst.cTemplateTempFullPath, True, False).XML.SelectSingleNode("//bi:param[@name='WIDTH']/@value", BINamespaceManager.xmlnsmgr)?.Value
+      For Each lAnswer As String In {"Cancel", "No", "Yes"}
+         If TemplateWindows.Count = 0 Then WADTemplateController.DoLoadTemplateFromBW("ZCLOSE")
+         Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+         lWindow.MyTemplate.TouchItemTagNodeSize("TABLE_1", 321, 0)
+         Dim lSeen As List(Of String) = Answer(lAnswer)
+         lWindow.Close()
+         Assert.Single(lSeen)
+         Assert.Equal(lAnswer = "Cancel", TemplateWindows.Count = 1)
+         Assert.Equal(If(lAnswer = "Yes", "321", Nothing), lWidth())
+      Next
+      ' The main window asks first for all modified templates; then their windows close without asking.
+      WADTemplateController.DoLoadTemplateFromBW("ZCLOSE")
+      TemplateWindows.Single.MyTemplate.TouchItemTagNodeSize("TABLE_1", 500, 0)
+      Dim lAsked As List(Of String) = Answer("No")
+      mMain.Close()
+      Assert.Single(lAsked)
+      Assert.True(mMain.Visible)
+      lAsked = Answer("Yes")
+      mMain.Close()
+      Assert.Single(lAsked)
+      Assert.True(mMain.IsDisposed OrElse Not mMain.Visible)
+      Assert.Equal("321", lWidth())
    End Sub
 
 End Class
