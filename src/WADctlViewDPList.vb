@@ -557,10 +557,11 @@ Public Class WADctlViewDPList
     End Sub
 
     ''' <summary>
-    ''' Paste currently does nothing.
+    ''' Adds the data provider whose XML the clipboard holds as text (e.g. after a copy here).
     ''' </summary>
     Private Sub PasteItem()
-        Exit Sub
+        Dim myText As String = Clipboard.GetText()
+        If myText.StartsWith("<bi:data_provider") AndAlso WADsBIXDoc.isBIXMLSubTree(myText) Then AddDPString(myText)
     End Sub
 
     ''' <summary>

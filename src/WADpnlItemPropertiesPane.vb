@@ -619,7 +619,7 @@ Partial Public Class WADpnlItemPropertiesPane
     End Sub
 
     Private Sub WADCtlPropertyTable_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
-        If Me.Disposing Or  Me.IsDisposed Then Exit Sub
+        RemoveHandler WAI.WebTemplateFactory.CurTemplateChanged, AddressOf WTF_CurTemplateChanged
         RemoveHandler WAI.WebTemplateFactory.CurtemplateChanged, AddressOf WTF_CurrentTemplateChanged
         RemoveHandler WAI.WebTemplateFactory.BeforeTemplateClose, AddressOf WTF_BeforeTemplateGone
         RemoveHandler WAI.WebTemplateFactory.BeforeTemplateDelete, AddressOf WTF_BeforeTemplateGone

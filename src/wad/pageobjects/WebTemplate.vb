@@ -540,14 +540,15 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
       ''' <summary>
       ''' Puts a data provider or item (of any document) into the template: data providers after
       ''' the last one (or first in the body), anything else at the end of the body. A name that is
-      ''' missing, a placeholder ("??") or taken is replaced by a new one. Returns the inserted node.
+      ''' missing, an item's placeholder ("??") or taken is replaced by a new one; a data provider's
+      ''' placeholder stays for its dialog to name (WADdlgMaintainDP). Returns the inserted node.
       ''' </summary>
       Public Function InjectMDItem(ByVal iNode As XmlElement) As XmlElement
          Dim lNode As XmlElement = CType(mXML.ImportNode(iNode, True), XmlElement)
          Dim lIsDP As Boolean = lNode.LocalName = "data_provider"
          Dim lNameType As WADsBIXDoc.EnumNameType = If(lIsDP, WADsBIXDoc.EnumNameType.DP, WADsBIXDoc.EnumNameType.Item)
          Dim lName As String = lNode.GetAttribute("name")
-         If lName = "" OrElse lName.Contains("?") OrElse Not WADsBIXDoc.IsUniqueName(mXML, lNameType, lName, Nothing) Then
+         If lName = "" OrElse (lName.Contains("?") AndAlso Not lIsDP) OrElse Not WADsBIXDoc.IsUniqueName(mXML, lNameType, lName, Nothing) Then
             lNode.SetAttribute("name", WADsBIXDoc.GenerateInitialName(mXML, lNameType, lNode.GetAttribute("type")))
          End If
          If lIsDP Then

@@ -2,6 +2,7 @@
 <!-- Writes short parameters as bi:param: bi:WIDTH value="300" inside an item, data provider,
      command or parameter becomes bi:param name="WIDTH" value="300". -->
 <xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform" xmlns:bi="http://xml.sap.com/2005/01/bi/wad/bisp">
+  <xsl:output omit-xml-declaration="yes"/>
   <xsl:template match="@*|node()">
     <xsl:copy><xsl:apply-templates select="@*|node()"/></xsl:copy>
   </xsl:template>

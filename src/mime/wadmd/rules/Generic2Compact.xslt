@@ -1,6 +1,7 @@
 <?xml version="1.0"?>
 <!-- Writes parameters short: bi:param name="WIDTH" value="300" becomes bi:WIDTH value="300". -->
 <xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform" xmlns:bi="http://xml.sap.com/2005/01/bi/wad/bisp">
+  <xsl:output omit-xml-declaration="yes"/>
   <xsl:param name="TAGLISTFILE"/>
   <xsl:template match="@*|node()">
     <xsl:copy><xsl:apply-templates select="@*|node()"/></xsl:copy>

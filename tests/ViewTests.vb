@@ -1,0 +1,157 @@
+Imports System.Reflection
+Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad
+Imports com.sap.bi.et.wad.man
+Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.wadconst
+
+Public Class ViewTests
+
+   Private Const cPage As String =
+      "<bi:bisp xmlns=""http://www.w3.org/TR/REC-html40"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><html><head><title>Sales</title>" &
+      "<bi:item type=""TEMPLATE_PARAMETERS"" name=""TEMPLATE_PARAMETERS"" /></head><body><bi:data_provider type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP_1""><bi:param name=""QUERY"" value=""ZQ_SALES"" /></bi:data_provider>" &
+      "<p>Text</p><bi:item type=""CHART_ITEM"" name=""CHART_1""><bi:param name=""DATA_PROVIDER_REF"" value=""DP_1"" /><bi:param name=""WIDTH"" value=""300"" /><bi:param name=""HEIGHT"" value=""200"" /></bi:item>" &
+      "<bi:item type=""BUTTON_GROUP_ITEM"" name=""BUTTONS""><bi:param name=""ACTION""><bi:instruction><bi:command type=""SET_X""><bi:param name=""X"" value=""1"" /></bi:command></bi:instruction></bi:param></bi:item></body></html></bi:bisp>"
+
+   ''' <summary>The main window with the template ZV (cPage) opened from the server in its window, on the given tab.</summary>
+   Private Shared Function OpenWindow(ByVal iTab As Integer) As WADfrmTemplateMDIWindow
+      Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Dim lServer As String = Environment.GetEnvironmentVariable("BEX_SERVER_DIR")
+      Directory.CreateDirectory(Path.Combine(lServer, "TEMPLATE"))
+      File.WriteAllText(Path.Combine(lServer, "TEMPLATE", "ZV.txt"), "Text=Sales" & vbLf & vbLf & cPage)
+      BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", iTab)
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZV"))
+      Dim lWindow As WADfrmTemplateMDIWindow = lMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).Single
+      lWindow.Activate()
+      Application.DoEvents()
+      Return lWindow
+   End Function
+
+   Private Shared Sub Close(ByVal iWindow As WADfrmTemplateMDIWindow)
+      Dim lMain As Form = iWindow.MdiParent
+      iWindow.ClosingType = WADfrmTemplateMDIWindow.CLOSING_TYPE.FORCED_WO_QUESTION
+      iWindow.Close()
+      lMain.Dispose()
+   End Sub
+
+   ''' <summary>When the next dialog of this type shows, the user acts in it (sets its controls, presses a button).</summary>
+   Private Shared Sub OnDialog(Of T As Form)(ByVal iUser As Action(Of T))
+      Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
+      AddHandler lTimer.Tick,
+         Sub()
+            Dim lForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+            If lForm Is Nothing Then Exit Sub
+            lTimer.Stop()
+            iUser(lForm)
+         End Sub
+      lTimer.Start()
+   End Sub
+
+   ''' <summary>Raises the control's event as the user's mouse or keyboard would.</summary>
+   Private Shared Sub Raise(ByVal iControl As Control, ByVal iEvent As String, ByVal iArgs As EventArgs)
+      GetType(Control).GetMethod("On" & iEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(iControl, {iArgs})
+   End Sub
+
+   Private Shared Function Texts(ByVal iList As ListView) As String()
+      Return iList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+   End Function
+
+   Private Shared Function Element(ByVal iLayout As WADctlEditViewLayout, ByVal iID As String) As mshtml.IHTMLElement
+      Return CType(iLayout.ocxDHTMLEdit.Document, mshtml.IHTMLDocument3).getElementById(iID)
+   End Function
+
+   <Fact>
+   Public Sub LayoutShowsThePageAndHighlightsTheSelectedItem()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
+      Try
+         Dim lLayout As WADctlEditViewLayout = lWindow.ctlLayout
+         Dim lHighlighted As New List(Of String)
+         AddHandler lWindow.MyTemplate.HighLightItem, Sub(s, e) lHighlighted.Add(e.ItemName)
+         Assert.NotNull(Element(lLayout, "SAPBI:item:CHART_1"))
+         Assert.Equal({"new data provider...", "DP_1"}, Texts(lLayout.ctlViewDPList.lsvLayouts))
+         lLayout.ocxDHTMLEdit.AxCWADMXBrowser21.Select(Element(lLayout, "SAPBI:item:CHART_1"))
+         Assert.Equal({"CHART_1"}, lHighlighted)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub LayoutMakesDroppedAndPastedItemsNewItemsAndWritesThePageBack()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
+      Try
+         Dim lLayout As WADctlEditViewLayout = lWindow.ctlLayout
+         Dim lEditor As AxSAPWADMXHTML.AxCWADMXBrowser2 = lLayout.ocxDHTMLEdit.AxCWADMXBrowser21
+         lEditor.Select(Element(lLayout, "SAPBI:item:CHART_1"))
+         lEditor.Drop("<bi:item type=""CHART_ITEM"" name=""??"" designwidth=""400"" designheight=""300""/>", 5, 5)
+         lEditor.Select(CType(lLayout.ocxDHTMLEdit.Document, mshtml.HTMLDocument).all.Cast(Of mshtml.HTMLGenericElementClass).First(Function(e) e.tagName = "P"))
+         lLayout.ocxDHTMLEdit.Focus()
+         WADTemplateManipulator.CreateItem("TEXT_ITEM")
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+         Dim lBody As XmlNode = lWindow.MyTemplate.XML.SelectSingleNode("//*[local-name()='body']")
+         Assert.Null(lBody.SelectSingleNode("*[local-name()='p']"))
+         Dim lItems As List(Of XmlElement) = lBody.SelectNodes("bi:item", BINamespaceManager.xmlnsmgr).Cast(Of XmlElement).ToList
+         Assert.Equal({"TEXT_ITEM", "CHART_ITEM", "CHART_ITEM", "BUTTON_GROUP_ITEM"}, lItems.Select(Function(e) e.GetAttribute("type")))
+         Assert.Equal({"CHART_1", "BUTTONS"}, lItems.Skip(2).Select(Function(e) e.GetAttribute("name")))
+         Assert.Matches("^CHART_\d+$", lItems(1).GetAttribute("name"))
+         Assert.Matches("^TEXT_\d+$", lItems(0).GetAttribute("name"))
+         Assert.Equal("DP_1", WADServices.WADsBIXDoc.GetParamValue(lItems(1), "DATA_PROVIDER_REF"))
+         Assert.Equal("400", WADServices.WADsBIXDoc.GetParamValue(lItems(1), "WIDTH"))
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   ''' <summary>When the next dialog asks for a name, the user types it and presses OK.</summary>
+   Private Shared Sub Rename(ByVal iName As String)
+      OnDialog(Of WADdlgRenameObject)(Sub(d)
+                                         d.txtNewName.Text = iName
+                                         d.btnOK.PerformClick()
+                                      End Sub)
+   End Sub
+
+   Private Shared Function Names(ByVal iXML As XmlDocument, ByVal iKind As String) As String()
+      Return iXML.SelectNodes("//bi:" & iKind, BINamespaceManager.xmlnsmgr).Cast(Of XmlElement).Select(Function(e) e.GetAttribute("name")).ToArray
+   End Function
+
+   <Fact>
+   Public Sub DataProviderListCreatesMaintainsCopiesAndDeletesDataProviders()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
+      Try
+         Dim lList As ListView = lWindow.ctlLayout.ctlViewDPList.lsvLayouts
+         Dim lXML As XmlDocument = lWindow.MyTemplate.XML
+         Dim lProposed As String = Nothing
+         lList.Items(0).Selected = True
+         OnDialog(Of WADdlgMaintainDP)(Sub(d)
+                                          lProposed = d.txtDPName.Text
+                                          d.btnOK.PerformClick()
+                                       End Sub)
+         Raise(lList, "DoubleClick", EventArgs.Empty)
+         Assert.Equal({"new data provider...", "DP_1", "DP_2"}, Texts(lList))
+         Assert.Equal("DP_2", lProposed)
+         lList.SelectedItems(0).Selected = False
+         lList.Items(1).Selected = True
+         OnDialog(Of WADdlgMaintainDP)(Sub(d)
+                                          d.txtDPName.Text = "DP_SALES"
+                                          d.btnOK.PerformClick()
+                                       End Sub)
+         Raise(lList, "KeyDown", New KeyEventArgs(Keys.Return))
+         Assert.Equal({"new data provider...", "DP_SALES", "DP_2"}, Texts(lList))
+         Raise(lList, "KeyDown", New KeyEventArgs(Keys.Control Or Keys.C))
+         Assert.Contains("name=""DP_SALES""", Clipboard.GetText)
+         Rename("DP_COPY")
+         Raise(lList, "KeyDown", New KeyEventArgs(Keys.Control Or Keys.V))
+         Answer("Yes")
+         Raise(lList, "KeyDown", New KeyEventArgs(Keys.Control Or Keys.X))
+         Assert.Equal({"DP_2", "DP_COPY"}, Names(lXML, "data_provider"))
+         Rename("DP_DROPPED")
+         Dim lData As New DataObject(DataFormats.Text, "<bi:data_provider xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP_2"" />")
+         Raise(lList, "DragDrop", New DragEventArgs(lData, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
+         Assert.Equal({"new data provider...", "DP_2", "DP_COPY", "DP_DROPPED"}, Texts(lList))
+         Assert.Equal({"DP_2", "DP_COPY", "DP_DROPPED"}, Names(lXML, "data_provider"))
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+End Class
