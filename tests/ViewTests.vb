@@ -6,6 +6,7 @@ Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 
 Public Class ViewTests
+   Implements IDisposable
 
    Private Const cPage As String =
       "<bi:bisp xmlns=""http://www.w3.org/TR/REC-html40"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><html><head><title>Sales</title>" &
@@ -16,6 +17,10 @@ Public Class ViewTests
    ''' <summary>The main window with the template ZV (cPage) opened from the server in its window, on the given tab.</summary>
    Private Shared Function OpenWindow(ByVal iTab As Integer) As WADfrmTemplateMDIWindow
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Dim lSettled As DateTime = DateTime.Now.AddSeconds(1)
+      While DateTime.Now < lSettled
+         Application.DoEvents()
+      End While
       Dim lServer As String = Environment.GetEnvironmentVariable("BEX_SERVER_DIR")
       Directory.CreateDirectory(Path.Combine(lServer, "TEMPLATE"))
       File.WriteAllText(Path.Combine(lServer, "TEMPLATE", "ZV.txt"), "Text=Sales" & vbLf & vbLf & cPage)
@@ -34,15 +39,30 @@ Public Class ViewTests
       lMain.Dispose()
    End Sub
 
-   ''' <summary>When the next dialog of this type shows, the user acts in it (sets its controls, presses a button).</summary>
-   Private Shared Sub OnDialog(Of T As Form)(ByVal iUser As Action(Of T))
+   Private mFailure As Exception
+   Private ReadOnly mTimers As New List(Of Windows.Forms.Timer)
+
+   ''' <summary>A failure seen inside a dialog fails the test.</summary>
+   Public Sub Dispose() Implements IDisposable.Dispose
+      mTimers.ForEach(Sub(t) t.Dispose())
+      If mFailure IsNot Nothing Then Throw New Exception("In a dialog", mFailure)
+   End Sub
+
+   ''' <summary>When the next dialog of this type shows, the user acts in it (sets its controls, presses a button); a failure closes it.</summary>
+   Private Sub OnDialog(Of T As Form)(ByVal iUser As Action(Of T))
       Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
+      mTimers.Add(lTimer)
       AddHandler lTimer.Tick,
          Sub()
             Dim lForm As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
             If lForm Is Nothing Then Exit Sub
             lTimer.Stop()
-            iUser(lForm)
+            Try
+               iUser(lForm)
+            Catch ex As Exception
+               mFailure = If(mFailure, ex)
+               lForm.Close()
+            End Try
          End Sub
       lTimer.Start()
    End Sub
@@ -103,7 +123,7 @@ Public Class ViewTests
    End Sub
 
    ''' <summary>When the next dialog asks for a name, the user types it and presses OK.</summary>
-   Private Shared Sub Rename(ByVal iName As String)
+   Private Sub Rename(ByVal iName As String)
       OnDialog(Of WADdlgRenameObject)(Sub(d)
                                          d.txtNewName.Text = iName
                                          d.btnOK.PerformClick()
@@ -149,6 +169,103 @@ Public Class ViewTests
          Raise(lList, "DragDrop", New DragEventArgs(lData, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
          Assert.Equal({"new data provider...", "DP_2", "DP_COPY", "DP_DROPPED"}, Texts(lList))
          Assert.Equal({"DP_2", "DP_COPY", "DP_DROPPED"}, Names(lXML, "data_provider"))
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   Private Shared Sub Retype(ByVal iEditor As RichTextBox, ByVal iOld As String, ByVal iNew As String)
+      iEditor.Select(iEditor.Text.IndexOf(iOld), iOld.Length)
+      iEditor.SelectedText = iNew
+   End Sub
+
+   <Fact>
+   Public Sub XhtmlShowsColouredTextAndAppliesEditsOnLeaving()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Try
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Assert.Equal(lWindow.MyTemplate.XML.ToIndentString.Replace(vbCr, ""), lEditor.Text.Replace(vbCr, ""))
+         lEditor.Select(lEditor.Text.IndexOf("<bi:item") + 1, 1)
+         Assert.Equal(Drawing.Color.DarkRed.ToArgb, lEditor.SelectionColor.ToArgb)
+         Assert.False(lWindow.MyTemplate.IsModified)
+         Retype(lEditor, "<p>Text</p>", "<p>Revenue</p>")
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+         Assert.Equal("Revenue", lWindow.MyTemplate.XML.SelectSingleNode("//*[local-name()='p']").InnerText)
+         Assert.True(lWindow.MyTemplate.IsModified)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub XhtmlRefusesBrokenTextAtTheParsersLineThenKeepsOrRevertsIt()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         Dim lView As WADctlEditViewRTF = lWindow.ctlRTF
+         Dim lEditor As RichTextBox = lView.ocxRTFHTML
+         Dim lOriginal As String = lEditor.Text
+         Retype(lEditor, "<p>Text</p>", "<p>a < b</p>")
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+         Assert.Same(lWindow.tpgRTF, lWindow.tabLayoutTab.SelectedTab)
+         Assert.Equal(Drawing.Color.Red, lView.BackColor)
+         Assert.Equal("Text", lWindow.MyTemplate.XML.SelectSingleNode("//*[local-name()='p']").InnerText)
+         Dim lError As XmlElement = CType(lWindow.MyTemplate.ParseResult.SelectSingleNode("//message[@type='error']"), XmlElement)
+         lWindow.MyTemplate.RaiseEventGotoLine(New WebTemplate.GotoLineEventArgs(Nothing, lWindow.MyTemplate, lError.GetAttribute("line") & "," & lError.GetAttribute("column"), ""))
+         Assert.Equal(lEditor.Text.IndexOf("a < b") + 2, lEditor.SelectionStart)
+         Answer("Yes")
+         Assert.False(lWindow.MyTemplate.ObtainValidAcceptedXMLState())
+         Assert.Contains("a < b", lEditor.Text)
+         Answer("No")
+         Assert.True(lWindow.MyTemplate.ObtainValidAcceptedXMLState())
+         Assert.Equal(lOriginal, lEditor.Text)
+         Assert.Equal(Drawing.SystemColors.Control, lView.BackColor)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   ''' <summary>The user points at the text and opens the editor's context menu; the menu's entries.</summary>
+   Private Shared Function ContextMenuAt(ByVal iEditor As RichTextBox, ByVal iText As String) As Menu.MenuItemCollection
+      iEditor.Select(iEditor.Text.IndexOf(iText), 0)
+      iEditor.ScrollToCaret()
+      Dim lPoint As Drawing.Point = iEditor.PointToScreen(iEditor.GetPositionFromCharIndex(iEditor.Text.IndexOf(iText) + 1))
+      Process.Start("xdotool", "mousemove " & lPoint.X + 2 & " " & lPoint.Y + 4).WaitForExit()
+      GetType(ContextMenu).GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(iEditor.ContextMenu, {EventArgs.Empty})
+      Return iEditor.ContextMenu.MenuItems
+   End Function
+
+   <Fact>
+   Public Sub XhtmlGoesFromItemToItemEditsThemInTheirDialogsAndPrettyPrints()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lVisited As New List(Of String)
+         For Each lKey As Keys In {Keys.F8, Keys.F8, Keys.F8 Or Keys.Shift}
+            Raise(lEditor, "KeyDown", New KeyEventArgs(lKey))
+            lVisited.Add(lEditor.SelectedText)
+         Next
+         Assert.Equal({"<bi:item type=""TEMPLATE_PARAMETERS"" name=""TEMPLATE_PARAMETERS"" />", "<bi:data_provider type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP_1"">", "<bi:item type=""TEMPLATE_PARAMETERS"" name=""TEMPLATE_PARAMETERS"" />"}, lVisited)
+         OnDialog(Of WADdlgMaintainMItem)(Sub(d)
+                                             Dim lWidth As Control = d.ctlMDItemParameter.Controls.Cast(Of Control).Where(Function(c) Not TypeOf c Is Label).OrderBy(Function(c) c.Top).ElementAt(1)
+                                             lWidth.Focus()
+                                             lWidth.Text = "500"
+                                             d.btnOK.Focus()
+                                             d.btnOK.PerformClick()
+                                          End Sub)
+         ContextMenuAt(lEditor, "name=""CHART_1""").Cast(Of MenuItem).First(Function(m) m.Text = "Edit CHART_ITEM CHART_1...").PerformClick()
+         Dim lChart As XmlElement = lWindow.MyTemplate.GetItemTag("CHART_1")
+         Assert.Equal("500", WADServices.WADsBIXDoc.GetParamValue(lChart, "WIDTH"))
+         OnDialog(Of wiz.WADdlgBICommandWizard)(Sub(d)
+                                                   d.cmbType.Text = "SET_Y"
+                                                   d.btnOK.PerformClick()
+                                                End Sub)
+         ContextMenuAt(lEditor, "<bi:instruction>").Cast(Of MenuItem).First(Function(m) m.Text = "Insert Command...").PerformClick()
+         Assert.Equal({"SET_Y", "SET_X"}, lWindow.MyTemplate.XML.SelectNodes("//bi:command", BINamespaceManager.xmlnsmgr).Cast(Of XmlElement).Select(Function(e) e.GetAttribute("type")))
+         Retype(lEditor, "<p>Text</p>", "<p>Text</p><p>More</p>")
+         WADEchoKeyBoardMenu.RaiseRTFRectifyPrettyPrint()
+         Assert.Contains("<p>Text</p>" & vbLf & "      <p>More</p>", lEditor.Text.Replace(vbCr, ""))
+         Assert.Equal(2, lWindow.MyTemplate.XML.SelectNodes("//*[local-name()='p']").Count)
       Finally
          Close(lWindow)
       End Try
