@@ -225,6 +225,37 @@ Public Class ViewTests
       End Try
    End Sub
 
+   ''' <summary>When the diff dialog shows, the user reads the difference of the edited text to the original and presses the button.</summary>
+   Private Function ReadDiff(ByVal iButton As String) As List(Of String)
+      Dim lShown As New List(Of String)
+      OnDialog(Of WADdlgDiff)(Sub(d)
+                                 d.cmbDiff.SelectedIndex = 1
+                                 lShown.Add(CType(d.ctlDifference.Document, mshtml.IHTMLDocument3).documentElement.outerHTML)
+                                 If iButton = "Accept" Then d.Button1.PerformClick() Else d.Button2.PerformClick()
+                              End Sub)
+      Return lShown
+   End Function
+
+   <Fact>
+   Public Sub XhtmlShowsTheDifferenceBeforeApplyingWhenAsked()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         lWindow.ctlRTF.mCheckDIffFirst_checked = True
+         Retype(lWindow.ctlRTF.ocxRTFHTML, "<p>Text</p>", "<p>Revenue</p>")
+         Dim lShown As List(Of String) = ReadDiff("Reject")
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+         Assert.Same(lWindow.tpgRTF, lWindow.tabLayoutTab.SelectedTab)
+         Assert.Equal("Text", lWindow.MyTemplate.XML.SelectSingleNode("//*[local-name()='p']").InnerText)
+         Assert.Matches("Moccasin.*&lt;p&gt;Revenue&lt;/p&gt;", lShown.Single)
+         Assert.Matches("PaleTurquoise.*&lt;p&gt;Text&lt;/p&gt;", lShown.Single)
+         ReadDiff("Accept")
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+         Assert.Equal("Revenue", lWindow.MyTemplate.XML.SelectSingleNode("//*[local-name()='p']").InnerText)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
    ''' <summary>The user points at the text and opens the editor's context menu; the menu's entries.</summary>
    Private Shared Function ContextMenuAt(ByVal iEditor As RichTextBox, ByVal iText As String) As Menu.MenuItemCollection
       iEditor.Select(iEditor.Text.IndexOf(iText), 0)
