@@ -302,4 +302,92 @@ Public Class ViewTests
       End Try
    End Sub
 
+   Private Shared Function Row(ByVal iList As ListView, ByVal iText As String) As ListViewItem
+      Dim lRow As ListViewItem = iList.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = iText)
+      iList.SelectedItems.Cast(Of ListViewItem).ToList.ForEach(Sub(i) i.Selected = False)
+      lRow.Selected = True
+      Return lRow
+   End Function
+
+   <Fact>
+   Public Sub OverviewListsByKindAndInTheOrderKeptInTheRegistry()
+      BExRegistryServices.RegistrySetInt("WAD", "TABLEVIEWORDER", 0)
+      BExRegistryServices.RegistrySetBool("WAD", "TABLEVIEWCHKCOMMANDS", False)
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Try
+         Dim lView As WADctlEditViewTabularView = lWindow.ctlTabularView
+         Assert.Equal({"DP_1", "TEMPLATE_PARAMETERS", "CHART_1", "BUTTONS"}, Texts(lView.lsvMItems))
+         Assert.Equal("DP_1", Row(lView.lsvMItems, "CHART_1").SubItems(1).Text)
+         lView.chkCommands.Checked = True
+         lView.cmbOrder.SelectedIndex = 2
+         Assert.Equal({"TEMPLATE_PARAMETERS", "DP_1", "CHART_1", "BUTTONS", "--SET_X"}, Texts(lView.lsvMItems))
+         lView.chkItems.Checked = False
+         Assert.Equal({"DP_1", "SET_X"}, Texts(lView.lsvMItems))
+         lView.chkDataProviders.Checked = False
+         lView.chkCommands.Checked = False
+         Assert.Equal({"TEMPLATE_PARAMETERS", "CHART_1", "BUTTONS"}, Texts(lView.lsvMItems))
+      Finally
+         Close(lWindow)
+      End Try
+      Assert.Equal(2, BExRegistryServices.RegistryGetInt("WAD", "TABLEVIEWORDER", 0))
+      lWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Try
+         Assert.Equal({"TEMPLATE_PARAMETERS", "CHART_1", "BUTTONS"}, Texts(lWindow.ctlTabularView.lsvMItems))
+         lWindow.ctlTabularView.chkDataProviders.Checked = True
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub OverviewEditsAndRenamesRowsAndTakesEditMenuAndDrops()
+      BExRegistryServices.RegistrySetInt("WAD", "TABLEVIEWORDER", 0)
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+      Try
+         Dim lView As WADctlEditViewTabularView = lWindow.ctlTabularView
+         Dim lList As ListView = lView.lsvMItems
+         Dim lMain As WADfrmMainWindow = CType(lWindow.MdiParent, WADfrmMainWindow)
+         Row(lList, "DP_1")
+         OnDialog(Of WADdlgMaintainDP)(Sub(d)
+                                          d.txtDPName.Text = "DP_SALES"
+                                          d.btnOK.PerformClick()
+                                       End Sub)
+         Raise(lList, "DoubleClick", EventArgs.Empty)
+         Assert.Equal("DP_SALES", Row(lList, "CHART_1").SubItems(1).Text)
+         Row(lList, "CHART_1")
+         OnDialog(Of WADdlgMaintainMItem)(Sub(d)
+                                             Dim lWidth As Control = d.ctlMDItemParameter.Controls.Cast(Of Control).Where(Function(c) Not TypeOf c Is Label).OrderBy(Function(c) c.Top).ElementAt(1)
+                                             lWidth.Focus()
+                                             lWidth.Text = "500"
+                                             d.btnOK.Focus()
+                                             d.btnOK.PerformClick()
+                                          End Sub)
+         Raise(lList, "DoubleClick", EventArgs.Empty)
+         Assert.Equal("500", WADServices.WADsBIXDoc.GetParamValue(lWindow.MyTemplate.GetItemTag("CHART_1"), "WIDTH"))
+         Row(lList, "CHART_1")
+         Rename("CHART_SALES")
+         lView.mnuRename.PerformClick()
+         Assert.Equal({"DP_SALES", "TEMPLATE_PARAMETERS", "CHART_SALES", "BUTTONS"}, Texts(lList))
+         Row(lList, "CHART_SALES")
+         lMain.mnuCopy.PerformClick()
+         Rename("CHART_COPY")
+         lMain.mnuPaste.PerformClick()
+         Row(lList, "BUTTONS")
+         lMain.mnuCut.PerformClick()
+         Row(lList, "TEMPLATE_PARAMETERS")
+         lMain.mnuEditDelete.PerformClick()
+         Assert.Equal({"DP_SALES", "CHART_SALES", "CHART_COPY"}, Texts(lList))
+         Assert.Contains("name=""BUTTONS""", Clipboard.GetText)
+         Rename("DP_DROPPED")
+         Dim lData As New DataObject(DataFormats.Text, "<bi:data_provider xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP_SALES"" />")
+         Raise(lList, "DragDrop", New DragEventArgs(lData, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
+         lData = New DataObject(DataFormats.Text, "<bi:item xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" type=""TEXT_ITEM"" name=""??"" />")
+         Raise(lList, "DragDrop", New DragEventArgs(lData, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
+         Assert.Equal({"DP_SALES", "DP_DROPPED", "CHART_SALES", "CHART_COPY", "TEXT_1"}, Texts(lList))
+         Assert.Equal({"DP_SALES", "DP_DROPPED"}, Names(lWindow.MyTemplate.XML, "data_provider"))
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
 End Class
