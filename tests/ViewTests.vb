@@ -302,6 +302,55 @@ Public Class ViewTests
       End Try
    End Sub
 
+   <Fact>
+   Public Sub UndoAndRedoGiveBackTheDocumentAndEachViewsState()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT)
+      Try
+         Dim lMain As WADfrmMainWindow = CType(lWindow.MdiParent, WADfrmMainWindow)
+         Dim lTemplate As WebTemplate = lWindow.MyTemplate
+         Dim lBefore As Integer = lTemplate.StepIndex
+         lWindow.ctlLayout.ocxDHTMLEdit.AxCWADMXBrowser21.Drop("<bi:item type=""TEXT_ITEM"" name=""??"" designwidth=""300"" designheight=""25""/>", 5, 5)
+         Dim lNew As String = Names(lTemplate.XML, "item").Last
+         Dim lAfter As Integer = lTemplate.StepIndex
+         While lTemplate.StepIndex > lBefore
+            lMain.mnuUndo.PerformClick()
+         End While
+         Assert.DoesNotContain(lNew, Names(lTemplate.XML, "item"))
+         Assert.Null(Element(lWindow.ctlLayout, "SAPBI:item:" & lNew))
+         While lTemplate.StepIndex < lAfter
+            lMain.mnuRedo.PerformClick()
+         End While
+         Assert.Contains(lNew, Names(lTemplate.XML, "item"))
+         Assert.NotNull(Element(lWindow.ctlLayout, "SAPBI:item:" & lNew))
+
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST)
+         Dim lList As ListView = lWindow.ctlTabularView.lsvMItems
+         Row(lList, "BUTTONS")
+         lMain.mnuEditDelete.PerformClick()
+         lMain.mnuUndo.PerformClick()
+         Assert.Contains("BUTTONS", Names(lTemplate.XML, "item"))
+         Assert.Contains("BUTTONS", Texts(lList))
+         lMain.mnuRedo.PerformClick()
+         Assert.DoesNotContain("BUTTONS", Texts(lList))
+
+         lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lShown As String = lEditor.Text
+         Retype(lEditor, "<p>Text</p>", "<p>Text</p><p>More</p>")
+         Dim lCaret As Integer = lEditor.SelectionStart
+         WADEchoKeyBoardMenu.RaiseRTFRectifyPrettyPrint()
+         Assert.Equal(2, lTemplate.XML.SelectNodes("//*[local-name()='p']").Count)
+         lMain.mnuUndo.PerformClick()
+         Assert.Equal(lShown.TrimEnd, lEditor.Text.TrimEnd)
+         Assert.Equal(1, lTemplate.XML.SelectNodes("//*[local-name()='p']").Count)
+         lMain.mnuRedo.PerformClick()
+         Assert.Contains("<p>Text</p><p>More</p>", lEditor.Text)
+         Assert.Equal(lCaret, lEditor.SelectionStart)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
    Private Shared Function Row(ByVal iList As ListView, ByVal iText As String) As ListViewItem
       Dim lRow As ListViewItem = iList.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = iText)
       iList.SelectedItems.Cast(Of ListViewItem).ToList.ForEach(Sub(i) i.Selected = False)

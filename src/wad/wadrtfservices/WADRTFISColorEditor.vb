@@ -94,6 +94,8 @@ Namespace Global.com.sap.bi.et.wad.wadrtfservices
          mColouring = True
          Rtf = lRtf.Append("}").ToString
          mColouring = False
+         ' As in the edit control whose text is set, the user's undo starts anew with this text.
+         ClearUndo()
       End Sub
 
       ''' <summary>The colour of each character of the text.</summary>
