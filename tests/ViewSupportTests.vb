@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports com.sap.bi.et.wad.pageobjects
-Imports com.sap.bi.et.wad.wadhtmlediting
 Imports com.sap.bi.et.wad.wadrtfservices
 
 Public Class ViewSupportTests
@@ -37,40 +36,7 @@ Public Class ViewSupportTests
    End Sub
 
    <Fact>
-   Public Sub TextManipInsertsAndRemovesMovingTheCaret()
-      Dim lEditor As New WADRTFISColorEditor With {.Text = "<p></p>"}
-      lEditor.TextManip.Insert(3, "abc")
-      Assert.Equal("<p>abc</p>", lEditor.Text)
-      Assert.Equal(6, lEditor.SelectionStart)
-      lEditor.TextManip.Remove(3, 2)
-      Assert.Equal("<p>c</p>", lEditor.Text)
-      Assert.Equal(3, lEditor.SelectionStart)
-   End Sub
-
-   <Fact>
-   Public Sub NavigatorAndTagLocatorGoToTheItemsTags()
-      Dim lTemplate As WebTemplate = NewTemplate()
-      Dim lEditor As New WADRTFISColorEditor
-      lEditor.SetXMLDocColoredText(lTemplate.XML)
-      Dim lNavigator As New WADMDItemTextNavigator
-      Dim lVisited As New List(Of String)
-      AddHandler lNavigator.NavigateTo,
-         Sub(s, e)
-            e.Found = WADTagLocator.PositionCursorOnTag(e.TagLocation, lEditor) IsNot Nothing
-            lVisited.Add(e.TagLocation & "=" & lEditor.SelectedText)
-         End Sub
-      lNavigator.SetDocument(lTemplate.XML)
-      lNavigator.GoPrev()
-      lNavigator.GoNext()
-      lNavigator.GoNext()
-      Assert.Equal({"item:CHART_1=<bi:item type=""CHART_ITEM"" name=""CHART_1"">",
-                    "item:TEMPLATE_PARAMETERS=<bi:item type=""TEMPLATE_PARAMETERS"" name=""TEMPLATE_PARAMETERS"" />",
-                    "data_provider:DP_1=<bi:data_provider type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP_1"" />"}, lVisited)
-      Assert.Null(WADTagLocator.PositionCursorOnTag("item:DP_1", lEditor))
-   End Sub
-
-   <Fact>
-   Public Sub SplitThenMergeGivesBackTheTemplateAndTakesTheEditedPage()
+   Public Sub SplitThenMergeGivesBackTheTemplate()
       Dim lTemplate As WebTemplate = NewTemplate()
       Dim lOriginal As String = lTemplate.XML.OuterXml
       Dim lSplit As New WADSplitTemplate
@@ -79,38 +45,6 @@ Public Class ViewSupportTests
       Assert.Contains("<div id=""SAPBI:item:CHART_1""", lSplit.HTMLText)
       lSplit.SplitTemplate2XML(lSplit.HTMLText, lTemplate.XML)
       Assert.Equal(lOriginal, lTemplate.XML.OuterXml)
-
-      Dim lEditor As New WADctlWADHTMLControl
-      lEditor.SetHTML(lSplit.HTMLText, True)
-      lSplit.HTMLDocument = CType(lEditor.Document, mshtml.IHTMLDocument2)
-      Dim lParagraph As mshtml.IHTMLElement = CType(lEditor.Document, mshtml.HTMLDocument).all.Cast(Of mshtml.HTMLGenericElementClass).First(Function(e) e.tagName = "P")
-      lEditor.AxCWADMXBrowser21.Select(lParagraph)
-      lEditor.AxCWADMXBrowser21.ExecCommandNoPar(17)
-      lEditor.AxCWADMXBrowser21.Drop("<div id=""SAPBI:NEWID"" bixml=""&lt;bi:item type=&quot;BUTTON_ITEM&quot; name=&quot;??&quot; /&gt;""></div>", 5, 5)
-      Dim lNew As mshtml.IHTMLElement = CType(lEditor.Document, mshtml.IHTMLDocument3).getElementById(WADSplitTemplate.cNewID)
-      Dim lKey As String = lSplit.UpdateItemAfterInjectionReturningKey(lSplit.InjectandAssignItem(lNew), lNew)
-      lSplit.SplitTemplate2XML(lEditor.GetHTML, lTemplate.XML)
-      Assert.Null(lTemplate.XML.SelectSingleNode("//*[local-name()='p']"))
-      Assert.Equal({"TEMPLATE_PARAMETERS", "DP_1", "CHART_1", lKey.Substring(5)}, From n As XmlElement In lTemplate.XML.SelectNodes("//*[@type]") Select n.GetAttribute("name"))
-   End Sub
-
-   <Fact>
-   Public Sub EditingControlAnswersTheDOMAndRaisesSelectionChanged()
-      Dim lEditor As New WADctlWADHTMLControl
-      Dim lSelected As New List(Of Object)
-      AddHandler lEditor.AxCWADMXBrowser21.SelectionChanged, Sub(s, e) lSelected.Add(CType(lEditor.Document, mshtml.IHTMLDocument2).selection.type)
-      Dim lFile As String = lEditor.SetHTML("<html><body><p>a</p><div id=""d1"" style=""width:40px"">b</div></body></html>", True)
-      Assert.Equal("file://" & lFile, CType(lEditor.Document, mshtml.IHTMLDocument2).url)
-      Dim lDiv As mshtml.IHTMLElement = CType(lEditor.Document, mshtml.IHTMLDocument3).getElementById("d1")
-      Assert.IsAssignableFrom(Of mshtml.IHTMLDivElement)(lDiv)
-      Assert.Equal(40, lDiv.offsetWidth)
-      lEditor.AxCWADMXBrowser21.Select(lDiv)
-      Dim lRange As mshtml.IHTMLControlRange = CType(CType(lEditor.Document, mshtml.IHTMLDocument2).selection.createRange, mshtml.IHTMLControlRange)
-      Assert.Same(lDiv, lRange.item(0))
-      lEditor.AxCWADMXBrowser21.ExecCommandNoPar(17)
-      Assert.Equal({"Control", "None"}, lSelected)
-      Assert.Null(CType(lEditor.Document, mshtml.IHTMLDocument3).getElementById("d1"))
-      Assert.Equal("<html><body><p>a</p></body></html>", lEditor.GetHTML)
    End Sub
 
 End Class

@@ -17,6 +17,7 @@ Public Class ViewTests
    ''' <summary>The main window with the template ZV (cPage) opened from the server in its window, on the given tab.</summary>
    Private Shared Function OpenWindow(ByVal iTab As Integer) As WADfrmTemplateMDIWindow
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      ' The user starts once the main window has settled (the start page maximizes itself after 500 ms).
       Dim lSettled As DateTime = DateTime.Now.AddSeconds(1)
       While DateTime.Now < lSettled
          Application.DoEvents()
