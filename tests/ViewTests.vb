@@ -104,7 +104,7 @@ Public Class ViewTests
          Dim lLayout As WADctlEditViewLayout = lWindow.ctlLayout
          Dim lEditor As AxSAPWADMXHTML.AxCWADMXBrowser2 = lLayout.ocxDHTMLEdit.AxCWADMXBrowser21
          lEditor.Select(Element(lLayout, "SAPBI:item:CHART_1"))
-         lEditor.Drop("<bi:item type=""CHART_ITEM"" name=""??"" designwidth=""400"" designheight=""300""/>", 5, 5)
+         lEditor.Drop(WADpnlItemPane.sCBCache.GetHTMLSafe("CHART_ITEM"), 5, 5)
          lEditor.Select(CType(lLayout.ocxDHTMLEdit.Document, mshtml.HTMLDocument).all.Cast(Of mshtml.HTMLGenericElementClass).First(Function(e) e.tagName = "P"))
          lLayout.ocxDHTMLEdit.Focus()
          WADTemplateManipulator.CreateItem("TEXT_ITEM")
@@ -310,7 +310,7 @@ Public Class ViewTests
          Dim lMain As WADfrmMainWindow = CType(lWindow.MdiParent, WADfrmMainWindow)
          Dim lTemplate As WebTemplate = lWindow.MyTemplate
          Dim lBefore As Integer = lTemplate.StepIndex
-         lWindow.ctlLayout.ocxDHTMLEdit.AxCWADMXBrowser21.Drop("<bi:item type=""TEXT_ITEM"" name=""??"" designwidth=""300"" designheight=""25""/>", 5, 5)
+         lWindow.ctlLayout.ocxDHTMLEdit.AxCWADMXBrowser21.Drop(WADpnlItemPane.sCBCache.GetHTMLSafe("TEXT_ITEM"), 5, 5)
          Dim lNew As String = Names(lTemplate.XML, "item").Last
          Dim lAfter As Integer = lTemplate.StepIndex
          While lTemplate.StepIndex > lBefore

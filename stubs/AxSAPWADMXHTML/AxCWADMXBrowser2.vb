@@ -119,7 +119,6 @@ Namespace com.sap.bi.et.wad.AxSAPWADMXHTML
          Dim lAnchor As HtmlNode = mDocument.Selected.Select(Function(e) e.Node).FirstOrDefault
          Dim lBody As HtmlNode = CType(mDocument.body, mshtml.HTMLGenericElementClass).Node
          Dim lFirst As mshtml.IHTMLElement = Nothing
-         If iHTML.TrimStart.StartsWith("<bi:") Then iHTML = NewItemPlaceholder(iHTML.Trim)
          For Each lNode As HtmlNode In mDocument.ParseFragment(iHTML)
             lNode = If(lAnchor Is Nothing, lBody.AppendChild(lNode), lAnchor.ParentNode.InsertBefore(lNode, lAnchor))
             If lFirst Is Nothing AndAlso lNode.NodeType = HtmlNodeType.Element Then lFirst = CType(mDocument.Wrap(lNode), mshtml.IHTMLElement)
@@ -131,18 +130,6 @@ Namespace com.sap.bi.et.wad.AxSAPWADMXHTML
             mDocument.Selected.Clear()
          End If
          Return lFirst
-      End Function
-
-      ''' <summary>
-      ''' The control shows bi: XML (an item as the program hands it over) as the placeholder of a
-      ''' new item: a div with the id SAPBI:NEWID that carries the XML in bixml, of the item's design size.
-      ''' </summary>
-      Private Shared Function NewItemPlaceholder(ByVal iXML As String) As String
-         Dim lSize As String = ""
-         For Each lMatch As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(iXML.Substring(0, iXML.IndexOf(">"c)), "design(width|height)=""(\d+)""")
-            lSize &= lMatch.Groups(1).Value & ":" & lMatch.Groups(2).Value & "px;"
-         Next
-         Return "<div id=""SAPBI:NEWID"" style=""" & lSize & """ bixml=""" & Net.WebUtility.HtmlEncode(iXML) & """></div>"
       End Function
 
    End Class
