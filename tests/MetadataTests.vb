@@ -109,6 +109,7 @@ Public Class MetadataTests
       Assert.Equal("", WADsTokenSearch.BestApproximation("NOTHING_LIKE_IT", Nothing, lCancelled))
       Assert.False(lCancelled)
       ' Equally near to CHART_ITEM and CHART_TYPE: the user is asked for each in turn.
+      NewServer()
       Dim lSeen As List(Of String) = Answer("No", "Yes")
       Assert.Equal("CHART_TYPE", WADsTokenSearch.BestApproximation("CHART_TYEM", Nothing, lCancelled))
       Assert.Equal(2, lSeen.Count)

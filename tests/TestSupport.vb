@@ -6,10 +6,10 @@ Imports System.Threading
 ''' <summary>What the tests share: a server folder per test, and a user who answers dialogs.</summary>
 Public Module TestSupport
 
-   ''' <summary>A new, empty server stand-in folder with the given server.ini lines; the program uses it from now on.</summary>
    ''' <summary>The answer timers not yet done; a new test stops them, so no answer reaches another test's dialog.</summary>
    Private ReadOnly mAnswerTimers As New List(Of Windows.Forms.Timer)
 
+   ''' <summary>A new, empty server stand-in folder with the given server.ini lines; the program uses it from now on.</summary>
    Public Function NewServer(ParamArray iSettings() As String) As String
       For Each lTimer As Windows.Forms.Timer In mAnswerTimers
          lTimer.Stop()
