@@ -131,6 +131,21 @@ Public Class MainWindowTests
    End Sub
 
    <Fact>
+   Public Sub AnItemOfATypeWithoutMetadataIsShownInEachView()
+      mMain = StartMainWindow()
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      lWindow.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      lWindow.ctlRTF.ocxRTFHTML.Text = lWindow.ctlRTF.ocxRTFHTML.Text.Replace("<body>", "<body><bi:item name=""X_1"" type=""NO_SUCH_ITEM""/>")
+      For Each lTab As Integer In {GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT, GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST}
+         lWindow.SelectTab(lTab)
+         Application.DoEvents()
+         Assert.Equal(lTab, lWindow.CurrentView)
+      Next
+      Assert.NotNull(lWindow.MyTemplate.GetItemTag("X_1"))
+   End Sub
+
+   <Fact>
    Public Sub PatternWizardSavesAndTheNavigatorEditsAndConvertsThePattern()
       mMain = StartMainWindow()
       Answer("OK")

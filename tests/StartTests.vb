@@ -3,16 +3,24 @@ Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.Communication
 
 Public Class StartTests
+   Implements IDisposable
+
+   ''' <summary>The program started by a test; one that a failed test left running is ended (it would hold the test run's output open).</summary>
+   Private mProgram As Process
+
+   Public Sub Dispose() Implements IDisposable.Dispose
+      If mProgram IsNot Nothing AndAlso Not mProgram.HasExited Then mProgram.Kill()
+   End Sub
 
    <Fact>
    Public Sub StartOpensMainWindowAndClosingEndsWithZero()
       Dim lOthers As List(Of Long) = VisibleWindows("Web Application Designer")
-      Dim lProgram As Process = StartProgram(NewServer())
+      mProgram = StartProgram(NewServer())
       Dim lWindow As Long = WaitForWindow("Web Application Designer", lOthers)
       Assert.NotEqual(0L, lWindow)
       CloseWindow(lWindow)
-      Assert.True(lProgram.WaitForExit(20000))
-      Assert.Equal(0, lProgram.ExitCode)
+      Assert.True(mProgram.WaitForExit(20000))
+      Assert.Equal(0, mProgram.ExitCode)
    End Sub
 
    <Theory>
@@ -20,12 +28,12 @@ Public Class StartTests
    <InlineData("Release=30A00", 256 - 13)>
    Public Sub StartRefusedShowsMessageAndExits(ByVal iSetting As String, ByVal iExitCode As Integer)
       Dim lOthers As List(Of Long) = VisibleWindows("Web")
-      Dim lProgram As Process = StartProgram(NewServer(iSetting))
+      mProgram = StartProgram(NewServer(iSetting))
       Dim lBox As Long = WaitForWindow("Web", lOthers)
       Assert.NotEqual(0L, lBox)
       PressKeys(lBox, "Return")
-      Assert.True(lProgram.WaitForExit(20000))
-      Assert.Equal(iExitCode, lProgram.ExitCode)
+      Assert.True(mProgram.WaitForExit(20000))
+      Assert.Equal(iExitCode, mProgram.ExitCode)
    End Sub
 
    <Fact>

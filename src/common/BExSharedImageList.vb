@@ -28,11 +28,11 @@ Namespace Global.com.sap.bi.et.common
          End Get
       End Property
 
-      ''' <summary>The index of the picture in a file (a data file name of the program or a path), loaded at its first use; -1 (no picture) when there is no such file.</summary>
+      ''' <summary>The index of the picture in a file (a data file name of the program or a path), loaded at its first use; the blank first index when there is no such file.</summary>
       Public Shared Function ImageListIndexOrLoadFromFile(ByVal iFileName As String) As Integer
          Dim lFile As String = BExFileServices.ResolveFilename(iFileName)
          Dim lIndex As Integer
-         If Not File.Exists(lFile) Then Return -1
+         If Not File.Exists(lFile) Then Return 0
          If Not mLoaded.TryGetValue(lFile, lIndex) Then
             Using lStream As FileStream = File.OpenRead(lFile), lImage As Image = Image.FromStream(lStream)
                SmallImageList.Images.Add(New Bitmap(lImage))
