@@ -38,9 +38,10 @@ Public Class ControllerTests
    End Function
 
    ''' <summary>A command (iName.sh in the server folder) that adds the argument it is started with to iName.log.</summary>
-   Private Function RecordingCommand(ByVal iName As String) As String
-      Dim lCommand As String = ServerFile(iName & ".sh")
-      File.WriteAllText(lCommand, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & ServerFile(iName & ".log") & vbLf)
+   Friend Shared Function RecordingCommand(ByVal iName As String) As String
+      Dim lServer As String = Environment.GetEnvironmentVariable("BEX_SERVER_DIR")
+      Dim lCommand As String = Path.Combine(lServer, iName & ".sh")
+      File.WriteAllText(lCommand, "#!/bin/sh" & vbLf & "echo ""$1"" >> " & Path.Combine(lServer, iName & ".log") & vbLf)
       Process.Start("chmod", "+x " & lCommand).WaitForExit()
       Return lCommand
    End Function

@@ -105,6 +105,14 @@ Public Class MainWindowTests
       ClickLink(Link("linkOpenTemplate"))
       Assert.Equal("ZSALES", TemplateWindows.Last.MyTemplate.TechName)
       Assert.Equal(4, TemplateWindows.Count)
+      PubSettings.AppSettings.BrowserPath = ControllerTests.RecordingCommand("browser")
+      ClickLink(Link("linkOnlineHelp"))
+      Dim lLog As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "browser.log")
+      For i As Integer = 1 To 50
+         If File.Exists(lLog) Then Exit For
+         Threading.Thread.Sleep(100)
+      Next
+      Assert.EndsWith("help?ID=1A456A3BADC1B315E10000000A114084", File.ReadAllText(lLog).Trim)
    End Sub
 
    <Fact>
@@ -128,6 +136,41 @@ Public Class MainWindowTests
       mMain.mnuRedo.PerformClick()
       Assert.Equal(GlobalConst.ToolbarStatus.LISTTEMPLATE_WITH_BICOLUMN, lWindow.CurrentView)
       Assert.NotNull(lWindow.MyTemplate.FindDataProvByName("DP_9"))
+   End Sub
+
+   <Fact>
+   Public Sub EveryMenuItemReachesItsJob()
+      mMain = StartMainWindow()
+      WADTemplateController.CreateNewBlankTemplate()
+      ' The user leaves each dialog the menu opens by its Cancel (else No, else OK) button.
+      Dim lSeen As New List(Of String)
+      Dim lTimer As New Timer With {.Interval = 100}
+      AddHandler lTimer.Tick,
+         Sub()
+            For Each lForm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList
+               lSeen.Add(lForm.Text)
+               Dim lButtons As List(Of Button) = AllControls(lForm).OfType(Of Button).Where(Function(b) b.Visible).ToList
+               lButtons.OrderBy(Function(b) Array.IndexOf({"Cancel", "No", "OK"}, b.Text.Replace("&", "")) And &HFF).First.PerformClick()
+            Next
+         End Sub
+      lTimer.Start()
+      Try
+         For Each lMenu As MenuItem In {mMain.mnuNew, mMain.mnuOpen, mMain.mnuSaveAs, mMain.mnuDelete, mMain.mnuImport, mMain.mnuExport, mMain.mnuUpload, mMain.mnuDownload,
+                                        mMain.mnuConvert35, mMain.mnuExecute, mMain.mnuPublishRole, mMain.mnuBroadcaster, mMain.mnuSettings}
+            lMenu.PerformClick()
+         Next
+      Finally
+         lTimer.Stop()
+      End Try
+      Assert.Equal({"New Web Template", "Open Web Template", "Save Web Template", "BEx Web Application Designer", "Import from file...", "Export to file...",
+                    "Upload file to server...", "Open Web Template", "SAP BW 3.x to SAP NetWeaver Migration Tool", "Execute", "Publish", "BEx Broadcaster...", "Settings"}, lSeen)
+      mMain.mnuViewItems.PerformClick()
+      Assert.False(mMain.pnlItems.Visible)
+      mMain.mnuClose.PerformClick()
+      Assert.Empty(TemplateWindows)
+      StartPage.Close()
+      mMain.mnuStartPage.PerformClick()
+      Assert.False(StartPage.IsDisposed)
    End Sub
 
    <Fact>

@@ -521,17 +521,25 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
          Return lNode
       End Function
 
-      ''' <summary>A document whose root holds copies of the template's items as they nest (and the data providers with iWithDataProviders).</summary>
+      ''' <summary>A document whose root holds the template's items as they nest, without their parameters (and the data providers with iWithDataProviders).</summary>
       Public Function GetItemListDoc(ByVal iWithDataProviders As Boolean) As XmlDocument
          If mXML Is Nothing Then Return Nothing
          Dim lDoc As New XmlDocument
          Dim lRoot As XmlElement = CType(lDoc.AppendChild(lDoc.CreateElement("items")), XmlElement)
          Dim lXPath As String = "//bi:item[not(ancestor::bi:item)]" & If(iWithDataProviders, "|//bi:data_provider", "")
-         For Each lNode As XmlNode In mXML.SelectNodes(lXPath, BINamespaceManager.xmlnsmgr)
-            lRoot.AppendChild(lDoc.ImportNode(lNode, True))
+         For Each lNode As XmlElement In mXML.SelectNodes(lXPath, BINamespaceManager.xmlnsmgr)
+            AppendItemTree(lRoot, lNode)
          Next
          Return lDoc
       End Function
+
+      Private Shared Sub AppendItemTree(ByVal iParent As XmlNode, ByVal iNode As XmlElement)
+         Dim lCopy As XmlNode = iParent.AppendChild(iParent.OwnerDocument.ImportNode(iNode, False))
+         Dim lDepth As Integer = iNode.SelectNodes("ancestor-or-self::bi:item", BINamespaceManager.xmlnsmgr).Count
+         For Each lChild As XmlElement In iNode.SelectNodes(".//bi:item[count(ancestor::bi:item) = " & lDepth & "]", BINamespaceManager.xmlnsmgr)
+            AppendItemTree(lCopy, lChild)
+         Next
+      End Sub
 
       Public Function IsUniqueName(ByVal iType As WADsBIXDoc.EnumNameType, ByVal iName As String, ByVal iSelf As XmlElement) As Boolean
          Return WADsBIXDoc.IsUniqueName(mXML, iType, iName, iSelf)
