@@ -87,8 +87,8 @@ Public Class ControllerTests
    End Sub
 
    ''' <summary>The arguments the browser command of the settings was started with, once it has been started iCount times.</summary>
-   Private Function BrowserCalls(ByVal iCount As Integer) As String()
-      Dim lLog As String = ServerFile("browser.log")
+   Friend Shared Function BrowserCalls(ByVal iCount As Integer) As String()
+      Dim lLog As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "browser.log")
       For i As Integer = 1 To 50
          If File.Exists(lLog) AndAlso File.ReadAllLines(lLog).Length >= iCount Then Exit For
          Threading.Thread.Sleep(100)

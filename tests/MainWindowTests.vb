@@ -107,12 +107,7 @@ Public Class MainWindowTests
       Assert.Equal(4, TemplateWindows.Count)
       PubSettings.AppSettings.BrowserPath = ControllerTests.RecordingCommand("browser")
       ClickLink(Link("linkOnlineHelp"))
-      Dim lLog As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "browser.log")
-      For i As Integer = 1 To 50
-         If File.Exists(lLog) Then Exit For
-         Threading.Thread.Sleep(100)
-      Next
-      Assert.EndsWith("help?ID=1A456A3BADC1B315E10000000A114084", File.ReadAllText(lLog).Trim)
+      Assert.EndsWith("help?ID=1A456A3BADC1B315E10000000A114084", ControllerTests.BrowserCalls(1).Single)
    End Sub
 
    <Fact>
