@@ -141,7 +141,6 @@ Partial Class WADfrmMainWindow
       Me.mnuTemplate.Tag = "M27"
       Me.mnuExecute.Text = "E&xecute in Browser"
       Me.mnuExecute.Tag = "M28"
-      Me.mnuExecute.Shortcut = System.Windows.Forms.Shortcut.F8
       Me.mnuCopyURL.Text = "&Copy URL"
       Me.mnuCopyURL.Tag = "M29"
       Me.mnuPreview.Text = "&Runtime Format Preview"

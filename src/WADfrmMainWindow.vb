@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BExOH
 Imports com.sap.bi.et.wad.pageobjects
@@ -58,6 +59,9 @@ Public Class WADfrmMainWindow
       mStartPage = New WADfrmMDIInitialSelection With {.MdiParent = Me}
       mStartPage.Show()
       mStartPage.Init()
+      ' Mono raises no MdiChildActivate when the Window menu or a close brings another window to
+      ' the front; the MDI area lays out anew then.
+      AddHandler Controls.OfType(Of MdiClient).Single.Layout, AddressOf WADfrmMainWindow_MdiChildActivate
       UpdateMenus()
    End Sub
 
@@ -90,6 +94,29 @@ Public Class WADfrmMainWindow
          lItem.Enabled = lEditable
       Next
       If mInsertMenu IsNot Nothing Then mInsertMenu.MenuItem.Enabled = lEditable
+      UpdateShownMenu()
+   End Sub
+
+   ''' <summary>
+   ''' While a window is maximized, Mono shows a copy of the menu that it made once for that window;
+   ''' the copy gets the items' state as it is now (the Window menu's list fills itself).
+   ''' </summary>
+   Private Sub UpdateShownMenu()
+      Dim lShown As Menu = TryCast(GetType(Form).GetProperty("ActiveMenu", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(Me), Menu)
+      If lShown Is Nothing OrElse lShown Is mnuMain Then Exit Sub
+      For Each lItem As MenuItem In lShown.MenuItems
+         CopyMenuState(mnuMain.MenuItems.Cast(Of MenuItem).FirstOrDefault(Function(m) m.Text = lItem.Text), lItem)
+      Next
+   End Sub
+
+   Private Shared Sub CopyMenuState(ByVal iFrom As MenuItem, ByVal iTo As MenuItem)
+      If iFrom Is Nothing Then Exit Sub
+      iTo.Enabled = iFrom.Enabled
+      iTo.Checked = iFrom.Checked
+      If iFrom.MdiList Then Exit Sub
+      For lIndex As Integer = 0 To Math.Min(iFrom.MenuItems.Count, iTo.MenuItems.Count) - 1
+         CopyMenuState(iFrom.MenuItems(lIndex), iTo.MenuItems(lIndex))
+      Next
    End Sub
 
    ''' <summary>What is selected in the Layout view's editing control: its type ("Control", "Text" or "None") and the one selected element.</summary>
@@ -148,6 +175,7 @@ Public Class WADfrmMainWindow
       mnuViewProperties.Checked = pnlProperties.Visible
       mnuViewErrors.Checked = pnlErrors.Visible
       mnuViewReusable.Checked = pnlReusable.Visible
+      UpdateShownMenu()
    End Sub
 
    Private Sub mnuViewItems_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuViewItems.Click
@@ -192,6 +220,7 @@ Public Class WADfrmMainWindow
       Dim lWindow As WADfrmTemplateMDIWindow = TryCast(ActiveMdiChild, WADfrmTemplateMDIWindow)
       If lWindow Is Nothing OrElse lWindow.MyTemplate Is Nothing Then Exit Sub
       WADWindowController.ActiveTemplateForm = lWindow
+      If lWindow.MyTemplate IsNot WebTemplateFactory.CurTemplate Then mCurrentTab = lWindow.CurrentView
       WebTemplateFactory.ActivateTemplateIfNotCurrent(lWindow.MyTemplate)
    End Sub
 

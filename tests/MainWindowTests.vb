@@ -70,6 +70,16 @@ Public Class MainWindowTests
       lTimer.Start()
    End Sub
 
+   ''' <summary>The item of the menu the user sees (while a window is maximized, Mono's copy of the main menu).</summary>
+   Private Function ShownItem(ByVal ParamArray iPath() As String) As MenuItem
+      Application.DoEvents()
+      Dim lMenu As Menu = CType(GetType(Form).GetProperty("ActiveMenu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(mMain), Menu)
+      For Each lText As String In iPath
+         lMenu = lMenu.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text.Replace("&", "").StartsWith(lText))
+      Next
+      Return CType(lMenu, MenuItem)
+   End Function
+
    Private Function Link(ByVal iName As String) As LinkLabel
       Return AllControls(StartPage).OfType(Of LinkLabel).First(Function(l) l.Name = iName)
    End Function
@@ -238,6 +248,69 @@ Public Class MainWindowTests
       Assert.Single(lAsked)
       Assert.True(mMain.IsDisposed OrElse Not mMain.Visible)
       Assert.Equal("321", lWidth())
+   End Sub
+
+   <Fact>
+   Public Sub MenusOfTheMaximizedTemplateWindowFollowTheViewAndThePanes()
+      mMain = StartMainWindow()
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lWindow As WADfrmTemplateMDIWindow = TemplateWindows.Single
+      Assert.Equal(FormWindowState.Maximized, lWindow.WindowState)
+      Assert.NotSame(mMain.mnuMain, ShownItem("Edit").Parent)
+      For Each lTab As Integer In {GlobalConst.Welcome.Tabs.NEWTALK.TAB_LAYOUT, GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, GlobalConst.Welcome.Tabs.NEWTALK.TAB_LIST}
+         lWindow.SelectTab(lTab)
+         Assert.True(ShownItem("Insert").Enabled AndAlso ShownItem("Edit", "Undo").Enabled AndAlso ShownItem("Edit", "Cut").Enabled)
+      Next
+      ShownItem("View", "Web Items").PerformClick()
+      Assert.False(mMain.pnlItems.Visible)
+      Assert.False(ShownItem("View", "Web Items").Checked)
+      ShownItem("Insert", "Standard", "Analysis").PerformClick()
+      Assert.NotNull(lWindow.MyTemplate.XML.SelectSingleNode("//bi:item[@type='ANALYSIS_ITEM']", BINamespaceManager.xmlnsmgr))
+   End Sub
+
+   <Fact>
+   Public Sub AfterATemplateWindowClosesTheMenusActOnTheWindowInFront()
+      mMain = StartMainWindow()
+      WADTemplateController.CreateNewBlankTemplate()
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lFirst As WADfrmTemplateMDIWindow = TemplateWindows.First
+      ShownItem("File", "Close").PerformClick()
+      Assert.Same(lFirst.MyTemplate, WebTemplateFactory.CurTemplate)
+      AnswerObjectDialog("ZKEPT")
+      ShownItem("File", "Save").PerformClick()
+      Assert.Equal("ZKEPT", lFirst.MyTemplate.TechName)
+   End Sub
+
+   <Fact>
+   Public Sub TheWindowMenuListsTheWindowsAndBringsEachToTheFront()
+      mMain = StartMainWindow()
+      ServerTemplate("ZONE")
+      ServerTemplate("ZTWO")
+      WADTemplateController.DoLoadTemplateFromBW("ZONE")
+      WADTemplateController.DoLoadTemplateFromBW("ZTWO")
+      mMain.Refresh()
+      ShownItem("Window").MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.EndsWith("ZONE")).PerformClick()
+      Application.DoEvents()
+      Assert.Equal("ZONE", CType(mMain.ActiveMdiChild, WADfrmTemplateMDIWindow).MyTemplate.TechName)
+      Assert.Equal("ZONE", WebTemplateFactory.CurTemplate.TechName)
+   End Sub
+
+   <Fact>
+   Public Sub F8GoesToTheNextItemInTheXhtmlView()
+      mMain = StartMainWindow()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lEditor As RichTextBox = TemplateWindows.Single.ctlRTF.ocxRTFHTML
+      ' The program's message loop offers a key to the menus' shortcuts before the control gets it.
+      Assert.False(lEditor.PreProcessMessage(Windows.Forms.Message.Create(lEditor.Handle, &H100, New IntPtr(Keys.F8), IntPtr.Zero)))
+      lEditor.Focus()
+      Dim lPoint As Drawing.Point = lEditor.PointToScreen(New Drawing.Point(20, 20))
+      Dim lKeys As Process = Process.Start("xdotool", "mousemove " & lPoint.X & " " & lPoint.Y & " sleep 0.3 key F8 sleep 0.5")
+      While Not lKeys.HasExited
+         Application.DoEvents()
+      End While
+      Application.DoEvents()
+      Assert.StartsWith("<bi:item type=""TEMPLATE_PARAMETERS""", lEditor.SelectedText)
    End Sub
 
 End Class
