@@ -344,7 +344,6 @@ Partial Class WADctlItemGeneralProperties
         Me.pnlDataProviderAssignment.Name = "pnlDataProviderAssignment"
         Me.pnlDataProviderAssignment.Size = New System.Drawing.Size(260, 60)
         Me.pnlDataProviderAssignment.TabIndex = 120
-        Me.pnlDataProviderAssignment.Visible = False
         '
         'grpDataProviderAssignment
         '
@@ -404,7 +403,6 @@ Partial Class WADctlItemGeneralProperties
         Me.pnlReusableWebItem.Name = "pnlReusableWebItem"
         Me.pnlReusableWebItem.Size = New System.Drawing.Size(260, 80)
         Me.pnlReusableWebItem.TabIndex = 124
-        Me.pnlReusableWebItem.Visible = False
         '
         'pnlBorder3
         '
@@ -428,7 +426,6 @@ Partial Class WADctlItemGeneralProperties
         Me.pnlDataProvider.Name = "pnlDataProvider"
         Me.pnlDataProvider.Size = New System.Drawing.Size(260, 80)
         Me.pnlDataProvider.TabIndex = 125
-        Me.pnlDataProvider.Visible = False
         '
         'pnlBorderDP
         '

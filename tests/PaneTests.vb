@@ -65,6 +65,17 @@ Public Class PaneTests
       Pump(300)
    End Sub
 
+   ''' <summary>The user clicks with the mouse into the middle of the control (the X server gets the events).</summary>
+   Private Shared Sub ClickOn(ByVal iControl As Control)
+      Dim p As Drawing.Point = iControl.PointToScreen(New Drawing.Point(iControl.Width \ 2, iControl.Height \ 2))
+      Dim lMouse As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} sleep 0.3 click 1", p.X, p.Y)) With {.UseShellExecute = False})
+      While Not lMouse.HasExited
+         Application.DoEvents()
+         Thread.Sleep(10)
+      End While
+      Pump(300)
+   End Sub
+
    ''' <summary>The user drops what he drags into the Layout view (the drag's data is on the clipboard too).</summary>
    Private Shared Sub DropInto(ByVal iLayout As WADctlEditViewLayout)
       iLayout.ocxDHTMLEdit.AxCWADMXBrowser21.Drop(CStr(Clipboard.GetData(DataFormats.Html)), 10, 10)
@@ -217,6 +228,24 @@ Public Class PaneTests
          lCombo.SelectedItem = "DP_1"
          Assert.Equal("DP_1", WADsBIXDoc.GetParamValue(Items("ANALYSIS_ITEM").Single, "DATA_PROVIDER_REF"))
          Assert.Equal("Data provider: DP_1", lGeneral.grpDP.Text)
+      Finally
+         Quit(lMain)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub DataProviderNewButtonLiesInThePaneAndItsClickAssignsANewDataProvider()
+      Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Try
+         NewTemplateInLayout(lMain)
+         Insert(lMain, "Analysis")
+         Dim lPane As WADpnlItemPropertiesPane = lMain.ctlProperties
+         Dim lNew As Control = lPane.ctlItemPropGeneral.ctlDPAssignment.btnNew
+         Assert.True(lNew.Visible)
+         Assert.True(lPane.RectangleToScreen(lPane.ClientRectangle).Contains(lNew.RectangleToScreen(lNew.ClientRectangle)))
+         Answer("OK")
+         ClickOn(lNew)
+         Assert.Equal("DP_1", WADsBIXDoc.GetParamValue(Items("ANALYSIS_ITEM").Single, "DATA_PROVIDER_REF"))
       Finally
          Quit(lMain)
       End Try
