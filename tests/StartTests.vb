@@ -60,4 +60,36 @@ Public Class StartTests
       Assert.False(PubSettings.NoHTTPService)
    End Sub
 
+   <Fact>
+   Public Sub AltDoubleClicksOnTheStartPagesPicturesOpenTheCredits()
+      Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Dim lCredits As New List(Of String)
+      Dim lTimer As New Timer With {.Interval = 200}
+      AddHandler lTimer.Tick, Sub()
+                                 For Each lForm As Form In Windows.Forms.Application.OpenForms.OfType(Of WADctlDPDisplay).ToList
+                                    lCredits.Add(lForm.Name)
+                                    lForm.Close()
+                                 Next
+                              End Sub
+      Try
+         Dim lPage As WADfrmMDIInitialSelection = lMain.MdiChildren.OfType(Of WADfrmMDIInitialSelection).Single
+         lTimer.Start()
+         AltDoubleClick(lPage.pctBExWAD, 147, 15, 3)
+         AltDoubleClick(lPage.pctSAPLogo, 29, 15, 1)
+         Assert.Single(lCredits)
+      Finally
+         lTimer.Stop()
+         lMain.Dispose()
+      End Try
+   End Sub
+
+   ''' <summary>The user double-clicks the mouse button at the point of the control while holding Alt (the X server gets the events).</summary>
+   Private Shared Sub AltDoubleClick(ByVal iControl As Control, ByVal iX As Integer, ByVal iY As Integer, ByVal iButton As Integer)
+      Dim p As Drawing.Point = iControl.PointToScreen(New Drawing.Point(iX, iY))
+      Dim lMouse As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} keydown alt click --repeat 2 --delay 100 {2} keyup alt sleep 0.5", p.X, p.Y, iButton)) With {.UseShellExecute = False})
+      While Not lMouse.HasExited
+         Windows.Forms.Application.DoEvents()
+      End While
+   End Sub
+
 End Class
