@@ -12,6 +12,7 @@ Public Class WADExtendedSettings
         initDef()
 
         soDEF.ReadSettingsFromRegistry()
+        common.BExTrace.SetTraceLevel(soDEF.TraceLevel)
     End Sub
 
     Public Overrides Property ErrorUpdateWaitTime() As Integer
