@@ -258,18 +258,19 @@ Friend Class WADdlgSettings
 
 
     ''' <summary>
-    ''' Maps trace level names to 4 (Verbose) down to 0 (Off). An unmatched name only raises Fail,
+    ''' Maps trace level names to their TraceLevel values, 4 (Verbose) down to 0 (Off), which the start
+    ''' sets again. An unmatched name only raises Fail,
     ''' and the function then returns the Integer default 0.
     ''' </summary>
     Private Function ConvertTraveLevelToInteger(ByVal lTraceLevelStr As String) As Integer
         If lTraceLevelStr = "Verbose" Then
             ConvertTraveLevelToInteger = 4
         ElseIf lTraceLevelStr = "Error" Then
-            ConvertTraveLevelToInteger = 3
+            ConvertTraveLevelToInteger = 1
         ElseIf lTraceLevelStr = "Warning" Then
             ConvertTraveLevelToInteger = 2
         ElseIf lTraceLevelStr = "Info" Then
-            ConvertTraveLevelToInteger = 1
+            ConvertTraveLevelToInteger = 3
         ElseIf lTraceLevelStr = "Off" Then
             ConvertTraveLevelToInteger = 0
         Else

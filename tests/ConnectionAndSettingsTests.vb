@@ -58,21 +58,4 @@ Public Class ConnectionAndSettingsTests
       End Try
    End Sub
 
-   <Fact>
-   Public Sub StoredTraceLevelIsInForceAfterTheStartsSettings()
-      WADExtendedSettings.InitSettings()
-      Dim lOld As Integer = PubSettings.AppSettings.TraceLevel
-      Try
-         PubSettings.AppSettings.TraceLevel = TraceLevel.Warning
-         PubSettings.AppSettings.WriteSettingsToRegistry()
-         BExTrace.SetTraceLevel(TraceLevel.Off)
-         WADExtendedSettings.InitSettings()
-         Assert.Equal(TraceLevel.Warning, BExTrace.TrcApp.Level)
-      Finally
-         PubSettings.AppSettings.TraceLevel = lOld
-         PubSettings.AppSettings.WriteSettingsToRegistry()
-         BExTrace.SetTraceLevel(lOld)
-      End Try
-   End Sub
-
 End Class

@@ -286,6 +286,25 @@ Public Class DialogTests
       End Using
    End Sub
 
+   <Fact>
+   Public Sub TraceLevelChosenInTheSettingsIsInForceAfterTheNextStart()
+      WADExtendedSettings.InitSettings()
+      Dim lOld As TraceLevel = BExTrace.TrcApp.Level
+      Try
+         Settings(Sub(d)
+                     d.cmbTrace.SelectedKey = TraceLevel.Error
+                     d.cmdOK.PerformClick()
+                  End Sub)
+         BExTrace.SetTraceLevel(TraceLevel.Off)
+         WADExtendedSettings.InitSettings()
+         Assert.Equal(TraceLevel.Error, BExTrace.TrcApp.Level)
+      Finally
+         PubSettings.AppSettings.TraceLevel = lOld
+         PubSettings.AppSettings.WriteSettingsToRegistry()
+         BExTrace.SetTraceLevel(lOld)
+      End Try
+   End Sub
+
    ''' <summary>A server with two stylesheets in its MIME repository.</summary>
    Private Shared Sub ServerStylesheets()
       Dim lFolder As String = Directory.CreateDirectory(Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "MIME", "StyleSheets")).FullName
