@@ -482,6 +482,13 @@ Public Class WADTemplateController
             ' template between ArrangeTemplate and the save. Returning inside the block
             ' releases the lock.
             SyncLock WebTemplateFactory.CurTemplate.TransActionOperationLock
+                ' As in DoExportTemplate: the view's text goes into the template first; text
+                ' the parser refuses makes the user keep editing (nothing saved) or revert.
+                If Not WebTemplateFactory.CurTemplate.ObtainValidAcceptedXMLState() Then
+                    'Low-level error message in Obtain statefunction
+                    Return False
+                End If
+                System.Windows.Forms.Application.DoEvents()
                 WebTemplateFactory.CurTemplate.ArrangeTemplate()
                 Dim ltmp As Boolean = WADBackendUIServices.DoSaveTemplateInt(WebTemplateFactory.CurTemplate, iSaveAs, WADWindowController.MainForm)
                 If ltmp Then

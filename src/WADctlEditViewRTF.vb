@@ -796,10 +796,36 @@ Public Class WADctlEditViewRTF
         Me.RTFEditVerify()
     End Sub
 
+    ''' <summary>
+    ''' Mono's RichTextBox can leave its caret past the end of its line (after a click right at
+    ''' the end of a line's text, or Up or Down onto it); Return or a typed character there throws
+    ''' inside the control and ends the program. Put anew from its character index, such a caret
+    ''' lands in a later line past that line's start: it goes back to the end of its own line,
+    ''' where it is shown. A caret within its line stays at its place.
+    ''' </summary>
+    Private Sub KeepCaretInItsLine()
+        If ocxRTFHTML.SelectionLength > 0 Then Return
+        Dim lLineStart As Int32 = ocxRTFHTML.GetFirstCharIndexOfCurrentLine()
+        Dim lAt As Int32 = ocxRTFHTML.SelectionStart
+        ocxRTFHTML.Select(lAt, 0)
+        Dim lLaterLineStart As Int32 = ocxRTFHTML.GetFirstCharIndexOfCurrentLine()
+        If lLaterLineStart > lLineStart AndAlso lLaterLineStart < lAt Then
+            ' The end of its line: before its line break, or where its wrapped line goes on.
+            If ocxRTFHTML.Text.Chars(lLaterLineStart - 1) = vbLf Then lLaterLineStart -= 1
+            ocxRTFHTML.Select(lLaterLineStart, 0)
+        End If
+    End Sub
+
+    Private Sub ctlRTFEdit_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles ocxRTFHTML.KeyPress
+        If Not Char.IsControl(eventArgs.KeyChar) Then KeepCaretInItsLine()
+    End Sub
+
     Private Sub ctlRTFEdit_KeyDown( _
     ByVal eventSender As System.Object, _
     ByVal eventArgs As System.Windows.Forms.KeyEventArgs) _
     Handles ocxRTFHTML.KeyDown
+
+        If eventArgs.KeyCode = Keys.Return Then KeepCaretInItsLine()
 
         If GlobalConst.KeyShortCuts.cHelpGlobal.isKey(eventArgs) Then
 
@@ -1127,7 +1153,7 @@ Public Class WADctlEditViewRTF
                     'not valid anymore
                     Return
                 End If
-                ' A string starting with "<" replaces the selection. An empty string deletes
+                ' A string starting with "<" replaces the item's text. An empty string deletes
                 ' it. The text is snapshotted before and after the edit, and RTFRectify then
                 ' reparses and pretty-prints it.
                 If newMDItemString.StartsWith("<") OrElse newMDItemString = String.Empty Then
@@ -1137,8 +1163,10 @@ Public Class WADctlEditViewRTF
                                     wadconst.WADUndoCodes.eUDChange, _
                                     wadconst.WADR3Text.WADText("U12", "Pre Edit via CtxtMenu &1 ", mWADRTFCtxtMenu.currentMDItem.DetailedTagName)) _
                                     )
-                    Dim selStart As Int32 = ocxRTFHTML.SelectionStart
-                    ocxRTFHTML.TextManip.Remove(ocxRTFHTML.SelectionStart, ocxRTFHTML.SelectionLength)
+                    ' The item's range as the menu found it in the text: Mono's SelectionLength
+                    ' counts each line break in it twice.
+                    Dim selStart As Int32 = mWADRTFCtxtMenu.currentMDItem.Start
+                    ocxRTFHTML.TextManip.Remove(selStart, mWADRTFCtxtMenu.currentMDItemString.Length)
                     If newMDItemString <> String.Empty Then
                         ocxRTFHTML.TextManip.Insert(selStart, newMDItemString)
                     End If

@@ -86,31 +86,25 @@ Public Class WADsTextualMDItemEditing
                 End Select
 
             Case "data_provider"
-                ' This branch returns its own compact text on save, skipping the cleanse and
-                ' decanonize steps below.
+                ' A saved data provider goes through the decanonize step below, without the
+                ' cleanse: it is written as the view shows parameters (short only while the
+                ' compact display is on), so its query stays where the program reads it.
                 Select Case WADdlgMaintainDP.MaintainDP(lItemCommand.FirstChild, WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeTextNode)
                     Case WADdlgMaintainDP.MaintainDPDialogResult.ActionAbort
                         Return cCancel
                     Case WADdlgMaintainDP.MaintainDPDialogResult.ActionRemoveAll
                         Return ""
-                    Case WADdlgMaintainDP.MaintainDPDialogResult.ActionSave
-                        'translate back to BindbansuSP
-                        Dim lResultDoc As New BExXMLDoc
-                        lResultDoc.LoadXml(lItemCommand.FirstChild.OuterXml)
-                        Dim lParameterList As New BExXSLTArgumentList
-                        lParameterList.AddFileParam("TAGLISTFILE", Resources.TagListFile.TagListFileLocation)
-                        lResultDoc = lResultDoc.TransformInplaceByRule(rules.Generic2Compact.Rule, lParameterList)
-
-                        Return lResultDoc.OuterXml
                 End Select
             Case Else
                 Log.Trace.Fail("Funny local name!" & lItem.LocalName)
         End Select
 
 
-        ' Reached only by item and command edits; decanonizing reverses the earlier canonize
-        ' step.
-        WADsPrepareParameterSet.CleanseParameterSet(lItemCommand.FirstChild)
+        ' Decanonizing reverses the earlier canonize step; the parameters of an item or command
+        ' that hold their defaults are dropped first.
+        If lItem.LocalName <> "data_provider" Then
+            WADsPrepareParameterSet.CleanseParameterSet(lItemCommand.FirstChild)
+        End If
 
         lScratchDoc = WADsBIXDoc.DeCanonize(lItemCommand.FirstChild)
 

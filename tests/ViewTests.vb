@@ -14,8 +14,8 @@ Public Class ViewTests
       "<p>Text</p><bi:item type=""CHART_ITEM"" name=""CHART_1""><bi:param name=""DATA_PROVIDER_REF"" value=""DP_1"" /><bi:param name=""WIDTH"" value=""300"" /><bi:param name=""HEIGHT"" value=""200"" /></bi:item>" &
       "<bi:item type=""BUTTON_GROUP_ITEM"" name=""BUTTONS""><bi:param name=""ACTION""><bi:instruction><bi:command type=""SET_X""><bi:param name=""X"" value=""1"" /></bi:command></bi:instruction></bi:param></bi:item></body></html></bi:bisp>"
 
-   ''' <summary>The main window with the template ZV (cPage) opened from the server in its window, on the given tab.</summary>
-   Private Shared Function OpenWindow(ByVal iTab As Integer) As WADfrmTemplateMDIWindow
+   ''' <summary>The main window with the template ZV (cPage, or the page given) opened from the server in its window, on the given tab.</summary>
+   Private Shared Function OpenWindow(ByVal iTab As Integer, Optional ByVal iPage As String = cPage) As WADfrmTemplateMDIWindow
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
       ' The user starts once the main window has settled (the start page maximizes itself after 500 ms).
       Dim lSettled As DateTime = DateTime.Now.AddSeconds(1)
@@ -24,7 +24,7 @@ Public Class ViewTests
       End While
       Dim lServer As String = Environment.GetEnvironmentVariable("BEX_SERVER_DIR")
       Directory.CreateDirectory(Path.Combine(lServer, "TEMPLATE"))
-      File.WriteAllText(Path.Combine(lServer, "TEMPLATE", "ZV.txt"), "Text=Sales" & vbLf & vbLf & cPage)
+      File.WriteAllText(Path.Combine(lServer, "TEMPLATE", "ZV.txt"), "Text=Sales" & vbLf & vbLf & iPage)
       BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", iTab)
       Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZV"))
       Dim lWindow As WADfrmTemplateMDIWindow = lMain.MdiChildren.OfType(Of WADfrmTemplateMDIWindow).Single
@@ -298,6 +298,129 @@ Public Class ViewTests
          WADEchoKeyBoardMenu.RaiseRTFRectifyPrettyPrint()
          Assert.Contains("<p>Text</p>" & vbLf & "      <p>More</p>", lEditor.Text.Replace(vbCr, ""))
          Assert.Equal(2, lWindow.MyTemplate.XML.SelectNodes("//*[local-name()='p']").Count)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   ''' <summary>The user acts with the mouse and keyboard (xdotool's commands); the program handles the events meanwhile.</summary>
+   Private Shared Sub UserDoes(ByVal iCommands As String)
+      Dim lUser As Process = Process.Start(New ProcessStartInfo("xdotool", iCommands) With {.UseShellExecute = False})
+      While Not lUser.HasExited
+         Application.DoEvents()
+         Threading.Thread.Sleep(10)
+      End While
+      Dim lSettled As DateTime = DateTime.Now.AddMilliseconds(300)
+      While DateTime.Now < lSettled
+         Application.DoEvents()
+      End While
+   End Sub
+
+   ''' <summary>The point on the screen right at the end of the text before the character iIndex, where the user clicks.</summary>
+   Private Shared Function EndOfText(ByVal iEditor As RichTextBox, ByVal iIndex As Integer) As String
+      Dim lPoint As Drawing.Point = iEditor.PointToScreen(iEditor.GetPositionFromCharIndex(iIndex))
+      Return lPoint.X & " " & (lPoint.Y + 4)
+   End Function
+
+   <Fact>
+   Public Sub XhtmlReturnAndTypingAtTheEndOfAWrappedLineGoInWhereTheCaretIs()
+      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("Revenue", 25)) & "</p>"
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, cPage.Replace("<p>Text</p>", lLong))
+      Dim lFailure As Exception = Nothing
+      Dim lHandler As Threading.ThreadExceptionEventHandler = Sub(s, e) lFailure = If(lFailure, e.Exception)
+      AddHandler Application.ThreadException, lHandler
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lEnd As Integer = lEditor.Text.IndexOf(lLong) + lLong.Length
+         Assert.True(lEditor.GetLineFromCharIndex(lEnd) > lEditor.GetLineFromCharIndex(lEditor.Text.IndexOf(lLong)), "the view shows the line wrapped")
+         lEditor.Focus()
+         UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key End Return")
+         Assert.Null(lFailure)
+         Assert.Contains(lLong & vbLf & vbLf & "      <bi:item", lEditor.Text)
+         Assert.Equal(lEnd + 1, lEditor.SelectionStart)
+         UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key x")
+         Assert.Null(lFailure)
+         Assert.Contains(lLong & "x" & vbLf, lEditor.Text)
+      Finally
+         RemoveHandler Application.ThreadException, lHandler
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub XhtmlContextMenuEditOfAnItemKeepsItsCommandAndTheTextAround()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lBefore As String = lEditor.Text
+         Dim lAction As String = Nothing
+         OnDialog(Of WADdlgMaintainMItem)(Sub(d)
+                                             Dim lLabel As Label = d.ctlMDItemParameter.Controls.OfType(Of Label).Single(Function(l) l.Text = "ACTION")
+                                             lAction = d.ctlMDItemParameter.Controls.Cast(Of Control).Single(Function(c) Not TypeOf c Is Label AndAlso Math.Abs(c.Top - lLabel.Top) < 5).Text
+                                             d.btnOK.PerformClick()
+                                          End Sub)
+         ContextMenuAt(lEditor, "name=""BUTTONS""").Cast(Of MenuItem).First(Function(m) m.Text = "Edit BUTTON_GROUP_ITEM BUTTONS...").PerformClick()
+         Assert.Equal("SET_X", lAction)
+         Assert.Equal(lBefore, lEditor.Text)
+         Assert.Equal("SET_X", CType(lWindow.MyTemplate.XML.SelectSingleNode("//bi:item[@name='BUTTONS']/bi:param[@name='ACTION']/bi:instruction/bi:command", BINamespaceManager.xmlnsmgr), XmlElement).GetAttribute("type"))
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub XhtmlContextMenuEditOfADataProviderKeepsItsQuery()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lBefore As String = lEditor.Text
+         Dim lShown As New List(Of String)
+         For i As Integer = 1 To 2
+            OnDialog(Of WADdlgMaintainDP)(Sub(d)
+                                             lShown.Add(d.txtQueryName.Text)
+                                             d.btnOK.PerformClick()
+                                          End Sub)
+            ContextMenuAt(lEditor, "name=""DP_1""").Cast(Of MenuItem).First(Function(m) m.Text = "Edit QUERY_VIEW_DATA_PROVIDER DP_1...").PerformClick()
+         Next
+         Assert.Equal({"ZQ_SALES", "ZQ_SALES"}, lShown)
+         ' The dialog keeps the query's description (none here) beside it.
+         Assert.Equal(lBefore.Replace("value=""ZQ_SALES"" />", "value=""ZQ_SALES"" text="""" />"), lEditor.Text)
+         Dim lDP As XmlElement = CType(lWindow.MyTemplate.XML.SelectSingleNode("//bi:data_provider[@name='DP_1']", BINamespaceManager.xmlnsmgr), XmlElement)
+         Assert.Equal("ZQ_SALES", New WebDataProvider(lDP).TechnicalName)
+      Finally
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
+   Public Sub XhtmlSaveAndSaveAsOfTextTheParserRefusesAskFirst()
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         Dim lFolder As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "TEMPLATE")
+         Dim lStored As String = File.ReadAllText(Path.Combine(lFolder, "ZV.txt"))
+         Retype(lEditor, "<p>Text</p>", "<p>1 < 2</p>")
+         Dim lAsked As List(Of String) = Answer("Yes")
+         Assert.False(WADTemplateController.DoSaveTemplate())
+         Assert.Single(lAsked)
+         Assert.Equal(lStored, File.ReadAllText(Path.Combine(lFolder, "ZV.txt")))
+         Assert.Contains("<p>1 < 2</p>", lEditor.Text)
+
+         Retype(lEditor, "<p>1 < 2</p>", "<p>One</p>")
+         Assert.True(WADTemplateController.DoSaveTemplate())
+         Assert.Contains("<p>One</p>", File.ReadAllText(Path.Combine(lFolder, "ZV.txt")))
+
+         Retype(lEditor, "<p>One</p>", "<p>1 < 2</p>")
+         lAsked = Answer("No")
+         OnDialog(Of WADBackend.WADdlgObjectOpenSave)(Sub(d)
+                                                         d.txtName.Text = "ZV2"
+                                                         d.btnOK.PerformClick()
+                                                      End Sub)
+         WADTemplateController.DoSaveTemplateAs()
+         Assert.Single(lAsked)
+         ' Reverted to the text the view was opened with.
+         Assert.Contains("<p>Text</p>", File.ReadAllText(Path.Combine(lFolder, "ZV2.txt")))
+         Assert.Contains("<p>Text</p>", lEditor.Text)
       Finally
          Close(lWindow)
       End Try

@@ -81,6 +81,12 @@ Namespace Global.com.sap.bi.et.wad.prop3
                AddHandler lCombo.SelectedIndexChanged, Sub() If lCombo.SelectedIndex >= 0 Then iParam.Value = lEntries(lCombo.SelectedIndex).GetAttribute("value")
                Return lCombo
          End Select
+         Dim lCommands As List(Of String) = (From c As XmlElement In iParam.Owner.SelectNodes("bi:param[@name=" & pageobjects.WebTemplate.XPathLiteral(iParam.Name) & "]/bi:instruction/bi:command", wadconst.BINamespaceManager.xmlnsmgr) Select c.GetAttribute("type")).ToList
+         If lCommands.Count > 0 Then
+            ' A parameter that holds an instruction (as a button's ACTION): its commands are shown
+            ' and kept; the grid has no editor for them.
+            Return New TextBox With {.Text = String.Join(", ", lCommands), .ReadOnly = True}
+         End If
          Dim lText As New TextBox With {.Text = iParam.Value}
          AddHandler lText.Validated, Sub() CommitText(iParam, lText)
          AddHandler lText.KeyDown, Sub(s, e) If e.KeyCode = Keys.Enter Then CommitText(iParam, lText)
