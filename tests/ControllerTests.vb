@@ -331,6 +331,22 @@ Public Class ControllerTests
       Assert.DoesNotContain("bi:", lSource)
    End Sub
 
+   <Fact>
+   Public Sub HelpDocumentationAndPreviewTellWhenTheirProgramCannotStart()
+      PutOnServer("ZT", "Sales")
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZT"))
+      PubSettings.AppSettings.BrowserPath = ServerFile("none")
+      PubSettings.AppSettings.HTMLEditorPath = ServerFile("none")
+      Reply({}, "OK", "OK", "OK")
+      mMain.mnuHelp.PerformClick()
+      WADTemplateController.DoDisplayDocumentation()
+      WADTemplateController.DoExportJSPTemplate()
+      Assert.Equal(3, mAnswered.Count)
+      Assert.StartsWith("The Web browser could not be started for " & RSWAD.Url("help", "ID="), mAnswered(0))
+      Assert.StartsWith("The Web browser could not be started for " & RSWAD.Url("docu", "CLASS=BTMP&OBJECT=ZT"), mAnswered(1))
+      Assert.StartsWith(ServerFile("none") & " could not be started for ", mAnswered(2))
+   End Sub
+
    <Theory>
    <InlineData("Client", "ZX ZB", "B client")>
    <InlineData("Server", "ZB ZC", "B server")>

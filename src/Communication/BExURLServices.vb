@@ -14,16 +14,21 @@ Namespace Global.com.sap.bi.et.Communication
 
       ''' <summary>
       ''' Opens the URL in the browser of the settings (BrowserPath; the system's when empty).
-      ''' ReUseWindow first closes the browser started last, if it still runs.
+      ''' ReUseWindow first closes the browser started last, if it still runs. A browser that can't be
+      ''' started is told to the user.
       ''' </summary>
       Public Shared Sub LaunchWebBrowser(ByVal iURL As String, ByVal iMode As BExURLBrowserMode)
          If iMode = BExURLBrowserMode.ReUseWindow AndAlso mBrowser IsNot Nothing AndAlso Not mBrowser.HasExited Then mBrowser.CloseMainWindow()
          Dim lBrowser As String = wad.wadconst.PubSettings.AppSettings.BrowserPath
-         If lBrowser = "" Then
-            mBrowser = Process.Start(iURL)
-         Else
-            mBrowser = Process.Start(New ProcessStartInfo(lBrowser, """" & iURL & """") With {.UseShellExecute = False})
-         End If
+         Try
+            If lBrowser = "" Then
+               mBrowser = Process.Start(iURL)
+            Else
+               mBrowser = Process.Start(New ProcessStartInfo(lBrowser, """" & iURL & """") With {.UseShellExecute = False})
+            End If
+         Catch ex As ComponentModel.Win32Exception
+            wad.Message.Error(wad.wadconst.WADR3Text.R3Text("ID_WP_WEB_BROWSER", "Web browser"), wad.wadconst.WADR3Text.WADText("B12", "The Web browser could not be started for &1: &2", iURL, ex.Message))
+         End Try
       End Sub
 
       Public Shared Function LaunchBroadcasterForObjectInBrowser(ByVal iType As BExObjectType, ByVal iTechName As String, ByVal iMoreParams As String) As Boolean

@@ -67,12 +67,19 @@ Namespace Global.com.sap.bi.et.common
 
       ''' <summary>
       ''' Starts a program on a file; with iWait it waits up to iTimeoutMS for it to end. The text editor
-      ''' ("notepad") is the one the settings name (HTMLEditorPath), where they name one.
+      ''' ("notepad") is the one the settings name (HTMLEditorPath), where they name one. A program that
+      ''' can't be started is told to the user.
       ''' </summary>
       Public Shared Sub ExecuteBatchFN(ByVal iProgram As String, ByVal iArguments As String, ByVal iWait As Boolean, ByVal iTimeoutMS As Integer)
          Dim lEditor As String = com.sap.bi.et.wad.wadconst.PubSettings.AppSettings.HTMLEditorPath
          If iProgram = "notepad" AndAlso lEditor <> "" Then iProgram = lEditor
-         Dim lProcess As Process = Process.Start(New ProcessStartInfo(iProgram, """" & iArguments & """") With {.UseShellExecute = False})
+         Dim lProcess As Process
+         Try
+            lProcess = Process.Start(New ProcessStartInfo(iProgram, """" & iArguments & """") With {.UseShellExecute = False})
+         Catch ex As ComponentModel.Win32Exception
+            com.sap.bi.et.wad.Message.Error(iProgram, com.sap.bi.et.wad.wadconst.WADR3Text.WADText("B13", "&1 could not be started for &2: &3", iProgram, iArguments, ex.Message))
+            Exit Sub
+         End Try
          If iWait AndAlso lProcess IsNot Nothing Then lProcess.WaitForExit(iTimeoutMS)
       End Sub
 
