@@ -76,7 +76,7 @@ Friend Class WADTemplateManipulator
                     ' User cancel event 
                     Exit For
                 End If
-                ' An empty suggestion means no match, so the name is kept.
+                ' No match gives the name itself, so it is kept.
                 If correctname <> String.Empty AndAlso correctname <> origname Then
                     tmpParam.SetAttribute("name", correctname)
                 End If

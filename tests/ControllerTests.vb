@@ -47,9 +47,9 @@ Public Class ControllerTests
    End Function
 
    ''' <summary>A template on the server as another program left it.</summary>
-   Private Sub PutOnServer(ByVal iTechName As String, ByVal iText As String)
+   Private Sub PutOnServer(ByVal iTechName As String, ByVal iText As String, Optional ByVal iContent As String = cText)
       Directory.CreateDirectory(ServerFile("TEMPLATE"))
-      File.WriteAllText(ServerFile("TEMPLATE/" & iTechName & ".txt"), "Text=" & iText & vbLf & "Owner=OTHER" & vbLf & vbLf & cText)
+      File.WriteAllText(ServerFile("TEMPLATE/" & iTechName & ".txt"), "Text=" & iText & vbLf & "Owner=OTHER" & vbLf & vbLf & iContent)
    End Sub
 
    Private Function TemplateWindows() As List(Of WADfrmTemplateMDIWindow)
@@ -220,6 +220,16 @@ Public Class ControllerTests
       PickFile(ServerFile("zother.html"), 0)
       WADTemplateController.DoExportTemplate()
       Assert.Equal("zother", lImported.TechName)
+   End Sub
+
+   <Fact>
+   Public Sub ExportKeepsAnUnknownBiElement()
+      PutOnServer("ZT", "Sales", cText.Replace("<p>Sales</p>", "<bi:initial_state/>"))
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZT"))
+      TemplateWindows.Single.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      PickFile(ServerFile("zt.html"), 0)
+      WADTemplateController.DoExportTemplate()
+      Assert.Contains("<bi:initial_state />", File.ReadAllText(ServerFile("zt.html")))
    End Sub
 
    <Fact>

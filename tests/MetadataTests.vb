@@ -106,7 +106,7 @@ Public Class MetadataTests
       Assert.Equal("CHART_ITEM", WADsTokenSearch.BestApproximation("CHART_ITEM", Nothing, lCancelled))
       Assert.Equal("ANALYSIS_ITEM", WADsTokenSearch.BestApproximation("ANALYSYS_ITEM", Nothing, lCancelled))
       Assert.Equal("WIDTH", WADsTokenSearch.BestApproximation("width", Nothing, lCancelled))
-      Assert.Equal("", WADsTokenSearch.BestApproximation("NOTHING_LIKE_IT", Nothing, lCancelled))
+      Assert.Equal("NOTHING_LIKE_IT", WADsTokenSearch.BestApproximation("NOTHING_LIKE_IT", Nothing, lCancelled))
       Assert.False(lCancelled)
       ' Equally near to CHART_ITEM and CHART_TYPE: the user is asked for each in turn.
       NewServer()

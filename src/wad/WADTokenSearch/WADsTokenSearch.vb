@@ -8,8 +8,8 @@ Namespace Global.com.sap.bi.et.wad.WADTokenSearch
       ''' <summary>
       ''' The known name nearest to the word: the word itself when the metadata knows it, the one
       ''' name within a few typing errors (one per four letters; case doesn't count, a wrong, missing,
-      ''' extra or swapped letter counts one), "" when there is none. Where several are equally near, the
-      ''' user is asked for each; Cancel sets iCancelled and gives "".
+      ''' extra or swapped letter counts one), the word itself when there is none or the user takes none.
+      ''' Where several are equally near, the user is asked for each; Cancel sets iCancelled and gives "".
       ''' </summary>
       Public Shared Function BestApproximation(ByVal iWord As String, ByVal iOwner As Form, ByRef iCancelled As Boolean) As String
          Dim lNames As List(Of String) = WADcMetadata.getAllNames
@@ -18,7 +18,7 @@ Namespace Global.com.sap.bi.et.wad.WADTokenSearch
          Dim lNear = (From lName As String In lNames
                       Let lDistance As Integer = Distance(iWord.ToUpperInvariant, lName.ToUpperInvariant)
                       Where lDistance <= lLimit Order By lDistance Select lName, lDistance).ToList
-         If lNear.Count = 0 Then Return ""
+         If lNear.Count = 0 Then Return iWord
          Dim lBest As List(Of String) = (From n In lNear Where n.lDistance = lNear(0).lDistance Select n.lName).ToList
          If lBest.Count = 1 Then Return lBest(0)
          For Each lName As String In lBest
@@ -30,7 +30,7 @@ Namespace Global.com.sap.bi.et.wad.WADTokenSearch
                   Return ""
             End Select
          Next
-         Return ""
+         Return iWord
       End Function
 
       ''' <summary>The number of letters to change, insert, delete or swap to turn one word into the other.</summary>
