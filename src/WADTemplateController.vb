@@ -353,7 +353,7 @@ Public Class WADTemplateController
     ''' <summary>
     ''' Loads from the server or a file, then categorizes, registers and activates the template.
     ''' It starts unmodified, with a loading snapshot as the first undo step. Returns Nothing
-    ''' when the source yields no template.
+    ''' when the source yields no template or its JSP conversion is cancelled or fails.
     ''' </summary>
     Private Shared Function LoadTemplate(ByVal iLoadMode As EnumLoadMode, ByVal iFileName As String, ByVal iTechName As String, ByVal iAsLibrary As Boolean, ByVal iEnqueueMode As String, Optional ByVal iAsCopy As Boolean = False, Optional ByVal iForceRawEdit As Boolean = False) As IWebTemplate
         Dim lNewTemplate As IWebTemplate
@@ -390,7 +390,11 @@ Public Class WADTemplateController
             Case IWebTemplate.EnumTemplateType.Undefined
                 Log.Debug.Fail("Categorization failed ", "")
             Case IWebTemplate.EnumTemplateType.JSP
-                WADConvert.OptionalConvertJSPtoBISP(lNewTemplate)
+                ' Cancel or a failed conversion loads nothing; a server load gives its lock back.
+                If WADConvert.OptionalConvertJSPtoBISP(lNewTemplate) = -1 Then
+                    If iLoadMode = EnumLoadMode.BackendLoad Then WADBackendTemplateServices.ReleaseLocks(lNewTemplate)
+                    Return Nothing
+                End If
             Case IWebTemplate.EnumTemplateType.Application, IWebTemplate.EnumTemplateType.NewApplication
             Case IWebTemplate.EnumTemplateType.Library, IWebTemplate.EnumTemplateType.NewLibrary
             Case Else

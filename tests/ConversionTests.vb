@@ -32,6 +32,19 @@ Public Class ConversionTests
    End Sub
 
    <Fact>
+   Public Sub JSPImportAnsweredCancelOpensNoWindow()
+      Dim lMain As com.sap.bi.et.wad.man.WADfrmMainWindow = MainWindowTests.StartMainWindow()
+      Dim lFile As String = Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "zjsp.jsp")
+      File.WriteAllText(lFile, TemplateJSP)
+      Answer("OK", "Cancel")
+      Assert.False(com.sap.bi.et.wad.man.WADTemplateController.DoImportTemplateFromFile(lFile))
+      Application.DoEvents()
+      Assert.Empty(lMain.MdiChildren.OfType(Of com.sap.bi.et.wad.man.WADfrmTemplateMDIWindow))
+      Assert.Null(WebTemplateFactory.FindTemplateByTechName("zjsp"))
+      lMain.Dispose()
+   End Sub
+
+   <Fact>
    Public Sub BrokenInputIsReported()
       Dim lJSP As New J2T.J2TConverterIn10 With {.TextIn = "<html><body><% if (a) {</body></html>"}
       Assert.False(lJSP.Convert(True))
