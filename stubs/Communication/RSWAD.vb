@@ -121,8 +121,14 @@ Namespace com.sap.bi.et.Communication
          Return lValue = "X" OrElse lValue.Split(","c).Contains(iTech.ToUpperInvariant)
       End Function
 
-      ''' <summary>Refuses a change the user may not make or another user's lock prevents.</summary>
+      ''' <summary>Whether the files can hold the name: a blank would split the lines of locks.txt and history.txt.</summary>
+      Private Shared Function Holds(ByVal iTech As String) As Boolean
+         Return Not Regex.IsMatch(iTech, "\s")
+      End Function
+
+      ''' <summary>Refuses a name the files can't hold, and a change the user may not make or another user's lock prevents.</summary>
       Private Shared Function MayChange(ByVal iType As String, ByVal iTech As String, ByVal cMessages As BICS_PROV_T_MESSAGE) As Boolean
+         If Not Holds(iTech) Then Return cMessages.Add("E", "015", "&1 is no valid technical name: it must not contain blanks.", iTech.ToUpperInvariant)
          If Not Authorized(True, iTech) Then Return cMessages.Add("E", "010", "You have no authorization to change &1.", iTech.ToUpperInvariant)
          Dim lOwner As String = LockOwner(iType, iTech)
          If lOwner <> "" Then Return cMessages.Add("E", "011", "&1 is locked by user &2.", iTech.ToUpperInvariant, lOwner)
@@ -176,11 +182,12 @@ Namespace com.sap.bi.et.Communication
 
       ''' <summary>
       ''' Locks the object for the user in mode "X" or "E" (change), which another user's lock of any
-      ''' mode prevents, or "S" (display), which always succeeds.
+      ''' mode prevents, or "S" (display), which always succeeds. A name the files can't hold gets no
+      ''' lock line (no object can be stored under it; the write refuses it).
       ''' </summary>
       Public Shared Function Enqueue(ByVal iType As String, ByVal iTech As String, ByVal iMode As String) As Boolean
          If iMode <> "S" AndAlso LockOwner(iType, iTech) <> "" Then Return False
-         If Not Locks(iType, iTech).Any(Function(p) p(2) = iMode AndAlso p(3) = Connection.User) Then AppendLine("locks.txt", iType.ToUpperInvariant, iTech.ToUpperInvariant, iMode, Connection.User)
+         If Holds(iTech) AndAlso Not Locks(iType, iTech).Any(Function(p) p(2) = iMode AndAlso p(3) = Connection.User) Then AppendLine("locks.txt", iType.ToUpperInvariant, iTech.ToUpperInvariant, iMode, Connection.User)
          Return True
       End Function
 
