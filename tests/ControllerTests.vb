@@ -47,9 +47,9 @@ Public Class ControllerTests
    End Function
 
    ''' <summary>A template on the server as another program left it.</summary>
-   Private Sub PutOnServer(ByVal iTechName As String, ByVal iText As String)
+   Private Sub PutOnServer(ByVal iTechName As String, ByVal iText As String, Optional ByVal iContent As String = cText)
       Directory.CreateDirectory(ServerFile("TEMPLATE"))
-      File.WriteAllText(ServerFile("TEMPLATE/" & iTechName & ".txt"), "Text=" & iText & vbLf & "Owner=OTHER" & vbLf & vbLf & cText)
+      File.WriteAllText(ServerFile("TEMPLATE/" & iTechName & ".txt"), "Text=" & iText & vbLf & "Owner=OTHER" & vbLf & vbLf & iContent)
    End Sub
 
    Private Function TemplateWindows() As List(Of WADfrmTemplateMDIWindow)
@@ -223,6 +223,16 @@ Public Class ControllerTests
    End Sub
 
    <Fact>
+   Public Sub ExportKeepsAnUnknownBiElement()
+      PutOnServer("ZT", "Sales", cText.Replace("<p>Sales</p>", "<bi:initial_state/>"))
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZT"))
+      TemplateWindows.Single.SelectTab(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      PickFile(ServerFile("zt.html"), 0)
+      WADTemplateController.DoExportTemplate()
+      Assert.Contains("<bi:initial_state />", File.ReadAllText(ServerFile("zt.html")))
+   End Sub
+
+   <Fact>
    Public Sub UploadAFileAndDownloadATemplate()
       File.WriteAllText(ServerFile("page.html"), cText)
       PickFile(ServerFile("page.html"), 0)
@@ -329,6 +339,22 @@ Public Class ControllerTests
       Dim lSource As String = File.ReadAllText(File.ReadAllText(ServerFile("editor.log")).Trim)
       Assert.Contains("<div id=""B1"" class=""BUTTON_GROUP_ITEM"">", lSource)
       Assert.DoesNotContain("bi:", lSource)
+   End Sub
+
+   <Fact>
+   Public Sub HelpDocumentationAndPreviewTellWhenTheirProgramCannotStart()
+      PutOnServer("ZT", "Sales")
+      Assert.True(WADTemplateController.DoLoadTemplateFromBW("ZT"))
+      PubSettings.AppSettings.BrowserPath = ServerFile("none")
+      PubSettings.AppSettings.HTMLEditorPath = ServerFile("none")
+      Reply({}, "OK", "OK", "OK")
+      mMain.mnuHelp.PerformClick()
+      WADTemplateController.DoDisplayDocumentation()
+      WADTemplateController.DoExportJSPTemplate()
+      Assert.Equal(3, mAnswered.Count)
+      Assert.StartsWith("The Web browser could not be started for " & RSWAD.Url("help", "ID="), mAnswered(0))
+      Assert.StartsWith("The Web browser could not be started for " & RSWAD.Url("docu", "CLASS=BTMP&OBJECT=ZT"), mAnswered(1))
+      Assert.StartsWith(ServerFile("none") & " could not be started for ", mAnswered(2))
    End Sub
 
    <Theory>
