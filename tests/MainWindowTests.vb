@@ -305,11 +305,7 @@ Public Class MainWindowTests
       Assert.False(lEditor.PreProcessMessage(Windows.Forms.Message.Create(lEditor.Handle, &H100, New IntPtr(Keys.F8), IntPtr.Zero)))
       lEditor.Focus()
       Dim lPoint As Drawing.Point = lEditor.PointToScreen(New Drawing.Point(20, 20))
-      Dim lKeys As Process = Process.Start("xdotool", "mousemove " & lPoint.X & " " & lPoint.Y & " sleep 0.3 key F8 sleep 0.5")
-      While Not lKeys.HasExited
-         Application.DoEvents()
-      End While
-      Application.DoEvents()
+      UserDoes("mousemove " & lPoint.X & " " & lPoint.Y & " sleep 0.3 key F8")
       Assert.StartsWith("<bi:item type=""TEMPLATE_PARAMETERS""", lEditor.SelectedText)
    End Sub
 

@@ -57,23 +57,13 @@ Public Class PaneTests
    ''' <summary>The user drags with the mouse from the point of the control (the X server gets the events).</summary>
    Private Shared Sub DragFrom(ByVal iControl As Control, ByVal iPoint As Drawing.Point)
       Dim p As Drawing.Point = iControl.PointToScreen(iPoint)
-      Dim lMouse As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} sleep 0.3 mousedown 1 sleep 0.3 mousemove {2} {1} sleep 0.3 mousemove {3} {1} sleep 0.3 mouseup 1", p.X, p.Y, p.X + 20, p.X + 40)) With {.UseShellExecute = False})
-      While Not lMouse.HasExited
-         Application.DoEvents()
-         Thread.Sleep(10)
-      End While
-      Pump(300)
+      UserDoes(String.Format("mousemove {0} {1} sleep 0.3 mousedown 1 sleep 0.3 mousemove {2} {1} sleep 0.3 mousemove {3} {1} sleep 0.3 mouseup 1", p.X, p.Y, p.X + 20, p.X + 40))
    End Sub
 
    ''' <summary>The user clicks with the mouse into the middle of the control (the X server gets the events).</summary>
    Private Shared Sub ClickOn(ByVal iControl As Control)
       Dim p As Drawing.Point = iControl.PointToScreen(New Drawing.Point(iControl.Width \ 2, iControl.Height \ 2))
-      Dim lMouse As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} sleep 0.3 click 1", p.X, p.Y)) With {.UseShellExecute = False})
-      While Not lMouse.HasExited
-         Application.DoEvents()
-         Thread.Sleep(10)
-      End While
-      Pump(300)
+      UserDoes(String.Format("mousemove {0} {1} sleep 0.3 click 1", p.X, p.Y))
    End Sub
 
    ''' <summary>The user drops what he drags into the Layout view (the drag's data is on the clipboard too).</summary>

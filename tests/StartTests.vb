@@ -86,10 +86,7 @@ Public Class StartTests
    ''' <summary>The user double-clicks the mouse button at the point of the control while holding Alt (the X server gets the events).</summary>
    Private Shared Sub AltDoubleClick(ByVal iControl As Control, ByVal iX As Integer, ByVal iY As Integer, ByVal iButton As Integer)
       Dim p As Drawing.Point = iControl.PointToScreen(New Drawing.Point(iX, iY))
-      Dim lMouse As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} keydown alt click --repeat 2 --delay 100 {2} keyup alt sleep 0.5", p.X, p.Y, iButton)) With {.UseShellExecute = False})
-      While Not lMouse.HasExited
-         Windows.Forms.Application.DoEvents()
-      End While
+      UserDoes(String.Format("mousemove {0} {1} keydown alt click --repeat 2 --delay 100 {2} keyup alt sleep 0.5", p.X, p.Y, iButton))
    End Sub
 
 End Class

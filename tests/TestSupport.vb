@@ -28,6 +28,20 @@ Public Module TestSupport
       Return lFolder
    End Function
 
+   ''' <summary>The user acts with the mouse and keyboard (xdotool's commands); the program handles the events meanwhile.</summary>
+   Public Sub UserDoes(ByVal iCommands As String)
+      Dim lUser As Process = Process.Start(New ProcessStartInfo("xdotool", iCommands) With {.UseShellExecute = False})
+      While Not lUser.HasExited
+         Application.DoEvents()
+         Threading.Thread.Sleep(10)
+      End While
+      Dim lSettled As DateTime = DateTime.Now.AddMilliseconds(300)
+      While DateTime.Now < lSettled
+         Application.DoEvents()
+         Threading.Thread.Sleep(10)
+      End While
+   End Sub
+
    ''' <summary>
    ''' Answers the next dialogs as a user would: for each answer, waits for a form with a button
    ''' of that text and clicks it. The list gets the titles of the dialogs answered.

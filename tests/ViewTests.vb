@@ -303,19 +303,6 @@ Public Class ViewTests
       End Try
    End Sub
 
-   ''' <summary>The user acts with the mouse and keyboard (xdotool's commands); the program handles the events meanwhile.</summary>
-   Private Shared Sub UserDoes(ByVal iCommands As String)
-      Dim lUser As Process = Process.Start(New ProcessStartInfo("xdotool", iCommands) With {.UseShellExecute = False})
-      While Not lUser.HasExited
-         Application.DoEvents()
-         Threading.Thread.Sleep(10)
-      End While
-      Dim lSettled As DateTime = DateTime.Now.AddMilliseconds(300)
-      While DateTime.Now < lSettled
-         Application.DoEvents()
-      End While
-   End Sub
-
    ''' <summary>The point on the screen right at the end of the text before the character iIndex, where the user clicks.</summary>
    Private Shared Function EndOfText(ByVal iEditor As RichTextBox, ByVal iIndex As Integer) As String
       Dim lPoint As Drawing.Point = iEditor.PointToScreen(iEditor.GetPositionFromCharIndex(iIndex))
