@@ -14,7 +14,8 @@ Public Class MainWindowTests
       NewServer(iSettings)
       WADExtendedSettings.InitSettings()
       WADMainModule.Init()
-      Dim lMain As New WADfrmMainWindow
+      ' At the screen's corner, so that the X server's clicks (xdotool) reach all of it.
+      Dim lMain As New WADfrmMainWindow With {.StartPosition = FormStartPosition.Manual, .Location = Drawing.Point.Empty}
       lMain.Show()
       Application.DoEvents()
       Return lMain
