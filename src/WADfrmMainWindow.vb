@@ -99,7 +99,8 @@ Public Class WADfrmMainWindow
 
    ''' <summary>
    ''' While a window is maximized, Mono shows a copy of the menu that it made once for that window;
-   ''' the copy gets the items' state as it is now (the Window menu's list fills itself).
+   ''' the copy gets the items' state and the recent templates as they are now (the Window menu's
+   ''' list fills itself).
    ''' </summary>
    Private Sub UpdateShownMenu()
       Dim lShown As Menu = TryCast(GetType(Form).GetProperty("ActiveMenu", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(Me), Menu)
@@ -114,6 +115,11 @@ Public Class WADfrmMainWindow
       iTo.Enabled = iFrom.Enabled
       iTo.Checked = iFrom.Checked
       If iFrom.MdiList Then Exit Sub
+      ' Items added after the copy was made (the File menu's recent templates) are copied anew.
+      If Not iFrom.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text).SequenceEqual(iTo.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text)) Then
+         iTo.MenuItems.Clear()
+         iTo.MenuItems.AddRange(iFrom.MenuItems.Cast(Of MenuItem).Select(Function(m) m.CloneMenu).ToArray)
+      End If
       For lIndex As Integer = 0 To Math.Min(iFrom.MenuItems.Count, iTo.MenuItems.Count) - 1
          CopyMenuState(iFrom.MenuItems(lIndex), iTo.MenuItems(lIndex))
       Next
@@ -145,6 +151,7 @@ Public Class WADfrmMainWindow
          Dim lRowToOpen As BExOHdtsOpenHistory.dtaBExOHRow = lRow
          mnuFile.MenuItems.Add(lStart + lIndex - 1, New MenuItem("&" & lIndex & " " & BExTextServices.DisplayText(lRow.TECHNAME, lRow.DESCRIPTION), Sub() BExOpenHistory.RaiseSelectOpenEntry(lRowToOpen)))
       Next
+      UpdateShownMenu()
    End Sub
 
    ''' <summary>Shows the start page's list of recent templates again.</summary>
@@ -215,8 +222,9 @@ Public Class WADfrmMainWindow
       UpdateMenus()
    End Sub
 
-   ''' <summary>The template of the window the user brings to the front becomes the current one (Mono raises no Activated for an MDI child).</summary>
+   ''' <summary>The template of the window the user brings to the front becomes the current one (Mono raises no Activated for an MDI child); the menu shown for that window is brought up to date.</summary>
    Private Sub WADfrmMainWindow_MdiChildActivate(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MdiChildActivate
+      UpdateShownMenu()
       Dim lWindow As WADfrmTemplateMDIWindow = TryCast(ActiveMdiChild, WADfrmTemplateMDIWindow)
       If lWindow Is Nothing OrElse lWindow.MyTemplate Is Nothing Then Exit Sub
       WADWindowController.ActiveTemplateForm = lWindow

@@ -297,6 +297,25 @@ Public Class MainWindowTests
    End Sub
 
    <Fact>
+   Public Sub TheFileMenuOfTheMaximizedWindowListsTheStartPagesRecentTemplatesAndOpensThem()
+      mMain = StartMainWindow()
+      ServerTemplate("ZOLD")
+      ServerTemplate("ZNEW")
+      com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Server")
+      Try
+         WADTemplateController.DoLoadTemplateFromBW("ZOLD")
+         Assert.Equal(FormWindowState.Maximized, TemplateWindows.Single.WindowState)
+         Dim lRows As List(Of String) = AllControls(StartPage).OfType(Of HistorySelectionLabel).OrderBy(Function(r) r.Top).Select(Function(r) CType(r.Tag, com.sap.bi.et.common.BExOH.BExOHdtsOpenHistory.dtaBExOHRow).TECHNAME).ToList
+         Assert.Equal({"ZOLD", "ZNEW"}, lRows)
+         Assert.Contains("ZOLD", ShownItem("File", "1 ").Text)
+         ShownItem("File", "2 ").PerformClick()
+         Assert.Equal("ZNEW", CType(mMain.ActiveMdiChild, WADfrmTemplateMDIWindow).MyTemplate.TechName)
+      Finally
+         com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Mixed")
+      End Try
+   End Sub
+
+   <Fact>
    Public Sub F8GoesToTheNextItemInTheXhtmlView()
       mMain = StartMainWindow()
       com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
