@@ -316,6 +316,22 @@ Public Class MainWindowTests
    End Sub
 
    <Fact>
+   Public Sub AnItemInsertedInTheXhtmlViewIsNamedWhenItsTextIsTaken()
+      mMain = StartMainWindow()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      WADTemplateController.CreateNewBlankTemplate()
+      Dim lEditor As RichTextBox = TemplateWindows.Single.ctlRTF.ocxRTFHTML
+      lEditor.Select(lEditor.Text.IndexOf("</body>"), 0)
+      ShownItem("Insert", "Standard", "Chart").PerformClick()
+      Assert.Contains("name=""??""", lEditor.Text)
+      AnswerObjectDialog("ZNAMED")
+      ShownItem("File", "Save").PerformClick()
+      Dim lSaved As String = File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("BEX_SERVER_DIR"), "TEMPLATE", "ZNAMED.txt"))
+      Assert.Contains("name=""CHART_1""", lSaved)
+      Assert.DoesNotContain("??", lSaved)
+   End Sub
+
+   <Fact>
    Public Sub F8GoesToTheNextItemInTheXhtmlView()
       mMain = StartMainWindow()
       com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)

@@ -361,7 +361,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
 
       ''' <summary>
       ''' Loads parsed template text as the document (written short when iCompact); iPreprocess may
-      ''' correct it first. Text that is no XML leaves the document as it is, marks the state invalid
+      ''' correct it first, and items named "??" get a name. Text that is no XML leaves the document as it is, marks the state invalid
       ''' and is reported (in a message unless on another thread).
       ''' </summary>
       Public Function TryLoadTemplateString(ByVal iShowMessageOnly As Boolean, ByVal iCompact As Boolean, ByVal iXml As String, ByVal iDifferentThread As Boolean, ByVal iTraceFolder As String, ByVal iPreprocess As DelegXMLPreprocess) As Boolean
@@ -386,6 +386,10 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
             iPreprocess(lDoc, lIgnoreAll)
          End If
          SetDocument(lDoc)
+         ' An item inserted as text keeps its placeholder name ("??") until here.
+         For Each lItem As XmlElement In mXML.SelectNodes("//bi:item[@name='??']", BINamespaceManager.xmlnsmgr).Cast(Of XmlElement).ToList
+            CreateUniqueSensefulItemOrDpName(lItem)
+         Next
          SetTemplateStateValidXML()
          Return True
       End Function
