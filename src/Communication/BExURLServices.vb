@@ -18,7 +18,13 @@ Namespace Global.com.sap.bi.et.Communication
       ''' started is told to the user.
       ''' </summary>
       Public Shared Sub LaunchWebBrowser(ByVal iURL As String, ByVal iMode As BExURLBrowserMode)
-         If iMode = BExURLBrowserMode.ReUseWindow AndAlso mBrowser IsNot Nothing AndAlso Not mBrowser.HasExited Then mBrowser.CloseMainWindow()
+         If iMode = BExURLBrowserMode.ReUseWindow AndAlso mBrowser IsNot Nothing AndAlso Not mBrowser.HasExited Then
+            Try
+               mBrowser.CloseMainWindow()
+            Catch ex As InvalidOperationException
+               ' It ended after HasExited was asked.
+            End Try
+         End If
          Dim lBrowser As String = wad.wadconst.PubSettings.AppSettings.BrowserPath
          Try
             If lBrowser = "" Then
