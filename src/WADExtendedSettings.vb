@@ -13,6 +13,7 @@ Public Class WADExtendedSettings
 
         soDEF.ReadSettingsFromRegistry()
         common.BExTrace.SetTraceLevel(soDEF.TraceLevel)
+        WADdlgSettings.SetLogTraceLevel(CType(soDEF.TraceLevel, TraceLevel).ToString)
     End Sub
 
     Public Overrides Property ErrorUpdateWaitTime() As Integer

@@ -226,20 +226,7 @@ Friend Class WADdlgSettings
                 Dim lTraceLevelStr As String = cmbTrace.SelectedKey.ToString()
                 .TraceLevel = ConvertTraveLevelToInteger(lTraceLevelStr)
 
-                Select Case lTraceLevelStr.ToLower()
-                    Case "verbose"
-                        Log.TraceLevel = Log.Level.All
-                    Case "error"
-                        Log.TraceLevel = Log.Level.Error
-                    Case "warning"
-                        Log.TraceLevel = Log.Level.Warning
-                    Case "info"
-                        Log.TraceLevel = Log.Level.Information
-                    Case "off"
-                        Log.TraceLevel = Log.Level.Off
-                    Case Else
-                        Log.Debug.Fail("not a level", "")
-                End Select
+                SetLogTraceLevel(lTraceLevelStr)
 
                 UpdateErrorWaitTime(PubSettings.AppSettings)
 
@@ -256,6 +243,24 @@ Friend Class WADdlgSettings
 
     End Sub
 
+
+    ''' <summary>Sets the log's level after the trace level's name (the start does so for the stored level).</summary>
+    Friend Shared Sub SetLogTraceLevel(ByVal lTraceLevelStr As String)
+        Select Case lTraceLevelStr.ToLower()
+            Case "verbose"
+                Log.TraceLevel = Log.Level.All
+            Case "error"
+                Log.TraceLevel = Log.Level.Error
+            Case "warning"
+                Log.TraceLevel = Log.Level.Warning
+            Case "info"
+                Log.TraceLevel = Log.Level.Information
+            Case "off"
+                Log.TraceLevel = Log.Level.Off
+            Case Else
+                Log.Debug.Fail("not a level", "")
+        End Select
+    End Sub
 
     ''' <summary>
     ''' Maps trace level names to their TraceLevel values, 4 (Verbose) down to 0 (Off), which the start

@@ -37,6 +37,31 @@ Public Class StartTests
    End Sub
 
    <Fact>
+   Public Sub TheStartCleansUpOlderTracesAndTracesAtTheStoredLevel()
+      NewServer()
+      WADExtendedSettings.InitSettings()
+      Dim lOlder As String = Path.Combine(Path.GetTempPath(), "BExTrace", "WAD_older.trc")
+      Directory.CreateDirectory(Path.GetDirectoryName(lOlder))
+      File.WriteAllText(lOlder, "")
+      PubSettings.AppSettings.TraceLevel = TraceLevel.Info
+      PubSettings.AppSettings.CleanUpTrace = True
+      PubSettings.AppSettings.WriteSettingsToRegistry()
+      Try
+         WADExtendedSettings.InitSettings()
+         Assert.True(WADMainModule.Init())
+         Assert.False(File.Exists(lOlder))
+         Using lTrace As New StreamReader(New FileStream(Directory.GetFiles(Path.GetDirectoryName(lOlder)).Single, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Assert.Contains("Init Start", lTrace.ReadToEnd)
+         End Using
+         Assert.Equal(com.sap.bi.et.common.appl.Log.Level.Information, com.sap.bi.et.common.appl.Log.TraceLevel)
+      Finally
+         PubSettings.AppSettings.TraceLevel = TraceLevel.Off
+         PubSettings.AppSettings.WriteSettingsToRegistry()
+         WADExtendedSettings.InitSettings()
+      End Try
+   End Sub
+
+   <Fact>
    Public Sub NoHttpAnsweredNoGoesOnWithoutHttp()
       NewServer("HTTP=")
       WADExtendedSettings.InitSettings()

@@ -83,17 +83,19 @@ Namespace Global.com.sap.bi.et.common
          If iWait AndAlso lProcess IsNot Nothing Then lProcess.WaitForExit(iTimeoutMS)
       End Sub
 
+      ''' <summary>Deletes the older traces; the one this run writes stays (Windows can't delete an open file, Mono would).</summary>
       Public Shared Sub CleanUpTraceDirectory()
-         CleanUpDirectory(TraceDirectory)
+         CleanUpDirectory(TraceDirectory, BExTrace.FileName)
       End Sub
 
       Public Shared Sub CleanUpScratchDirectory()
          CleanUpDirectory(ScratchDirectory)
       End Sub
 
-      Private Shared Sub CleanUpDirectory(ByVal iFolder As String)
+      Private Shared Sub CleanUpDirectory(ByVal iFolder As String, Optional ByVal iKeep As String = Nothing)
          If Not Directory.Exists(iFolder) Then Exit Sub
          For Each lEntry As String In Directory.GetFileSystemEntries(iFolder)
+            If Path.GetFullPath(lEntry) = iKeep Then Continue For
             Try
                If Directory.Exists(lEntry) Then Directory.Delete(lEntry, True) Else File.Delete(lEntry)
             Catch ex As IOException

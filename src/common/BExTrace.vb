@@ -25,6 +25,13 @@ Namespace Global.com.sap.bi.et.common
          SetTraceLevel(iLevel)
       End Sub
 
+      ''' <summary>The trace file open now; Nothing while none is.</summary>
+      Friend Shared ReadOnly Property FileName() As String
+         Get
+            Return TryCast(mWriter?.BaseStream, FileStream)?.Name
+         End Get
+      End Property
+
       Public Shared Sub SetTraceLevel(ByVal iLevel As Integer)
          TrcApp.Level = CType(iLevel, TraceLevel)
       End Sub
