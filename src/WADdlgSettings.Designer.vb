@@ -748,7 +748,7 @@ Partial Friend Class WADdlgSettings
         Me.grpDirectories.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.grpDirectories.Location = New System.Drawing.Point(20, 60)
         Me.grpDirectories.Name = "grpDirectories"
-        Me.grpDirectories.Size = New System.Drawing.Size(764, 55)
+        Me.grpDirectories.Size = New System.Drawing.Size(541, 55)
         Me.grpDirectories.TabIndex = 6
         Me.grpDirectories.TabStop = False
         Me.grpDirectories.Text = "grpDirectories"
@@ -767,7 +767,7 @@ Partial Friend Class WADdlgSettings
         Me.edtBrowserPath.MaxLength = 0
         Me.edtBrowserPath.Name = "edtBrowserPath"
         Me.edtBrowserPath.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.edtBrowserPath.Size = New System.Drawing.Size(514, 21)
+        Me.edtBrowserPath.Size = New System.Drawing.Size(291, 21)
         Me.edtBrowserPath.TabIndex = 9
         Me.edtBrowserPath.Text = ""
         '
@@ -797,7 +797,7 @@ Partial Friend Class WADdlgSettings
         Me.cmdBrowserPath.ForeColor = System.Drawing.SystemColors.ControlText
         Me.cmdBrowserPath.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.cmdBrowserPath.IsMouseDown = False
-        Me.cmdBrowserPath.Location = New System.Drawing.Point(734, 24)
+        Me.cmdBrowserPath.Location = New System.Drawing.Point(511, 24)
         Me.cmdBrowserPath.Name = "cmdBrowserPath"
         Me.cmdBrowserPath.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.cmdBrowserPath.Size = New System.Drawing.Size(21, 21)
