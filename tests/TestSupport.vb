@@ -75,6 +75,8 @@ Public Module TestSupport
    Public Function StartProgram(ByVal iServer As String) As Process
       Dim lInfo As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "comsapbietwadman.exe") & """") With {.UseShellExecute = False}
       lInfo.EnvironmentVariables("BEX_SERVER_DIR") = iServer
+      ' Its trace and scratch folders lie in the server's folder: its start cleans up no trace of the tests.
+      lInfo.EnvironmentVariables("TMPDIR") = iServer
       lInfo.EnvironmentVariables("MONO_IOMAP") = "all"
       Return Process.Start(lInfo)
    End Function
