@@ -81,6 +81,14 @@ Public Class MainWindowTests
       Return CType(lMenu, MenuItem)
    End Function
 
+   ''' <summary>The main window with a new blank template shown in the XHTML view: that view's editor.</summary>
+   Private Function NewTemplateInTheXhtmlView() As RichTextBox
+      mMain = StartMainWindow()
+      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
+      WADTemplateController.CreateNewBlankTemplate()
+      Return TemplateWindows.Single.ctlRTF.ocxRTFHTML
+   End Function
+
    Private Function Link(ByVal iName As String) As LinkLabel
       Return AllControls(StartPage).OfType(Of LinkLabel).First(Function(l) l.Name = iName)
    End Function
@@ -317,10 +325,7 @@ Public Class MainWindowTests
 
    <Fact>
    Public Sub AnItemInsertedInTheXhtmlViewIsNamedWhenItsTextIsTaken()
-      mMain = StartMainWindow()
-      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
-      WADTemplateController.CreateNewBlankTemplate()
-      Dim lEditor As RichTextBox = TemplateWindows.Single.ctlRTF.ocxRTFHTML
+      Dim lEditor As RichTextBox = NewTemplateInTheXhtmlView()
       lEditor.Select(lEditor.Text.IndexOf("</body>"), 0)
       ShownItem("Insert", "Standard", "Chart").PerformClick()
       Assert.Contains("name=""??""", lEditor.Text)
@@ -333,10 +338,7 @@ Public Class MainWindowTests
 
    <Fact>
    Public Sub F8GoesToTheNextItemInTheXhtmlView()
-      mMain = StartMainWindow()
-      com.sap.bi.et.common.BExRegistryServices.RegistrySetInt("WAD", "MDIINITIALTAB", GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
-      WADTemplateController.CreateNewBlankTemplate()
-      Dim lEditor As RichTextBox = TemplateWindows.Single.ctlRTF.ocxRTFHTML
+      Dim lEditor As RichTextBox = NewTemplateInTheXhtmlView()
       ' The program's message loop offers a key to the menus' shortcuts before the control gets it.
       Assert.False(lEditor.PreProcessMessage(Windows.Forms.Message.Create(lEditor.Handle, &H100, New IntPtr(Keys.F8), IntPtr.Zero)))
       lEditor.Focus()
