@@ -361,8 +361,8 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
 
       ''' <summary>
       ''' Loads parsed template text as the document (written short when iCompact); iPreprocess may
-      ''' correct it first, and items named "??" get a name. Text that is no XML leaves the document as it is, marks the state invalid
-      ''' and is reported (in a message unless on another thread).
+      ''' correct it first, and items named "??" get a name. Text that is no XML leaves the document
+      ''' as it is, marks the state invalid and is reported (in a message unless on another thread).
       ''' </summary>
       Public Function TryLoadTemplateString(ByVal iShowMessageOnly As Boolean, ByVal iCompact As Boolean, ByVal iXml As String, ByVal iDifferentThread As Boolean, ByVal iTraceFolder As String, ByVal iPreprocess As DelegXMLPreprocess) As Boolean
          mText = iXml
