@@ -335,6 +335,35 @@ Public Class ViewTests
    End Sub
 
    <Fact>
+   Public Sub XhtmlAnItemInsertedWhereItsLineThenWrapsGoesInAtTheCaretAndReturnFollowsIt()
+      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("ab", 100)) & "</p>"
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, cPage.Replace("<p>Text</p>", lLong))
+      Dim lFailure As Exception = Nothing
+      Dim lHandler As Threading.ThreadExceptionEventHandler = Sub(s, e) lFailure = If(lFailure, e.Exception)
+      AddHandler Application.ThreadException, lHandler
+      Try
+         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
+         ' The caret behind the last word of the line's first row: the item makes that word wrap.
+         Dim lStart As Integer = lEditor.Text.IndexOf(lLong), lAt As Integer = lStart
+         While lEditor.GetLineFromCharIndex(lAt + 1) = lEditor.GetLineFromCharIndex(lStart)
+            lAt += 1
+         End While
+         Dim lBefore As String = lEditor.Text
+         lEditor.Focus()
+         lEditor.Select(lAt, 0)
+         WADTemplateManipulator.CreateItem("CHART_ITEM")
+         Dim lItem As String = lEditor.Text.Substring(lAt, lEditor.TextLength - lBefore.Length)
+         Assert.StartsWith("<bi:item type=""CHART_ITEM""", lItem)
+         UserDoes("mousemove " & EndOfText(lEditor, lStart) & " key Return")
+         Assert.Null(lFailure)
+         Assert.Equal(lBefore.Insert(lAt, lItem & vbLf), lEditor.Text)
+      Finally
+         RemoveHandler Application.ThreadException, lHandler
+         Close(lWindow)
+      End Try
+   End Sub
+
+   <Fact>
    Public Sub XhtmlContextMenuEditOfAnItemKeepsItsCommandAndTheTextAround()
       Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF)
       Try

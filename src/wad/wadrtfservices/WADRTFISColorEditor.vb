@@ -162,9 +162,15 @@ Namespace Global.com.sap.bi.et.wad.wadrtfservices
          Copy()
       End Sub
 
-      ''' <summary>Pastes the clipboard's text without its formatting.</summary>
+      ''' <summary>
+      ''' Pastes the clipboard's text without its formatting. It goes in unwrapped and the lines wrap
+      ''' after it: Mono's RichTextBox loses its caret when a line wraps while text goes in.
+      ''' </summary>
       Public Sub ExecutePaste()
-         If Clipboard.ContainsText Then SelectedText = Clipboard.GetText
+         If Not Clipboard.ContainsText Then Return
+         WordWrap = False
+         SelectedText = Clipboard.GetText
+         WordWrap = True
       End Sub
 
       ''' <summary>Deletes the selection, or the character after the caret when nothing is selected.</summary>
