@@ -275,7 +275,7 @@ Partial Public Class WADfrmMDIInitialSelection
         End If
     End Sub
 
-    Private Sub WADfrmMDIInitialSelection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Friend Sub WADfrmMDIInitialSelection_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' While the start page is active, no template form is treated as the current one.
         pageobjects.WebTemplateFactory.ActivateTemplateIfNotCurrent(Nothing)
         WADWindowController.ActiveTemplateForm = Nothing

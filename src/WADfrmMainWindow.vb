@@ -222,9 +222,10 @@ Public Class WADfrmMainWindow
       UpdateMenus()
    End Sub
 
-   ''' <summary>The template of the window the user brings to the front becomes the current one (Mono raises no Activated for an MDI child); the menu shown for that window is brought up to date.</summary>
+   ''' <summary>The template of the window the user brings to the front becomes the current one, and none while the start page is in front (Mono raises no Activated for an MDI child); the menu shown for that window is brought up to date.</summary>
    Private Sub WADfrmMainWindow_MdiChildActivate(ByVal sender As Object, ByVal e As EventArgs) Handles Me.MdiChildActivate
       UpdateShownMenu()
+      If ActiveMdiChild Is mStartPage AndAlso WADWindowController.ActiveTemplateForm IsNot Nothing Then mStartPage.WADfrmMDIInitialSelection_Activated(mStartPage, e)
       Dim lWindow As WADfrmTemplateMDIWindow = TryCast(ActiveMdiChild, WADfrmTemplateMDIWindow)
       If lWindow Is Nothing OrElse lWindow.MyTemplate Is Nothing Then Exit Sub
       WADWindowController.ActiveTemplateForm = lWindow

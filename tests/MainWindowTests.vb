@@ -305,6 +305,19 @@ Public Class MainWindowTests
    End Sub
 
    <Fact>
+   Public Sub WithTheStartPageInFrontNoTemplateIsCurrentUntilItsWindowComesBack()
+      mMain = StartMainWindow()
+      ServerTemplate("ZONE")
+      WADTemplateController.DoLoadTemplateFromBW("ZONE")
+      ShownItem("Window", "Start Page").PerformClick()
+      Assert.Null(WebTemplateFactory.CurTemplate)
+      Assert.False(ShownItem("File", "Close").Enabled OrElse ShownItem("Insert").Enabled)
+      ShownItem("Window").MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text.EndsWith("ZONE")).PerformClick()
+      Assert.Equal("ZONE", WebTemplateFactory.CurTemplate.TechName)
+      Assert.True(ShownItem("File", "Close").Enabled AndAlso ShownItem("Insert").Enabled)
+   End Sub
+
+   <Fact>
    Public Sub TheFileMenuOfTheMaximizedWindowListsTheStartPagesRecentTemplatesAndOpensThem()
       mMain = StartMainWindow()
       ServerTemplate("ZOLD")
