@@ -90,9 +90,10 @@ Public Class StartTests
       Dim lMain As WADfrmMainWindow = MainWindowTests.StartMainWindow()
       Dim lCredits As New List(Of String)
       Dim lTimer As New Timer With {.Interval = 200}
+      ' The credits window is closed once it shows its names.
       AddHandler lTimer.Tick, Sub()
-                                 For Each lForm As Form In Windows.Forms.Application.OpenForms.OfType(Of WADctlDPDisplay).ToList
-                                    lCredits.Add(lForm.Name)
+                                 For Each lForm As WADctlDPDisplay In Windows.Forms.Application.OpenForms.OfType(Of WADctlDPDisplay).Where(Function(f) f.lblCent.Text <> "").ToList
+                                    lCredits.Add(lForm.lblCent.Text)
                                     lForm.Close()
                                  Next
                               End Sub
@@ -101,7 +102,7 @@ Public Class StartTests
          lTimer.Start()
          AltDoubleClick(lPage.pctBExWAD, 147, 15, 3)
          AltDoubleClick(lPage.pctSAPLogo, 29, 15, 1)
-         Assert.Single(lCredits)
+         Assert.Contains("Execution:", Assert.Single(lCredits))
       Finally
          lTimer.Stop()
          lMain.Dispose()
