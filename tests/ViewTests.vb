@@ -309,25 +309,15 @@ Public Class ViewTests
       Return lPoint.X & " " & (lPoint.Y + 4)
    End Function
 
-   <Fact>
-   Public Sub XhtmlReturnAndTypingAtTheEndOfAWrappedLineGoInWhereTheCaretIs()
-      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("Revenue", 25)) & "</p>"
-      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, cPage.Replace("<p>Text</p>", lLong))
-      Dim lFailure As Exception = Nothing
-      Dim lHandler As Threading.ThreadExceptionEventHandler = Sub(s, e) lFailure = If(lFailure, e.Exception)
+   Private mLoopFailure As Exception
+
+   ''' <summary>The user acts in the XHTML view's editor of ZV, whose paragraph is the line given; the first exception the program's message loop meets is kept in mLoopFailure.</summary>
+   Private Sub InTheXhtmlViewWithTheLine(ByVal iLine As String, ByVal iUser As Action(Of RichTextBox))
+      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, cPage.Replace("<p>Text</p>", iLine))
+      Dim lHandler As Threading.ThreadExceptionEventHandler = Sub(s, e) mLoopFailure = If(mLoopFailure, e.Exception)
       AddHandler Application.ThreadException, lHandler
       Try
-         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
-         Dim lEnd As Integer = lEditor.Text.IndexOf(lLong) + lLong.Length
-         Assert.True(lEditor.GetLineFromCharIndex(lEnd) > lEditor.GetLineFromCharIndex(lEditor.Text.IndexOf(lLong)), "the view shows the line wrapped")
-         lEditor.Focus()
-         UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key End Return")
-         Assert.Null(lFailure)
-         Assert.Contains(lLong & vbLf & vbLf & "      <bi:item", lEditor.Text)
-         Assert.Equal(lEnd + 1, lEditor.SelectionStart)
-         UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key x")
-         Assert.Null(lFailure)
-         Assert.Contains(lLong & "x" & vbLf, lEditor.Text)
+         iUser(lWindow.ctlRTF.ocxRTFHTML)
       Finally
          RemoveHandler Application.ThreadException, lHandler
          Close(lWindow)
@@ -335,32 +325,43 @@ Public Class ViewTests
    End Sub
 
    <Fact>
+   Public Sub XhtmlReturnAndTypingAtTheEndOfAWrappedLineGoInWhereTheCaretIs()
+      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("Revenue", 25)) & "</p>"
+      InTheXhtmlViewWithTheLine(lLong,
+         Sub(lEditor)
+            Dim lEnd As Integer = lEditor.Text.IndexOf(lLong) + lLong.Length
+            Assert.True(lEditor.GetLineFromCharIndex(lEnd) > lEditor.GetLineFromCharIndex(lEditor.Text.IndexOf(lLong)), "the view shows the line wrapped")
+            lEditor.Focus()
+            UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key End Return")
+            Assert.Null(mLoopFailure)
+            Assert.Contains(lLong & vbLf & vbLf & "      <bi:item", lEditor.Text)
+            Assert.Equal(lEnd + 1, lEditor.SelectionStart)
+            UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key x")
+            Assert.Null(mLoopFailure)
+            Assert.Contains(lLong & "x" & vbLf, lEditor.Text)
+         End Sub)
+   End Sub
+
+   <Fact>
    Public Sub XhtmlAnItemInsertedWhereItsLineThenWrapsGoesInAtTheCaretAndReturnFollowsIt()
       Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("ab", 100)) & "</p>"
-      Dim lWindow As WADfrmTemplateMDIWindow = OpenWindow(GlobalConst.Welcome.Tabs.NEWTALK.TAB_RTF, cPage.Replace("<p>Text</p>", lLong))
-      Dim lFailure As Exception = Nothing
-      Dim lHandler As Threading.ThreadExceptionEventHandler = Sub(s, e) lFailure = If(lFailure, e.Exception)
-      AddHandler Application.ThreadException, lHandler
-      Try
-         Dim lEditor As RichTextBox = lWindow.ctlRTF.ocxRTFHTML
-         ' The caret behind the last word of the line's first row: the item makes that word wrap.
-         Dim lStart As Integer = lEditor.Text.IndexOf(lLong), lAt As Integer = lStart
-         While lEditor.GetLineFromCharIndex(lAt + 1) = lEditor.GetLineFromCharIndex(lStart)
-            lAt += 1
-         End While
-         Dim lBefore As String = lEditor.Text
-         lEditor.Focus()
-         lEditor.Select(lAt, 0)
-         WADTemplateManipulator.CreateItem("CHART_ITEM")
-         Dim lItem As String = lEditor.Text.Substring(lAt, lEditor.TextLength - lBefore.Length)
-         Assert.StartsWith("<bi:item type=""CHART_ITEM""", lItem)
-         UserDoes("mousemove " & EndOfText(lEditor, lStart) & " key Return")
-         Assert.Null(lFailure)
-         Assert.Equal(lBefore.Insert(lAt, lItem & vbLf), lEditor.Text)
-      Finally
-         RemoveHandler Application.ThreadException, lHandler
-         Close(lWindow)
-      End Try
+      InTheXhtmlViewWithTheLine(lLong,
+         Sub(lEditor)
+            ' The caret behind the last word of the line's first row: the item makes that word wrap.
+            Dim lStart As Integer = lEditor.Text.IndexOf(lLong), lAt As Integer = lStart
+            While lEditor.GetLineFromCharIndex(lAt + 1) = lEditor.GetLineFromCharIndex(lStart)
+               lAt += 1
+            End While
+            Dim lBefore As String = lEditor.Text
+            lEditor.Focus()
+            lEditor.Select(lAt, 0)
+            WADTemplateManipulator.CreateItem("CHART_ITEM")
+            Dim lItem As String = lEditor.Text.Substring(lAt, lEditor.TextLength - lBefore.Length)
+            Assert.StartsWith("<bi:item type=""CHART_ITEM""", lItem)
+            UserDoes("mousemove " & EndOfText(lEditor, lStart) & " key Return")
+            Assert.Null(mLoopFailure)
+            Assert.Equal(lBefore.Insert(lAt, lItem & vbLf), lEditor.Text)
+         End Sub)
    End Sub
 
    <Fact>
