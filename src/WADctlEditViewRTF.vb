@@ -798,8 +798,8 @@ Public Class WADctlEditViewRTF
 
     ''' <summary>
     ''' Mono's RichTextBox can leave its caret past the end of its line (after a click right at
-    ''' the end of a line's text, or Up or Down onto it); Return or a typed character there throws
-    ''' inside the control and ends the program. Put anew from its character index, such a caret
+    ''' the end of a line's text, or Up or Down onto it); Return, a typed character or a paste there
+    ''' throws inside the control and ends the program. Put anew from its character index, such a caret
     ''' lands in a later line past that line's start: it goes back to the end of its own line,
     ''' where it is shown. A caret within its line stays at its place.
     ''' </summary>
@@ -810,7 +810,7 @@ Public Class WADctlEditViewRTF
         ocxRTFHTML.Select(lAt, 0)
         Dim lLaterLineStart As Int32 = ocxRTFHTML.GetFirstCharIndexOfCurrentLine()
         If lLaterLineStart > lLineStart AndAlso lLaterLineStart < lAt Then
-            ' The end of its line: before its line break, or where its wrapped line goes on.
+            ' The end of its line: before its line break.
             If ocxRTFHTML.Text.Chars(lLaterLineStart - 1) = vbLf Then lLaterLineStart -= 1
             ocxRTFHTML.Select(lLaterLineStart, 0)
         End If
@@ -825,7 +825,7 @@ Public Class WADctlEditViewRTF
     ByVal eventArgs As System.Windows.Forms.KeyEventArgs) _
     Handles ocxRTFHTML.KeyDown
 
-        If eventArgs.KeyCode = Keys.Return Then KeepCaretInItsLine()
+        If eventArgs.KeyCode = Keys.Return OrElse eventArgs.KeyData = (Keys.Control Or Keys.V) OrElse eventArgs.KeyData = (Keys.Shift Or Keys.Insert) Then KeepCaretInItsLine()
 
         If GlobalConst.KeyShortCuts.cHelpGlobal.isKey(eventArgs) Then
 
@@ -1369,6 +1369,7 @@ Public Class WADctlEditViewRTF
 
     Private Sub OnMenuEvents_Paste()
         If Not IAmEventTarget() Then Return
+        KeepCaretInItsLine()
         ocxRTFHTML.ExecutePaste()
     End Sub
 

@@ -325,42 +325,57 @@ Public Class ViewTests
    End Sub
 
    <Fact>
-   Public Sub XhtmlReturnAndTypingAtTheEndOfAWrappedLineGoInWhereTheCaretIs()
-      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("Revenue", 25)) & "</p>"
-      InTheXhtmlViewWithTheLine(lLong,
+   Public Sub XhtmlReturnAndTypingAtTheEndOfALineGoInWhereTheCaretIs()
+      Dim lLine As String = "<p>" & String.Join(" ", Enumerable.Repeat("Revenue", 5)) & "</p>"
+      InTheXhtmlViewWithTheLine(lLine,
          Sub(lEditor)
-            Dim lEnd As Integer = lEditor.Text.IndexOf(lLong) + lLong.Length
-            Assert.True(lEditor.GetLineFromCharIndex(lEnd) > lEditor.GetLineFromCharIndex(lEditor.Text.IndexOf(lLong)), "the view shows the line wrapped")
+            Dim lEnd As Integer = lEditor.Text.IndexOf(lLine) + lLine.Length
             lEditor.Focus()
             UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key End Return")
             Assert.Null(mLoopFailure)
-            Assert.Contains(lLong & vbLf & vbLf & "      <bi:item", lEditor.Text)
+            Assert.Contains(lLine & vbLf & vbLf & "      <bi:item", lEditor.Text)
             Assert.Equal(lEnd + 1, lEditor.SelectionStart)
             UserDoes("mousemove " & EndOfText(lEditor, lEnd) & " click 1 sleep 0.3 key x")
             Assert.Null(mLoopFailure)
-            Assert.Contains(lLong & "x" & vbLf, lEditor.Text)
+            Assert.Contains(lLine & "x" & vbLf, lEditor.Text)
+         End Sub)
+   End Sub
+
+   ''' <summary>A line longer than the view is wide.</summary>
+   Private Shared ReadOnly cLongLine As String = "<p>" & String.Join(" ", Enumerable.Repeat("ab", 100)) & "</p>"
+
+   <Fact>
+   Public Sub XhtmlUndoAndRedoOfAnInsertBelowALongLineActAtItsPlace()
+      InTheXhtmlViewWithTheLine(cLongLine & "<p>Alpha</p>",
+         Sub(lEditor)
+            Dim lAt As Integer = lEditor.Text.IndexOf("<p>Alpha</p>") + "<p>Alpha</p>".Length
+            Dim lBefore As String = lEditor.Text
+            lEditor.Focus()
+            UserDoes("mousemove " & EndOfText(lEditor, lAt) & " click 1 sleep 0.3")
+            WADTemplateManipulator.CreateItem("CHART_ITEM")
+            Assert.StartsWith("<bi:item type=""CHART_ITEM""", lEditor.Text.Substring(lAt))
+            Assert.True(WADEchoKeyBoardMenu.RaiseUndo())
+            Assert.Null(mLoopFailure)
+            ' Mono's RichTextBox also takes the line break after the undone insert.
+            Assert.Equal(lBefore.Substring(0, lAt), lEditor.Text.Substring(0, lAt))
+            Assert.Equal(lBefore.Substring(lAt).TrimStart, lEditor.Text.Substring(lAt).TrimStart)
+            Assert.True(WADEchoKeyBoardMenu.RaiseRedo())
+            Assert.Null(mLoopFailure)
+            Assert.StartsWith(lBefore.Substring(0, lAt) & "<bi:item type=""CHART_ITEM""", lEditor.Text)
          End Sub)
    End Sub
 
    <Fact>
-   Public Sub XhtmlAnItemInsertedWhereItsLineThenWrapsGoesInAtTheCaretAndReturnFollowsIt()
-      Dim lLong As String = "<p>" & String.Join(" ", Enumerable.Repeat("ab", 100)) & "</p>"
-      InTheXhtmlViewWithTheLine(lLong,
+   Public Sub XhtmlCtrlVOfALongLineAtALinesEndGoesInAtTheCaretAndReturnAndTypingFollow()
+      InTheXhtmlViewWithTheLine(cLongLine & "<p>Alpha</p>",
          Sub(lEditor)
-            ' The caret behind the last word of the line's first row: the item makes that word wrap.
-            Dim lStart As Integer = lEditor.Text.IndexOf(lLong), lAt As Integer = lStart
-            While lEditor.GetLineFromCharIndex(lAt + 1) = lEditor.GetLineFromCharIndex(lStart)
-               lAt += 1
-            End While
+            Dim lAt As Integer = lEditor.Text.IndexOf("<p>Alpha</p>") + "<p>Alpha</p>".Length
             Dim lBefore As String = lEditor.Text
             lEditor.Focus()
-            lEditor.Select(lAt, 0)
-            WADTemplateManipulator.CreateItem("CHART_ITEM")
-            Dim lItem As String = lEditor.Text.Substring(lAt, lEditor.TextLength - lBefore.Length)
-            Assert.StartsWith("<bi:item type=""CHART_ITEM""", lItem)
-            UserDoes("mousemove " & EndOfText(lEditor, lStart) & " key Return")
+            lEditor.Select(lEditor.Text.IndexOf(cLongLine), cLongLine.Length)
+            UserDoes("key ctrl+c mousemove " & EndOfText(lEditor, lAt) & " click 1 sleep 0.3 key ctrl+v Return x")
             Assert.Null(mLoopFailure)
-            Assert.Equal(lBefore.Insert(lAt, lItem & vbLf), lEditor.Text)
+            Assert.Equal(lBefore.Insert(lAt, cLongLine & vbLf & "x"), lEditor.Text)
          End Sub)
    End Sub
 

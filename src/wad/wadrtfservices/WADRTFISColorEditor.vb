@@ -55,6 +55,7 @@ Namespace Global.com.sap.bi.et.wad.wadrtfservices
 
       Public Sub New()
          TextManip = New WADTextManipulator(Me)
+         WordWrap = False
       End Sub
 
       Public Sub InitDTSIntellisense(ByVal iDTS As RTFIntellisense.dtsIS)
@@ -162,15 +163,9 @@ Namespace Global.com.sap.bi.et.wad.wadrtfservices
          Copy()
       End Sub
 
-      ''' <summary>
-      ''' Pastes the clipboard's text without its formatting. It goes in unwrapped and the lines wrap
-      ''' after it: Mono's RichTextBox loses its caret when a line wraps while text goes in.
-      ''' </summary>
+      ''' <summary>Pastes the clipboard's text without its formatting.</summary>
       Public Sub ExecutePaste()
-         If Not Clipboard.ContainsText Then Return
-         WordWrap = False
-         SelectedText = Clipboard.GetText
-         WordWrap = True
+         If Clipboard.ContainsText Then SelectedText = Clipboard.GetText
       End Sub
 
       ''' <summary>Deletes the selection, or the character after the caret when nothing is selected.</summary>
