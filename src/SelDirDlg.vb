@@ -28,7 +28,7 @@ Friend Class SelDirDlg
 	End Sub
 
 	Private Sub Drive1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Drive1.SelectedIndexChanged
-        ' On Error Resume Next
+        On Error Resume Next
         Dir1.Path = Drive1.Drive
 	End Sub
 
@@ -54,8 +54,8 @@ Friend Class SelDirDlg
 			drive_string = "c:"
 		End If
 		
-        Dir1.Path = dir_Renamed
         Drive1.Drive = drive_string
+        Dir1.Path = dir_Renamed
         WADConst.WADDialogStarter.ShowDialog(Me, Nothing, Nothing, Nothing)
 		DoIt = gOK
         If gOK Then
