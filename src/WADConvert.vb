@@ -38,11 +38,11 @@ Public Class WADConvert
 
             ' Matches either "param" or "parameter", single or double quotes, any case, e.g.
             ' <param name="OWNER" value="SAP_BW">.
-            If Regex.Match(aWebTemplate.ValidDocumentText, "param\s+name=[""']OWNER[""']\s*value=\s*['""]SAP_BW[""']", RegexOptions.IgnoreCase).Success _
-                                 Or Regex.Match(aWebTemplate.ValidDocumentText, "parameter\s+name=[""']OWNER[""']\s*value=\s*[""']SAP_BW[""']", RegexOptions.IgnoreCase).Success Then
+            If Not aWebTemplate.ValidDocumentText Is Nothing AndAlso (Regex.Match(aWebTemplate.ValidDocumentText, "param\s+name=[""']OWNER[""']\s*value=\s*['""]SAP_BW[""']", RegexOptions.IgnoreCase).Success _
+                                 Or Regex.Match(aWebTemplate.ValidDocumentText, "parameter\s+name=[""']OWNER[""']\s*value=\s*[""']SAP_BW[""']", RegexOptions.IgnoreCase).Success) Then
                 aWebTemplate.TemplateType = IWebTemplate.EnumTemplateType.InHTML
                 iCategorize = 1
-            ElseIf Regex.Match(aWebTemplate.ValidDocumentText, "<%", RegexOptions.IgnoreCase).Success Then
+            ElseIf Not aWebTemplate.ValidDocumentText Is Nothing AndAlso Regex.Match(aWebTemplate.ValidDocumentText, "<%", RegexOptions.IgnoreCase).Success Then
                 ' precheck of file - either belongs to the conversion wizard or not
                 aWebTemplate.TemplateType = IWebTemplate.EnumTemplateType.OldJSP
                 iCategorize = 2
