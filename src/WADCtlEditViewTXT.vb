@@ -174,8 +174,8 @@ Partial Public Class WADCtlEditViewTXT
                 ' that is the input as-is, the text is unchanged.
                 If 1 = WADDialogStarter.ShowDialog(CType(pDDiff, Form), Me) Then
                     Me.ocxTXTHTML.Text = sParse
-                    Me.lblStatus.Text = "nice"
-                    Me.lblStatus.BackColor = Color.White
+                    Me.lblStatus.Text = "Please Fix Tidy Errors or Revert!"
+                    Me.lblStatus.BackColor = Color.Coral
                 End If
             Else
                 Me.lblStatus.Text = "Please Fix Tidy Errors or Revert!"
@@ -292,7 +292,8 @@ Partial Public Class WADCtlEditViewTXT
         cResult = Me.MyTemplate.XML.ToIndentString
 
         ' Assigning Text raises TextChanged, which sets IsEdited (and IsModified) on the
-        ' template. IsEdited is therefore reset only after this assignment.
+        ' template. IsEdited is therefore reset, and IsModified restored, only after this assignment.
+        Dim bWasModified As Boolean = Me.MyTemplate.IsModified
         Me.ocxTXTHTML.Text = cResult
         BExTrace.StringToFile(foldername & "inctrl.rtf", Me.ocxTXTHTML.Rtf)
 
@@ -301,6 +302,7 @@ Partial Public Class WADCtlEditViewTXT
         BExTrace.StringToFile(foldername & "inctrl.txt", Me.ocxTXTHTML.Text)
 
         Me.MyTemplate.IsEdited = False
+        Me.MyTemplate.IsModified = bWasModified
         Me.btnRevertEdits.Enabled = True
         Me.btnCheckEdits.Enabled = True
         Me.btnRectify.Enabled = True
