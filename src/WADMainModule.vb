@@ -76,6 +76,7 @@ Public Class WADMainModule
                   PubSettings.NoHTTPService = True
                   'Startet einfach den Publisher OHNE http Funktionalität
                   Launch30ABPublisher()
+                  Return True
                Else
                   ' Drops the current connection, and the next pass checks the new connection from
                   ' the start.
@@ -134,7 +135,7 @@ Public Class WADMainModule
       'DHTML_Version must be at least 6.1.0.8513
       'reason: "Web Browser cannot be added to TAB Strip"
 
-      If strVersion < "6.1.0.8513" Then
+      If New Version(strVersion).CompareTo(New Version("6.1.0.8513")) < 0 Then
          sNoIE5 = WADR3Text.R3Text("ID_WP_IE5_VERSION", _
                                      "It is strongly recommended to install at least Service Pack 1 of Internet Explorer to run this application.") _
                                    & vbNewLine & WADR3Text.R3Text("ID_WP_CONTACT_SYSADMIN", "Please contact your system administrator.")
