@@ -137,7 +137,7 @@ Friend Class WADTemplateManipulator
                         End If
                         ' Compared ignoring case, so a suggestion that differs only in case does
                         ' not rename the element.
-                        If newValue.ToLower <> oldValue.ToLower Then
+                        If newValue <> String.Empty AndAlso newValue.ToLower <> oldValue.ToLower Then
                             ' rename  Node and restart correct 
                             iNode = BExXMLShared.renameElement(DirectCast(iNode, Xml.XmlElement), "bi", newValue, "http://xml.sap.com/2005/01/bi/wad/bisp")
                             CorrectAllKeyWords(iNode, iIgnoreAll)
@@ -256,16 +256,22 @@ Friend Class WADTemplateManipulator
     Shared Sub ResizeItemFromImageResize(ByVal iName As String, ByVal iWidth As String, ByVal iHeight As String)
         If smWithinResize Then Exit Sub
         smWithinResize = True
-        ' CInt rounds halves to even: "100.5" becomes 100 and "101.5" becomes 102.
-        WebTemplateFactory.CurTemplate.ResizeItemAfterImageResized(iName, CInt(iWidth), CInt(iHeight))
-        smWithinResize = False
+        Try
+            ' CInt rounds halves to even: "100.5" becomes 100 and "101.5" becomes 102.
+            WebTemplateFactory.CurTemplate.ResizeItemAfterImageResized(iName, CInt(iWidth), CInt(iHeight))
+        Finally
+            smWithinResize = False
+        End Try
     End Sub
 
     Shared Sub ResizeItemFromParamResize(ByVal iName As String, ByVal iWidth As String, ByVal iHeight As String)
         If smWithinResize Then Exit Sub
         smWithinResize = True
-        WebTemplateFactory.CurTemplate.TouchItemTagNodeSize(iName, CInt(iWidth), CInt(iHeight))
-        smWithinResize = False
+        Try
+            WebTemplateFactory.CurTemplate.TouchItemTagNodeSize(iName, CInt(iWidth), CInt(iHeight))
+        Finally
+            smWithinResize = False
+        End Try
     End Sub
 
     Shared Sub ResizeParentRecursive(ByVal iElement As mshtml.IHTMLElement)
