@@ -52,11 +52,12 @@ Public MustInherit Class WADctlBaseView
         End Get
         Set(ByVal Value As WebTemplate)
             ' Only a different reference triggers OnTemplateSet; reassigning the same template
-            ' does nothing. The field is set first, so overrides already see the new template,
-            ' which is also the argument passed.
+            ' does nothing. The field is set first, so overrides already see the new template;
+            ' the previous template is passed as the argument.
             If Not Value Is oMyTemplate Then
+                Dim oldTemplate As WebTemplate = oMyTemplate
                 oMyTemplate = Value
-                OnTemplateSet(Value)
+                OnTemplateSet(oldTemplate)
             End If
             oMyTemplate = Value
         End Set
