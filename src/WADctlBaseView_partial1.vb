@@ -51,9 +51,9 @@ Public MustInherit Class WADctlBaseViewDelayed
     Protected Overrides Sub OnTemplateChanged()
 
 
-        ' Redraw at once only when visible and out of date; otherwise just mark invalid so
+        ' Redraw at once when visible; otherwise just mark invalid so
         ' RefreshViewIfNecessary redraws later.
-        If (Visible And Not (oViewValid = True)) Then
+        If (Visible) Then
             Push("OnTemplateChanged on " + Me.Name + "/" + Me.GetType.Name)
             RefreshViewIfNecessaryByTemplateChanged()
         Else
