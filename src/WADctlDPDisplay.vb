@@ -158,6 +158,9 @@ Friend Class WADctlDPDisplay
 
             Dim g As System.Drawing.Graphics = Graphics.FromImage(mCanvas)
             g.FillRectangle(mBrush, 0, 0, mCanvas.Width, mCanvas.Height)
+            g.Dispose()
+            mPen.Dispose()
+            mBrush.Dispose()
 
             ' The picture box shows this bitmap, so SetPixel changes appear on the next refresh.
             PictureBox1.Image = mCanvas
