@@ -355,14 +355,15 @@ Public Class WADctlEditViewLayout
         Else
             mBusy = True
             If mLoadingHTML Then
+                mBusy = False
                 Exit Sub
             End If
             If State.isBlocked(False) Then
                 Log.Push("Events locked. Exit...")
             Else
                 HTMLEdit2TemplateXML(True)
-                mBusy = False
             End If
+            mBusy = False
         End If
     End Sub
 
@@ -436,6 +437,10 @@ Public Class WADctlEditViewLayout
                     SetDocumentHTML(lHTML)
                     lCnt = lCnt + 1
                 Loop
+                If ocxDHTMLEdit.Document Is Nothing Then
+                    Log.Trace.Fail("Setting Document failed. Switsch to XHTML and back before editing", "")
+                    Exit Sub
+                End If
                 lCnt = 0
                 lUrl = CType(ocxDHTMLEdit.Document, mshtml.IHTMLDocument2).url
                 lUrl = lUrl.Substring("file://".Length)
@@ -562,9 +567,9 @@ Public Class WADctlEditViewLayout
         lConfig.CustomTags.Add(New bispparse.Config.CustomTag(bispparse.TagTypes.Inline, "B:*"))
         lConfig.CustomTags.Add(New bispparse.Config.CustomTag(bispparse.TagTypes.Inline, "bi:*"))
         lConfig.CustomTags.Add(New bispparse.Config.CustomTag(bispparse.TagTypes.Inline, "jsp:*"))
+        iInput = WADHTMLEntities.CleanseParseInputHTML(iInput)
         Dim lReader As System.IO.TextReader = New System.IO.StringReader(iInput)
         Dim lWriter As System.IO.TextWriter = New System.IO.StringWriter
-        iInput = WADHTMLEntities.CleanseParseInputHTML(iInput)
         Try
             lResult = bispparse.BISPParseMain.Main(templatename, lReader, lWriter, Nothing, lConfig)
             iOutput = CType(lWriter, System.IO.StringWriter).GetStringBuilder().ToString()
@@ -589,6 +594,7 @@ Public Class WADctlEditViewLayout
         lResult = lResult.Replace("XMLNS:B", "xmlns:B")
         lResult = lResult.Replace("xmlns:B =", "xmlns:B=")
         lResult = lResult.Replace("xmlns:B= """, "xmlns:B=""")
+        lResult = lResult.Replace("xmlns:B=""""", "xmlns:B=""http://xml.sap.com/2005/01/bi/wad/bisp""")
         lResult = lResult.Replace("XMLNS:bi=""""", "xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""")
         lResult = lResult.Replace("XMLNS:BI=""""", "xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""")
         lResult = lResult.Replace("XMLNS:BI", "xmlns:bi")
@@ -679,8 +685,9 @@ Public Class WADctlEditViewLayout
                 End If
                 Log.Debug.Assert(False, ex.Message, "")
                 Log.Trace.Exception(ex, "$ctlEditViewHTML.vb:ParseHTMLEdit:586$ Parsing String Failed")
-                ' Returns without touching aResultXML or the cache. The failure files are written
-                ' whatever the trace setting.
+                ' Returns without touching aResultXML; the input cache is cleared so the next call
+                ' parses again. The failure files are written whatever the trace setting.
+                aLastHTMLParseInput = ""
                 Return -2
             End Try
             iWADST.SplitTemplate2XML(lDoc.ToString, aResultXML)
@@ -758,12 +765,14 @@ Public Class WADctlEditViewLayout
         Dim lDPNode As System.Xml.XmlElement
         Dim lElement As mshtml.IHTMLElement
         Dim lItemKey As String
+        Dim lBusy As Boolean = False
         Try
             If mWADST.HTMLDocument Is Nothing Then
                 Log.Debug.Fail("On Event: ocxDHTMLEdit.SelectedObjectChanged: Me.mWADST.HTMLDocument Is Nothing", "")
                 Exit Sub
             End If
             State.Busy([Call].UserAction, "Selection Changed in Browser", Nothing)
+            lBusy = True
             Log.Push("selectionchanged" & mCnt.ToString())
             mCnt = mCnt + 1
             AlignNodes()
@@ -819,6 +828,9 @@ Public Class WADctlEditViewLayout
             State.Free()
         Catch ex As Exception
             Log.Trace.Exception(ex, Nothing)
+            If lBusy Then
+                State.Free()
+            End If
         End Try
     End Sub
 
@@ -1108,9 +1120,11 @@ Public Class WADctlEditViewLayout
         Dim lData As System.Windows.Forms.DataObject
         Dim lText As String
         Dim lNewObject As Object
+        Dim lBusy As Boolean = False
         Try
             If IAmEventTarget() Then
                 State.Busy([Call].UserAction, "Paste", Nothing)
+                lBusy = True
                 lData = CType(WADServices.WADsClipBoardGeneration.SystemServices.GetClipboard(), System.Windows.Forms.DataObject)
                 If lData IsNot Nothing Then
                     lText = CStr(lData.GetData(System.Windows.Forms.DataFormats.Text))
@@ -1133,6 +1147,9 @@ Public Class WADctlEditViewLayout
             End If
         Catch ex As Exception
             Log.Trace.Exception(ex, Nothing)
+            If lBusy Then
+                State.Free()
+            End If
         End Try
     End Sub
 
