@@ -780,8 +780,8 @@ Public Class WADctlEditViewRTF
         End If
         If Not Me.oMyTemplate Is Nothing Then
             Me.oMyTemplate.SetTemplateStateXMLInvalid()
+            oMyTemplate.IsEdited = True
         End If
-        oMyTemplate.IsEdited = True
     End Sub
 
     '-----------------------------------------------------------------------------
@@ -844,6 +844,7 @@ Public Class WADctlEditViewRTF
             If ocxRTFHTML.CanUndo Then
                 ocxRTFHTML.Undo()
             End If
+            eventArgs.Handled = True
 
         Else
             ' The help key tries the HTML tag under the cursor first, then the parameter, and
@@ -879,6 +880,7 @@ Public Class WADctlEditViewRTF
     ByVal eventArgs As System.EventArgs) _
     Handles ocxRTFHTML.TextChanged
 
+        If mSetRTFTextByMe Then Return
         MyTemplate.IsModified = True
         MyTemplate.IsEdited = True
     End Sub
@@ -1198,19 +1200,24 @@ Public Class WADctlEditViewRTF
             Return
         End If
         If newMDItemString.StartsWith("<") Then
+            MyTemplate.StoreStep( _
+                                         UDController.MakeNewSnapshot(Me.oMyTemplate, _
+                                         wadconst.WADUndoCodes.eUDChange, _
+                                         wadconst.WADR3Text.WADText("U10", "Pre insert Command via CtxtMenu &1 ", newMDItemString.Substring(0, Math.Min(newMDItemString.Length, 30)))) _
+                                         )
             Dim selStart As Int32 = ocxRTFHTML.SelectionStart
             ' The caret is expected at the start of a "<bi:param" or "<bi:instruction" tag.
             ' The command is inserted right after the first ">" that follows the caret, i.e.
             ' inside that tag as its first child.
-            Log.Trace.Assert(ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart, 15).ToLower = "<bi:instruction" OrElse _
-            ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart, 9).ToLower = "<bi:param")
+            Log.Trace.Assert(ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart).ToLower.StartsWith("<bi:instruction") OrElse _
+            ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart).ToLower.StartsWith("<bi:param"))
             ' we need to know if we are dealing with a parameter or an instruction
-            If ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart, 9).ToLower = "<bi:param" Then
+            If ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart).ToLower.StartsWith("<bi:param") Then
                 Dim tagend As Int32 = ocxRTFHTML.Text.IndexOf(">", ocxRTFHTML.SelectionStart)
                 Dim insertPos As Int32 = tagend + 1
                 ocxRTFHTML.TextManip.Insert(insertPos, newMDItemString)
 
-            ElseIf ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart, 15).ToLower = "<bi:instruction" Then
+            ElseIf ocxRTFHTML.Text.Substring(ocxRTFHTML.SelectionStart).ToLower.StartsWith("<bi:instruction") Then
                 Dim tagend As Int32 = ocxRTFHTML.Text.IndexOf(">", ocxRTFHTML.SelectionStart)
                 Dim insertPos As Int32 = tagend + 1
                 ocxRTFHTML.TextManip.Insert(insertPos, newMDItemString)
@@ -1219,11 +1226,6 @@ Public Class WADctlEditViewRTF
                 ocxRTFHTML.TextManip.Insert(selStart, newMDItemString)
             End If
 
-            MyTemplate.StoreStep( _
-                                         UDController.MakeNewSnapshot(Me.oMyTemplate, _
-                                         wadconst.WADUndoCodes.eUDChange, _
-                                         wadconst.WADR3Text.WADText("U10", "Pre insert Command via CtxtMenu &1 ", newMDItemString.Substring(0, Math.Min(newMDItemString.Length, 30)))) _
-                                         )
             RTFRectify()
         End If
     End Sub
@@ -1348,7 +1350,7 @@ Public Class WADctlEditViewRTF
 
         If Me.ParentForm Is Nothing Then Return False
         If Me.ParentForm.ParentForm Is Nothing Then Return False
-        If (ParentForm.ParentForm.ActiveControl.Name <> ParentForm.Name) Then Return False
+        If (ParentForm.ParentForm.ActiveControl Is Nothing OrElse ParentForm.ParentForm.ActiveControl.Name <> ParentForm.Name) Then Return False
         If (ParentForm.ParentForm.ActiveMdiChild IsNot ParentForm) Then Return False
         Log.Debug.Assert(ocxRTFHTML IsNot Nothing, "No information provided")
         If (ocxRTFHTML.Visible) Then Return True
@@ -1427,6 +1429,7 @@ Public Class WADctlEditViewRTF
             BExSBMgr.StopBusy("WAD")
         Catch ex As Exception
             Log.Trace.Exception(ex)
+            BExSBMgr.StopBusy("WAD")
         End Try
     End Function
 
