@@ -643,7 +643,7 @@ Public Class WADctlEditViewTabularView
             If lWADItemLVI.Tag Is iXMLElement Then Return lWADItemLVI
         Next
         For Each lWADItemLVI In lsvMItems.Items
-            If lWADItemLVI.mID Is iXMLElement.GetAttribute("name") Then Return lWADItemLVI
+            If lWADItemLVI.mID = iXMLElement.GetAttribute("name") Then Return lWADItemLVI
         Next
     End Function
 
@@ -698,7 +698,7 @@ Public Class WADctlEditViewTabularView
     Private Function IAmEventTarget() As Boolean
         If ParentForm Is Nothing Then Return False
         If ParentForm.ParentForm Is Nothing Then Return False
-        If ParentForm.ParentForm.ActiveControl.Name <> ParentForm.Name Then Return False
+        If ParentForm.ParentForm.ActiveControl Is Nothing OrElse ParentForm.ParentForm.ActiveControl.Name <> ParentForm.Name Then Return False
         If ParentForm.ParentForm.ActiveMdiChild IsNot ParentForm Then Return False
         If Visible Then Return True
         Return False
@@ -740,7 +740,11 @@ Public Class WADctlEditViewTabularView
             If lXMLElement Is Nothing Then Exit Sub
 
             lXMLElement = MyTemplate.InjectMDItem(lXMLElement)
-            WADTemplateManipulator.AnnounceNewItem(lXMLElement)
+            If lXMLElement.LocalName = "data_provider" Then
+                WADTemplateManipulator.AnnounceNewDataprovider(lXMLElement)
+            Else
+                WADTemplateManipulator.AnnounceNewItem(lXMLElement)
+            End If
         End If
     End Sub
     Private Sub OnMenuEvents_Delete()

@@ -590,6 +590,14 @@ Public Class ViewTests
          Raise(lList, "DragDrop", New DragEventArgs(lData, 0, 5, 5, DragDropEffects.Copy, DragDropEffects.Copy))
          Assert.Equal({"DP_SALES", "DP_DROPPED", "CHART_SALES", "CHART_COPY", "TEXT_1"}, Texts(lList))
          Assert.Equal({"DP_SALES", "DP_DROPPED"}, Names(lWindow.MyTemplate.XML, "data_provider"))
+         ' A pasted data provider is announced as one, to the data provider lists.
+         Dim lAdded As New List(Of String)
+         AddHandler lWindow.MyTemplate.DataproviderAdded, Sub(t, e) lAdded.Add(e.GetAttribute("name"))
+         Row(lList, "DP_DROPPED")
+         lMain.mnuCopy.PerformClick()
+         Rename("DP_PASTED")
+         lMain.mnuPaste.PerformClick()
+         Assert.Equal({"DP_PASTED"}, lAdded)
       Finally
          Close(lWindow)
       End Try
