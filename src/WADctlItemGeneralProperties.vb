@@ -177,14 +177,11 @@ Public Class WADctlItemGeneralProperties
             If Not mActWebItemTag Is Nothing Then
                 Dim xnParam As XmlNode
                 xnParam = mActWebItemTag.SelectSingleNode(".//bi:param[@name='DATA_PROVIDER_REF']", BINamespaceManager.xmlnsmgr)
-                ' An item without a DATA_PROVIDER_REF parameter stops the fill here. The data
-                ' provider and reusable item panels keep their earlier state, and mXDoc stays
-                ' Nothing, so document changes are not tracked for this item.
+                ' An item without a DATA_PROVIDER_REF parameter skips the assignment title, and
+                ' the fill continues with the remaining sections.
                 If xnParam Is Nothing Then
                     ' may happen for items!!!! 
-                    Return
-                End If
-                If TypeOf xnParam Is XmlElement Then
+                ElseIf TypeOf xnParam Is XmlElement Then
                     Dim xelParam As XmlElement = xnParam
                     Dim oP As WADcParameterInstance = WADcParameterInstance.createParameterInstance(xelParam, WebTemplateFactory.CurTemplate)
                     Dim sF4Type1 As String
@@ -298,7 +295,7 @@ Public Class WADctlItemGeneralProperties
         If iNewTemplate Is Nothing Then
             mActWebItemTag = Nothing
             mXDoc = Nothing
-            oMyTemplate = Nothing
+            MyTemplate = Nothing
         Else
             MyTemplate = iNewTemplate
             mActWebItemTag = Nothing
@@ -318,7 +315,7 @@ Public Class WADctlItemGeneralProperties
         If oMyTemplate Is iGoneTemplate Then
             mActWebItemTag = Nothing
             mXDoc = Nothing
-            oMyTemplate = Nothing
+            MyTemplate = Nothing
         End If
     End Sub
 
@@ -356,7 +353,7 @@ Public Class WADctlItemGeneralProperties
         ' Only the removal of the element currently shown clears it. The panels are not refilled
         ' here.
         If Not mActWebItemTag Is Nothing AndAlso _
-            iTechName = mActWebItemTag.Name Then
+            iTechName = WebItemTag.Name(mActWebItemTag) Then
             mActWebItemTag = Nothing
             mXDoc = Nothing
         End If
