@@ -56,7 +56,7 @@ Public Class WADctlItemPropertyTable
         End Get
         Set(ByVal Value As Xml.XmlElement)
             ' Setting the same element again does not refill the grid.
-            If mActWebItemTag Is Value Then
+            If mActWebItemTag Is Value AndAlso (Not Value Is Nothing OrElse mNextWebItemTag Is Nothing) Then
                 Exit Property
             End If
             mActWebItemTag = Value
@@ -71,6 +71,7 @@ Public Class WADctlItemPropertyTable
                 End If
             Else
                 ' Nothing is never deferred; the grid is cleared at once.
+                mNextWebItemTag = Nothing
                 FillPropGrid()
             End If
         End Set
@@ -91,6 +92,7 @@ Public Class WADctlItemPropertyTable
             If mActWebItemTag Is Nothing Then
                 Me.ClearScreen()
                 State.Free()
+                MyBase.SetRefresh(False)
                 Exit Sub
             End If
             FillPropGridNew(mActWebItemTag)
@@ -117,37 +119,41 @@ Public Class WADctlItemPropertyTable
 
         BExSBMgr.StartBusy("WAD")
         Dim lparset As WADcParameterSet
+        Dim manupinprog As Boolean
         ' Raised while the parameter set is built so that handlers checking the flag, this
         ' control's NodeChanged included, ignore edits made meanwhile.
         If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
+            manupinprog = DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress
             DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = True
         End If
-        Dim lcurtemplate As IWebTemplate = pageobjects.WebTemplateFactory.CurTemplate
-        lparset = WADcParameterSet.getParameterSet(litemel, wiz.WADPreviousNodeServices.getBIPreviousElement(litemel), lcurtemplate)
-        If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
-            DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = False
-        End If
-        Log.Debug.Assert(TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc, "No information provided", "")
-        Dim manupinprog As Boolean
-        ' The caller's flag value is saved and forced true while the grid binds, then restored
-        ' below so an outer mass update stays in effect.
-        If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
-            manupinprog = DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress
-            DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = True 'Anfang true to avoid NodeChanged events
-        End If
+        Try
+            Dim lcurtemplate As IWebTemplate = pageobjects.WebTemplateFactory.CurTemplate
+            lparset = WADcParameterSet.getParameterSet(litemel, wiz.WADPreviousNodeServices.getBIPreviousElement(litemel), lcurtemplate)
+            If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
+                DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = manupinprog
+            End If
+            Log.Debug.Assert(TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc, "No information provided", "")
+            ' The caller's flag value is saved and forced true while the grid binds, then restored
+            ' below so an outer mass update stays in effect.
+            If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
+                manupinprog = DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress
+                DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = True 'Anfang true to avoid NodeChanged events
+            End If
 
-        MyBase.SetParameterset(lparset, -1, 0)
-        mXEL = litemel
-        ' NodeChanged compares the item's markup against this snapshot to tell real item changes
-        ' from other document events.
-        mlastXELOuterXML = mXEL.OuterXml
-        ' Assigning the WithEvents field subscribes the document handlers to this document.
-        mXDoc = mXEL.OwnerDocument
-        If TypeOf mXEL.OwnerDocument Is BExXMLServices.BExXMLDoc Then
-            DirectCast(mXEL.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = manupinprog
-        End If
+            MyBase.SetParameterset(lparset, -1, 0)
+            mXEL = litemel
+            ' NodeChanged compares the item's markup against this snapshot to tell real item changes
+            ' from other document events.
+            mlastXELOuterXML = mXEL.OuterXml
+            ' Assigning the WithEvents field subscribes the document handlers to this document.
+            mXDoc = mXEL.OwnerDocument
+        Finally
+            If TypeOf litemel.OwnerDocument Is BExXMLServices.BExXMLDoc Then
+                DirectCast(litemel.OwnerDocument, BExXMLServices.BExXMLDoc).MassUpdateInProgress = manupinprog
+            End If
 
-        BExSBMgr.StopBusy("WAD")
+            BExSBMgr.StopBusy("WAD")
+        End Try
         mNextWebItemTag = Nothing
         Log.Push("$ctlPropertyTable:End FillPropGrid End")
     End Sub
