@@ -355,41 +355,46 @@ Public Class WADctlViewDPList
     ''' </summary>
     Private Sub MaintainDP(ByVal iLSVNode As ListViewItem)
         State.Busy([Call].Umbenennen, "Data Provider Maintain", Nothing)
-        Dim myMode As WADdlgMaintainDP.EnumFrmMaintainDPMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeSingle
-        Dim myDialogResult As WADdlgMaintainDP.MaintainDPDialogResult
-        If CType(iLSVNode, MyListViewItem).Tag Is Nothing Then
-            'Insert a new datarow...
-            Dim mystr As String = "<bi:data_provider xmlns:bi='http://xml.sap.com/2005/01/bi/wad/bisp' name='??' type='QUERY_VIEW_DATA_PROVIDER' />"
-            AddDPString(mystr)
-            State.Free()
-        Else
-            If Not CType(iLSVNode, MyListViewItem).Tag Is Nothing Then
-                Dim mytagobj As Object = CType(iLSVNode, MyListViewItem).Tag
-                Dim myTag As Xml.XmlElement = CType(mytagobj, Xml.XmlElement)
-                ' A name that still contains "?" marks a provider that was never named, so the
-                ' dialog opens in Create mode.
-                If myTag.HasAttribute("name") AndAlso _
-                        myTag.GetAttribute("name").IndexOf("?") > -1 Then
-                    myMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.Create
+        Try
+            Dim myMode As WADdlgMaintainDP.EnumFrmMaintainDPMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeSingle
+            Dim myDialogResult As WADdlgMaintainDP.MaintainDPDialogResult
+            If CType(iLSVNode, MyListViewItem).Tag Is Nothing Then
+                'Insert a new datarow...
+                Dim mystr As String = "<bi:data_provider xmlns:bi='http://xml.sap.com/2005/01/bi/wad/bisp' name='??' type='QUERY_VIEW_DATA_PROVIDER' />"
+                AddDPString(mystr)
+                State.Free()
+            Else
+                If Not CType(iLSVNode, MyListViewItem).Tag Is Nothing Then
+                    Dim mytagobj As Object = CType(iLSVNode, MyListViewItem).Tag
+                    Dim myTag As Xml.XmlElement = CType(mytagobj, Xml.XmlElement)
+                    ' A name that still contains "?" marks a provider that was never named, so the
+                    ' dialog opens in Create mode.
+                    If myTag.HasAttribute("name") AndAlso _
+                            myTag.GetAttribute("name").IndexOf("?") > -1 Then
+                        myMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.Create
+                    Else
+                        myMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeSingle
+                    End If
                 Else
                     myMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeSingle
                 End If
-            Else
-                myMode = WADdlgMaintainDP.EnumFrmMaintainDPMode.ModeSingle
+                myDialogResult = WADdlgMaintainDP.MaintainDP(CType(iLSVNode.Tag, XmlElement), myMode)
+
+                ' The item is refreshed from its node whatever the dialog returns.
+                Select Case myDialogResult
+                    Case WADdlgMaintainDP.MaintainDPDialogResult.OK
+                        CType(iLSVNode, MyListViewItem).UpdateInformationFromNode()
+                    Case Else
+                        CType(iLSVNode, MyListViewItem).UpdateInformationFromNode()
+
+                End Select
+
+                State.Free()
             End If
-            myDialogResult = WADdlgMaintainDP.MaintainDP(CType(iLSVNode.Tag, XmlElement), myMode)
-
-            ' The item is refreshed from its node whatever the dialog returns.
-            Select Case myDialogResult
-                Case WADdlgMaintainDP.MaintainDPDialogResult.OK
-                    CType(iLSVNode, MyListViewItem).UpdateInformationFromNode()
-                Case Else
-                    CType(iLSVNode, MyListViewItem).UpdateInformationFromNode()
-
-            End Select
-
+        Catch ex As Exception
             State.Free()
-        End If
+            Throw
+        End Try
 
     End Sub
 
@@ -610,6 +615,11 @@ Public Class WADctlViewDPList
         ' The drop only rechecks the prefix. Full validation relies on DragEnter, because with
         ' effect None Windows Forms does not deliver the drop.
         Dim myStr As String = e.Data.GetData(DataFormats.Text, True)
+        If myStr = String.Empty _
+        AndAlso WADsClipBoardGeneration.SystemServices.GetClipboard IsNot Nothing _
+        AndAlso WADsClipBoardGeneration.SystemServices.GetClipboard.GetDataPresent(DataFormats.Text, False) = True Then
+            myStr = WADsClipBoardGeneration.SystemServices.GetClipboard.GetData(DataFormats.Text, False)
+        End If
         If Not myStr = String.Empty Then
             If myStr.ToLower.StartsWith("<bi:data_provider") Then
                 AddDPString(myStr)
@@ -635,27 +645,31 @@ Public Class WADctlViewDPList
     ''' </summary>
     Private Sub AddDroppedNode(ByVal iXMLNode As XmlNode)
         lsvLayouts.SuspendLayout()
-        Dim myDestNode As XmlElement
-        If iXMLNode.NodeType = XmlNodeType.Document Then
-            iXMLNode = iXMLNode.FirstChild
-        End If
-        Log.Push(Log.Level.Important, "$AddDroppedNode " & iXMLNode.OuterXml & "$")
+        Try
+            Dim myDestNode As XmlElement
+            If iXMLNode.NodeType = XmlNodeType.Document Then
+                iXMLNode = iXMLNode.FirstChild
+            End If
+            Log.Push(Log.Level.Important, "$AddDroppedNode " & iXMLNode.OuterXml & "$")
 
-        ' Will create the command for me
-        myDestNode = Me.MyTemplate.InjectMDItem(CType(iXMLNode, XmlElement))
-        WADTemplateManipulator.AnnounceNewDataprovider(myDestNode)
-        ' Runs after AnnounceNewDataprovider, so the new node can already have a list item.
-        Dim myLVItem As ListViewItem = Me.GetListViewItem(myDestNode)
-        ' So, now everthing is ok, we can trigger the maintaindp function
-        If myDestNode.HasAttribute("name") AndAlso _
-                myDestNode.GetAttribute("name").IndexOf("?") > -1 Then
-            Me.MaintainDP(myLVItem)
-        End If
-        Exit Sub
+            ' Will create the command for me
+            myDestNode = Me.MyTemplate.InjectMDItem(CType(iXMLNode, XmlElement))
+            WADTemplateManipulator.AnnounceNewDataprovider(myDestNode)
+            ' Runs after AnnounceNewDataprovider, so the new node can already have a list item.
+            Dim myLVItem As ListViewItem = Me.GetListViewItem(myDestNode)
+            ' So, now everthing is ok, we can trigger the maintaindp function
+            If myDestNode.HasAttribute("name") AndAlso _
+                    myDestNode.GetAttribute("name").IndexOf("?") > -1 Then
+                Me.MaintainDP(myLVItem)
+            End If
+            Exit Sub
+        Finally
+            lsvLayouts.ResumeLayout()
+        End Try
     End Sub
 
     ''' <summary>
-    ''' Finds the item by node identity first, then by comparing mID with the name by reference.
+    ''' Finds the item by node identity first, then by comparing mID with the name.
     ''' Returns Nothing when neither matches.
     ''' </summary>
     Private Function GetListViewItem(ByVal iXMLElement As XmlElement) As MyListViewItem
@@ -666,7 +680,7 @@ Public Class WADctlViewDPList
             End If
         Next
         For Each myLVItem As MyListViewItem In lsvLayouts.Items
-            If myLVItem.mID Is iXMLElement.GetAttribute("name") Then
+            If myLVItem.mID = iXMLElement.GetAttribute("name") Then
                 Return myLVItem
             End If
         Next
