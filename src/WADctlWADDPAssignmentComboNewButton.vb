@@ -58,6 +58,7 @@ Friend Class WADctlWADDPAssignmentComboNewButton
                 mTemplate = pageobjects.WebTemplateFactory.FindTemplateByOwnerDocument(mItemNode)
             Else
                 mTemplate = Nothing
+                Exit Property
             End If
 
             Dim CandidateNode As System.Xml.XmlElement
