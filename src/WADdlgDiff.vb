@@ -124,17 +124,23 @@ Partial Public Class WADdlgDiff
             ' Draw the appropriate item with the appropriate brush.
             Select Case e.Index
                 Case cmbDiffIndexes.Edit2Orig
-                    e.Graphics.FillRectangle( _
-                        New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.Moccasin, Color.PaleTurquoise, 0.0F), _
-                        New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    Using gradBrush As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.Moccasin, Color.PaleTurquoise, 0.0F)
+                        e.Graphics.FillRectangle( _
+                            gradBrush, _
+                            New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    End Using
                 Case cmbDiffIndexes.Edit2Parse
-                    e.Graphics.FillRectangle( _
-                        New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.Moccasin, Color.PaleGreen, 0.0F), _
-                        New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    Using gradBrush As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.Moccasin, Color.PaleGreen, 0.0F)
+                        e.Graphics.FillRectangle( _
+                            gradBrush, _
+                            New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    End Using
                 Case cmbDiffIndexes.Orig2Parse
-                    e.Graphics.FillRectangle( _
-                        New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.PaleTurquoise, Color.PaleGreen, 0.0F), _
-                        New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    Using gradBrush As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Color.PaleTurquoise, Color.PaleGreen, 0.0F)
+                        e.Graphics.FillRectangle( _
+                            gradBrush, _
+                            New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+                    End Using
             End Select
             DrawStringCentered(e, theText)
         Else
