@@ -274,6 +274,7 @@ Partial Public Class WADdlgMaintainDP
             Case Else
                 Log.Trace.Fail("Wrong Dialog Type: " & type, "")
         End Select
+        Me.Height = offsetHeight
     End Sub
     ''' <summary>
     ''' Height added for the grid, taken off again on return to the selection panel.
