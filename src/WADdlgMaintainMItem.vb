@@ -307,7 +307,9 @@ Partial Public Class WADdlgMaintainMItem
             lMDItemDialog.mOrigMDItemNode = CType(iParentNode.FirstChild, Xml.XmlElement)
             lMDItemDialog.MDItemNode = CType(iParentNode.FirstChild, Xml.XmlElement)
         End If
-        lMDItemDialog.mXDOc = iParentNode.OwnerDocument
+        If Not iParentNode Is Nothing Then
+            lMDItemDialog.mXDOc = iParentNode.OwnerDocument
+        End If
         If WADDialogStarter.ShowDialog(lMDItemDialog, Nothing, Nothing, Nothing) = DialogResult.OK Then
             cNode = lMDItemDialog.MDItemNode
             Log.Debug.Assert(Not cNode Is Nothing, "No information provided", "")
