@@ -278,15 +278,12 @@ Public Class WADdlgPickStylesheet
 
         lURL = ""
 
-        ' Only a dot after the first character yields a subfolder name, e.g. "corp.css" gives
-        ' "corp". A leading dot or no dot leaves it empty, so the preview file is plain
-        ' "Preview.htm".
-        If InStr(1, lstStylesheets.Text, ".") > 1 Then
-            lSubFolderPEP = Microsoft.VisualBasic.Left(lstStylesheets.Text, InStr(lstStylesheets.Text, ".") - 1)
-        End If
+        ' The whole list entry is the subfolder name, e.g. "corp.css" gives "corp.css", so
+        ' each stylesheet has its own preview file.
+        lSubFolderPEP = lstStylesheets.Text
 
         ' The preview page is only written when it is not already on disk, so an existing file
-        ' is reused as is, e.g. "<temp>\BW\corpPreview.htm" for "corp.css".
+        ' is reused as is, e.g. "<temp>\BW\corp.cssPreview.htm" for "corp.css".
         If gWhat <> "Images" Then
             ' check if file already avaliable
             If Dir(lnavurl & lSubFolderPEP & "Preview.htm") = "" Then
