@@ -280,73 +280,82 @@ Public Class WADdlgRenameObject
 
     Public Shared Function ForceRenameObjectPriorInjection(ByVal iTmpl As WebTemplate, ByVal iNode As XmlElement) As XmlElement
         Dim lForm As New WADdlgRenameObject
-        lForm.Template = iTmpl
-        ' The original name is captured before the dialog so it survives the attribute change
-        ' on OK.
-        lForm.mOrgDPName = iNode.GetAttribute("name")
-        lForm.ObjectType = com.sap.bi.et.wad.WADServices.WADsBIXDoc.GetNameType(iNode)
-        lForm.SetDPNodeAndTemplate(iNode, iTmpl)
-        ' Delete and Cancel both return Nothing, so a caller gets the same result for either.
-        Select Case WADDialogStarter.ShowDialog(lForm, Nothing, Nothing, Nothing)
-            Case DialogResult.Abort
-                'Deletion requested:
-                Return Nothing
-            Case DialogResult.Cancel
-                Return Nothing
-            Case DialogResult.OK
-                ' Only the name attribute is written; references to the old name are not
-                ' updated on this path.
-                lForm.DPNode.SetAttribute("name", lForm.txtNewName.Text)
-                Return lForm.DPNode
-        End Select
-        Return Nothing
+        Try
+            lForm.Mode = EnumRenameObjectMode.Forced
+            lForm.Template = iTmpl
+            ' The original name is captured before the dialog so it survives the attribute change
+            ' on OK.
+            lForm.mOrgDPName = iNode.GetAttribute("name")
+            lForm.ObjectType = com.sap.bi.et.wad.WADServices.WADsBIXDoc.GetNameType(iNode)
+            lForm.SetDPNodeAndTemplate(iNode, iTmpl)
+            ' Delete and Cancel both return Nothing, so a caller gets the same result for either.
+            Select Case WADDialogStarter.ShowDialog(lForm, Nothing, Nothing, Nothing)
+                Case DialogResult.Abort
+                    'Deletion requested:
+                    Return Nothing
+                Case DialogResult.Cancel
+                    Return Nothing
+                Case DialogResult.OK
+                    ' Only the name attribute is written; references to the old name are not
+                    ' updated on this path.
+                    lForm.DPNode.SetAttribute("name", lForm.txtNewName.Text)
+                    Return lForm.DPNode
+            End Select
+            Return Nothing
+        Finally
+            lForm.Dispose()
+        End Try
     End Function
 
     Public Shared Function RenameObject(ByVal iNode As XmlElement, ByVal iMode As EnumRenameObjectMode, _
     Optional ByVal iObjectType As WADServices.WADsBIXDoc.EnumNameType = WADServices.WADsBIXDoc.EnumNameType.DataProvider, Optional ByVal iWithoutEvents As Boolean = False) As XmlElement
         Dim lForm As New WADdlgRenameObject
-        lForm.Mode = iMode
-        If Not (iNode Is Nothing) Then
-            ' The type from SetObjectType is replaced just below, so the final type depends
-            ' only on the node's local name: "data_provider" or else Item.
-            lForm.SetObjectType(iNode, iObjectType)
-            If iNode.LocalName = "data_provider" Then
-                lForm.ObjectType = WADServices.WADsBIXDoc.EnumNameType.DataProvider
-            Else
-                lForm.ObjectType = WADServices.WADsBIXDoc.EnumNameType.Item
-            End If
-        Else
-            lForm.ObjectType = iObjectType
-        End If
-
-        ' This setter also looks up the template from the node's owner document, which the
-        ' name checks need.
-        lForm.DPNode = iNode
-        lForm.mOrgDPName = iNode.GetAttribute("name")
-        Select Case WADDialogStarter.ShowDialog(lForm, Nothing, Nothing, Nothing)
-            Case DialogResult.Abort
-                'Deletion requested:
-                Log.Debug.Fail("NIY", "")
-            Case DialogResult.Cancel
-                Return Nothing
-            Case DialogResult.OK
-                ' With iWithoutEvents only the attribute changes; otherwise the manipulator
-                ' gets the original name and the align flag.
-                If Not iWithoutEvents Then
-                    Select Case lForm.DPNode.LocalName
-                        Case "data_provider"
-                            WADTemplateManipulator.RenameDataprovider(lForm.DPNode, lForm.txtNewName.Text, lForm.mOrgDPName, lForm.chkAlignReferences_checked)
-                        Case "item"
-                            WADTemplateManipulator.RenameItem(lForm.DPNode, lForm.txtNewName.Text, lForm.mOrgDPName, lForm.chkAlignReferences_checked)
-                        Case Else
-                            Log.Trace.Fail("NEVER!", "")
-                    End Select
+        Try
+            lForm.Mode = iMode
+            If Not (iNode Is Nothing) Then
+                ' The type from SetObjectType is replaced just below, so the final type depends
+                ' only on the node's local name: "data_provider" or else Item.
+                lForm.SetObjectType(iNode, iObjectType)
+                If iNode.LocalName = "data_provider" Then
+                    lForm.ObjectType = WADServices.WADsBIXDoc.EnumNameType.DataProvider
                 Else
-                    lForm.DPNode.SetAttribute("name", lForm.txtNewName.Text)
+                    lForm.ObjectType = WADServices.WADsBIXDoc.EnumNameType.Item
                 End If
-                Return lForm.DPNode
-        End Select
-        Return Nothing
+            Else
+                lForm.ObjectType = iObjectType
+            End If
+
+            ' This setter also looks up the template from the node's owner document, which the
+            ' name checks need.
+            lForm.DPNode = iNode
+            lForm.mOrgDPName = iNode.GetAttribute("name")
+            Select Case WADDialogStarter.ShowDialog(lForm, Nothing, Nothing, Nothing)
+                Case DialogResult.Abort
+                    'Deletion requested:
+                    Log.Debug.Fail("NIY", "")
+                Case DialogResult.Cancel
+                    Return Nothing
+                Case DialogResult.OK
+                    ' With iWithoutEvents only the attribute changes; otherwise the manipulator
+                    ' gets the original name and the align flag.
+                    If Not iWithoutEvents Then
+                        Select Case lForm.DPNode.LocalName
+                            Case "data_provider"
+                                WADTemplateManipulator.RenameDataprovider(lForm.DPNode, lForm.txtNewName.Text, lForm.mOrgDPName, lForm.chkAlignReferences_checked)
+                            Case "item"
+                                WADTemplateManipulator.RenameItem(lForm.DPNode, lForm.txtNewName.Text, lForm.mOrgDPName, lForm.chkAlignReferences_checked)
+                            Case Else
+                                Log.Trace.Fail("NEVER!", "")
+                        End Select
+                    Else
+                        lForm.DPNode.SetAttribute("name", lForm.txtNewName.Text)
+                    End If
+                    Return lForm.DPNode
+            End Select
+            Return Nothing
+        Finally
+            lForm.Dispose()
+        End Try
     End Function
 
 #End Region

@@ -211,7 +211,7 @@ Public Class DialogTests
       Assert.Equal("Sales table", lItem.GetAttribute("text"))
    End Sub
 
-   ''' <summary>Types the names into the next rename dialog (noting whether OK is offered for each), then presses the button.</summary>
+   ''' <summary>Types the names into the next rename dialog (noting whether OK is offered for each), then presses the button, which must be shown.</summary>
    Private Function Rename(ByVal iButton As String, ByVal ParamArray iNames() As String) As List(Of Boolean)
       Dim lOffered As New List(Of Boolean)
       OnDialog(Of WADdlgRenameObject)(
@@ -220,7 +220,9 @@ Public Class DialogTests
                d.txtNewName.Text = lName
                lOffered.Add(d.btnOK.Enabled)
             Next
-            If iButton = "OK" Then d.btnOK.PerformClick() Else d.btnCancel.PerformClick()
+            Dim lButton As Button = If(iButton = "OK", d.btnOK, If(iButton = "Delete", d.btnDelete, d.btnCancel))
+            Assert.True(lButton.Visible)
+            lButton.PerformClick()
          End Sub)
       Return lOffered
    End Function
@@ -251,7 +253,7 @@ Public Class DialogTests
       Assert.Same(lCopy, WADdlgRenameObject.ForceRenameObjectPriorInjection(lTemplate, lCopy))
       Assert.Equal({False, True}, lOffered)
       Assert.Equal("DP_COPY", lCopy.GetAttribute("name"))
-      Rename("Cancel")
+      Rename("Delete")
       Assert.Null(WADdlgRenameObject.ForceRenameObjectPriorInjection(lTemplate, lCopy))
    End Sub
 
