@@ -599,6 +599,8 @@ Partial Public Class WADfrmTemplateMDIWindow
                     Case com.sap.bi.et.wad.wadconst.GlobalConst.ToolbarStatus.LAYOUT
                         Dim lConverted As Boolean = ctlLayout.HTMLEdit2TemplateXML(False)
                         If ctlLayout.ocxDHTMLEdit.OCXDisposed Then
+                            SetTabLayoutTabEnabled(True)
+                            tabLayoutTab.Refresh()
                             State.Free()
                             Exit Sub
                         End If
