@@ -330,7 +330,7 @@ Friend Class WADpnlErrorsPane
             ' Only a different template invalidates the view; assigning the same template
             ' again leaves it as is.
             If Not Value Is oMyTemplate Then
-                Dim iOldTemplate As com.sap.bi.et.wad.pageobjects.WebTemplate = Value
+                Dim iOldTemplate As com.sap.bi.et.wad.pageobjects.WebTemplate = Me.oMyTemplate
                 Me.oMyTemplate = Value
                 OnTemplateSet(iOldTemplate)
             End If
@@ -364,10 +364,11 @@ Friend Class WADpnlErrorsPane
     End Sub
 
     Protected Sub OnTemplateChanged()
-        ' When the pane is hidden, or its view is already valid, the view is only marked stale
-        ' and is repainted on a later refresh.
-        If Me.Visible And Not Me.oViewValid Then
+        ' When the pane is hidden, the view is only marked stale and is repainted on a later
+        ' refresh.
+        If Me.Visible Then
             Log.Push("OnTemplateChanged on " + Name + "/" + Me.GetType().Name)
+            Me.oViewValid = False
             RefreshViewIfNecessary()
         Else
             Me.oViewValid = False 'invisible (and may be invalid)
