@@ -537,7 +537,7 @@ Partial Public Class WADpnlItemPane
                 End If
                 Dim Rowvalue As String = inp.Substring(startPos, rowPos - startPos)
                 Dim sValue As String
-                sValue = inp.Substring(bodyPos, endPos - bodyPos + 1)
+                sValue = inp.Substring(bodyPos, Math.Max(0, endPos - bodyPos + 1))
                 ' The next "TYPE=" search starts at the terminator, so text inside a body is never
                 ' read as a key.
                 bodyPos = endPos
