@@ -730,7 +730,7 @@ Public Class WADpnlReusableWebItemPane
         mnuItemDocs.Visible = False
 
         mnuItemPublish.Visible = False
-        mnuItemSep3.Visible = False
+        mnuItemSep3.Visible = mnuItemSetProps.Visible
 
         mnuItemPublish.Visible = False
 
