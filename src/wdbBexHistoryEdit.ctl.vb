@@ -172,7 +172,7 @@ Partial Public Class wdbBexHistoryEdit
                         .Text = CStr(ocxCombo.Items.Item(Index - 1))
                         ' Selects the completed tail so the next keystroke replaces it. Typing
                         ' "ab" with match "abcde" selects 3 characters from position 2.
-                        Me.Select(Len(Prev), Len(Text) - Len(Prev))
+                        .Select(Len(Prev), Len(.Text) - Len(Prev))
                     End If
                 End If
             End With
@@ -180,7 +180,7 @@ Partial Public Class wdbBexHistoryEdit
         RaiseEvent Change()
     End Sub
 
-    Private Sub ocxCombo_Click()
+    Private Sub ocxCombo_Click() Handles ocxCombo.Click
         RaiseEvent ComboboxClicked()
     End Sub
 
@@ -188,9 +188,14 @@ Partial Public Class wdbBexHistoryEdit
         RaiseEvent KeyDown(KeyCode, Shift)
     End Sub
 
+    Private Sub ocxCombo_KeyDownEvent(ByVal sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles ocxCombo.KeyDown
+        ocxCombo_KeyDown(CInt(e.KeyCode), CInt(e.Modifiers) \ CInt(System.Windows.Forms.Keys.Shift))
+    End Sub
+
     Private Sub ocxCombo_KeyPress(ByVal sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ocxCombo.KeyPress
         Dim KeyCode As Char
         KeyCode = e.KeyChar
+        gManualInput = Not Char.IsControl(KeyCode)
         RaiseEvent KeyPress(AscW(KeyCode))
     End Sub
 
@@ -225,10 +230,10 @@ Partial Public Class wdbBexHistoryEdit
 
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
         MyBase.OnResize(e)
-        ' Height is always forced to 315 and width to at least 100, and the combo always takes the
-        ' full width.
-        If Me.Height <> 315 Then
-            Me.Height = 315
+        ' Height always follows the combo's height and width is at least 100, and the combo always
+        ' takes the full width.
+        If Me.Height <> ocxCombo.Height Then
+            Me.Height = ocxCombo.Height
         End If
         If Me.Width < 100 Then
             Me.Width = 100
