@@ -172,7 +172,7 @@ Partial Public Class WADCtlEditViewTXT
                 pDDiff.sOrig = oStringOrig
                 ' Accepting the diff replaces the editor text with the parsed string. Since
                 ' that is the input as-is, the text is unchanged.
-                If 1 = WADDialogStarter.ShowDialog(CType(pDDiff, Form), Me) Then
+                If WADDialogStarter.ShowDialog(pDDiff, Me) = WADDialogStarter.DialogResultPlusLess.dlgsPlus Then
                     Me.ocxTXTHTML.Text = sParse
                     Me.lblStatus.Text = "Please Fix Tidy Errors or Revert!"
                     Me.lblStatus.BackColor = Color.Coral
@@ -215,7 +215,7 @@ Partial Public Class WADCtlEditViewTXT
             pDDiff.sParse = sParse
             pDDiff.sOrig = oStringOrig
             ' Any dialog result other than 1 abandons the apply without touching the template.
-            If 1 <> WADDialogStarter.ShowDialog(CType(pDDiff, Form), Me) Then
+            If WADDialogStarter.ShowDialog(pDDiff, Me) <> WADDialogStarter.DialogResultPlusLess.dlgsPlus Then
                 Return (False)
             End If
         End If

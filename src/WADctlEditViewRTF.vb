@@ -354,7 +354,7 @@ Public Class WADctlEditViewRTF
                 oDlg.sEdit = ocxRTFHTML.Text
                 oDlg.sParse = s
                 oDlg.sOrig = oStringOrig
-                Dim r As wadconst.WADDialogStarter.DialogResultPlusLess = wadconst.WADDialogStarter.ShowDialog(DirectCast(oDlg, Form), Me, Nothing, Nothing)
+                Dim r As wadconst.WADDialogStarter.DialogResultPlusLess = wadconst.WADDialogStarter.ShowDialog(oDlg, Me, Nothing, Nothing)
 
                 ' dlgsPlus accepts the parser output, and it replaces the editor text.
                 If (r = wadconst.WADDialogStarter.DialogResultPlusLess.dlgsPlus) Then
@@ -491,7 +491,7 @@ Public Class WADctlEditViewRTF
             oDlg.sEdit = ocxRTFHTML.Text
             oDlg.sParse = s
             oDlg.sOrig = oStringOrig
-            Dim r As wadconst.WADDialogStarter.DialogResultPlusLess = wadconst.WADDialogStarter.ShowDialog(DirectCast(oDlg, Form), Me, Nothing, Nothing)
+            Dim r As wadconst.WADDialogStarter.DialogResultPlusLess = wadconst.WADDialogStarter.ShowDialog(oDlg, Me, Nothing, Nothing)
 
             If (r <> wadconst.WADDialogStarter.DialogResultPlusLess.dlgsPlus) Then
                 Return False
