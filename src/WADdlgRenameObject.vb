@@ -279,8 +279,7 @@ Public Class WADdlgRenameObject
 #End Region
 
     Public Shared Function ForceRenameObjectPriorInjection(ByVal iTmpl As WebTemplate, ByVal iNode As XmlElement) As XmlElement
-        Dim lForm As New WADdlgRenameObject
-        Try
+        Using lForm As New WADdlgRenameObject
             lForm.Mode = EnumRenameObjectMode.Forced
             lForm.Template = iTmpl
             ' The original name is captured before the dialog so it survives the attribute change
@@ -302,15 +301,12 @@ Public Class WADdlgRenameObject
                     Return lForm.DPNode
             End Select
             Return Nothing
-        Finally
-            lForm.Dispose()
-        End Try
+        End Using
     End Function
 
     Public Shared Function RenameObject(ByVal iNode As XmlElement, ByVal iMode As EnumRenameObjectMode, _
     Optional ByVal iObjectType As WADServices.WADsBIXDoc.EnumNameType = WADServices.WADsBIXDoc.EnumNameType.DataProvider, Optional ByVal iWithoutEvents As Boolean = False) As XmlElement
-        Dim lForm As New WADdlgRenameObject
-        Try
+        Using lForm As New WADdlgRenameObject
             lForm.Mode = iMode
             If Not (iNode Is Nothing) Then
                 ' The type from SetObjectType is replaced just below, so the final type depends
@@ -353,9 +349,7 @@ Public Class WADdlgRenameObject
                     Return lForm.DPNode
             End Select
             Return Nothing
-        Finally
-            lForm.Dispose()
-        End Try
+        End Using
     End Function
 
 #End Region
