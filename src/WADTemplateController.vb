@@ -25,8 +25,9 @@ Public Class WADTemplateController
             Dim myList As ArrayList = Nothing
             myList = New ArrayList()
             Dim currRow As ET.common.BExOH.BExOHdtsOpenHistory.dtaBExOHRow
-            ' mdtaDisplay is set only by GetHistoryForDisplay. Until that has succeeded it is
-            ' Nothing and this loop cannot run.
+            ' mdtaDisplay is set only by GetHistoryForDisplay. Until that has succeeded, or after
+            ' it stored Nothing for an unmatched mode, it is Nothing and the list stays empty.
+            If mdtaDisplay Is Nothing Then Return myList
             For Each currRow In mdtaDisplay
                 If currRow.OBJTYPE = BExObjects.BExObjectType.Template Then
                     myList.Add(BExTextServices.DisplayText(currRow.TECHNAME, currRow.DESCRIPTION))

@@ -76,8 +76,11 @@ Partial Public Class WADfrmMDIInitialSelection
     Private Sub renderHistory()
         Dim lr As BExOH.BExOHdtsOpenHistory.dtaBExOHRow
 
-        ' Clearing removes the rows from the previous render. The four designer panels are
-        ' added back first so the row indexes below stay fixed.
+        ' Clearing removes the rows from the previous render, which are disposed. The four
+        ' designer panels are added back first so the row indexes below stay fixed.
+        For Each lOldRow As HistorySelectionLabel In pnlHistory.Controls.OfType(Of HistorySelectionLabel).ToList
+            lOldRow.Dispose()
+        Next
         pnlHistory.Controls.Clear()
         pnlHistory.Controls.Add(pnlSizeInformator)
         pnlHistory.Controls.Add(pnlLink3)
@@ -85,6 +88,8 @@ Partial Public Class WADfrmMDIInitialSelection
         pnlHistory.Controls.Add(pnlLinkLabel)
 
         ldtaDisplay = WADTemplateController.GetHistoryForDisplay()
+        ' A failed fetch or an unmatched history mode gives Nothing: the list is then empty.
+        If ldtaDisplay Is Nothing Then ldtaDisplay = New BExOH.BExOHdtsOpenHistory.dtaBExOHDataTable
 
 
         For Each lr In ldtaDisplay
@@ -102,8 +107,8 @@ Partial Public Class WADfrmMDIInitialSelection
         Next
 
 
-        'Create layouts; the favourites shown before are replaced, so the handled one is the one shown
-        If mSelectNewTemplate IsNot Nothing Then grpPattern.Controls.Remove(mSelectNewTemplate)
+        'Create layouts; the favourites shown before are replaced and disposed, so the handled one is the one shown
+        If mSelectNewTemplate IsNot Nothing Then grpPattern.Controls.Remove(mSelectNewTemplate) : mSelectNewTemplate.Dispose()
         mSelectNewTemplate = New wiz.WADctlSelectFavouriteLayouts()
         If 0 <> mSelectNewTemplate.Initialize() AndAlso wadconst.PubSettings.AppSettings.ShowInitialLayoutSelection Then
             mSelectNewTemplate.Visible = True

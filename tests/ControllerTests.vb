@@ -376,6 +376,9 @@ Public Class ControllerTests
          Assert.Equal(iNames, String.Join(" ", lRows.Select(Function(r) r.TECHNAME)))
          Assert.Equal(iTextOfB, lRows.Single(Function(r) r.TECHNAME = "ZB").DESCRIPTION)
          Assert.Equal(lRows.Count, WADTemplateController.CurrentHistory.Count)
+         BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Unknown")
+         Assert.Null(WADTemplateController.GetHistoryForDisplay)
+         Assert.Empty(WADTemplateController.CurrentHistory)
       Finally
          BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Mixed")
       End Try

@@ -100,12 +100,23 @@ Public Class MainWindowTests
       ServerTemplate("ZNEW")
       ' The server's history alone (the client's keeps the opens of other tests).
       com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Server")
+      Dim lShownBefore As List(Of Control) = AllControls(StartPage).Where(Function(c) TypeOf c Is HistorySelectionLabel OrElse TypeOf c Is com.sap.bi.et.wad.wiz.WADctlSelectFavouriteLayouts).ToList
       WADfrmMainWindow.RefreshInitialTemplateList()
       com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Mixed")
+      ' The rows and favourites shown before are disposed, not just taken off the page.
+      Assert.True(lShownBefore.Any AndAlso lShownBefore.All(Function(c) c.IsDisposed))
       Dim lRows As List(Of HistorySelectionLabel) = AllControls(StartPage).OfType(Of HistorySelectionLabel).OrderBy(Function(r) r.Top).ToList
       Assert.Equal({"ZNEW", "ZOLD"}, lRows.Select(Function(r) CType(r.Tag, com.sap.bi.et.common.BExOH.BExOHdtsOpenHistory.dtaBExOHRow).TECHNAME).ToArray)
       lRows(1).btnOpenTemplate.PerformClick()
       Assert.Equal("ZOLD", TemplateWindows.Single.MyTemplate.TechName)
+      ' A history that can't be fetched (here: a mode that matches none) leaves the list empty.
+      com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Unknown")
+      Try
+         WADfrmMainWindow.RefreshInitialTemplateList()
+         Assert.Empty(AllControls(StartPage).OfType(Of HistorySelectionLabel))
+      Finally
+         com.sap.bi.et.common.BExRegistryServices.RegistrySet("WAD", "HistoryMode", "Mixed")
+      End Try
    End Sub
 
    <Fact>
