@@ -101,8 +101,9 @@ Public MustInherit Class WADctlBaseView
     '
     Protected Sub Template_Changed(ByVal iWebTemplate As WebTemplate, ByVal iArgs As WebTemplate.TemplateChangedEventArgs) _
         Handles oMyTemplate.TemplateChanged
-        ' Only events from the currently bound template refresh the view.
-        If iWebTemplate Is oMyTemplate Then
+        ' Only events from the currently bound template refresh the view, and not those the
+        ' view raised itself.
+        If iWebTemplate Is oMyTemplate And Not oTemplateChangedEventCausedByMe Then
             OnTemplateChanged()
         End If
     End Sub
