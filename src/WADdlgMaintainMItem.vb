@@ -307,6 +307,8 @@ Partial Public Class WADdlgMaintainMItem
             lMDItemDialog.mOrigMDItemNode = CType(iParentNode.FirstChild, Xml.XmlElement)
             lMDItemDialog.MDItemNode = CType(iParentNode.FirstChild, Xml.XmlElement)
         End If
+        ' Otherwise, without a node there is nothing to edit, so the dialog is not shown.
+        If lMDItemDialog.MDItemNode Is Nothing Then Return False
         If Not iParentNode Is Nothing Then
             lMDItemDialog.mXDOc = iParentNode.OwnerDocument
         End If

@@ -324,7 +324,7 @@ Public Class WADdlgRenameObject
             ' This setter also looks up the template from the node's owner document, which the
             ' name checks need.
             lForm.DPNode = iNode
-            lForm.mOrgDPName = iNode.GetAttribute("name")
+            If Not (iNode Is Nothing) Then lForm.mOrgDPName = iNode.GetAttribute("name")
             Select Case WADDialogStarter.ShowDialog(lForm, Nothing, Nothing, Nothing)
                 Case DialogResult.Abort
                     'Deletion requested:

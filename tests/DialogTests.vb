@@ -182,6 +182,9 @@ Public Class DialogTests
       EditWidth("500", "Cancel")
       Assert.False(WADdlgMaintainMItem.MaintainItem(lItem, Nothing))
       Assert.Equal(lBefore, lItem.OuterXml)
+      ' Run without a node, under a parent that holds no single command, has nothing to edit.
+      Dim lNoNode As XmlElement = Nothing
+      Assert.False(WADdlgMaintainMItem.Run(lItem.OwnerDocument, lNoNode, lItem, Nothing))
       EditWidth("500", "OK")
       Assert.True(WADdlgMaintainMItem.MaintainItem(lItem, Nothing))
       Assert.Same(lTemplate.GetItemTag("TABLE_1"), lItem)
@@ -243,6 +246,9 @@ Public Class DialogTests
       Rename("OK", "SALES")
       WADdlgRenameObject.RenameObject(lTemplate.FindDataProvByName("DP_1").pNode, WADdlgRenameObject.EnumRenameObjectMode.DisableDelete, WADsBIXDoc.EnumNameType.DP)
       Assert.Equal("SALES", WADsBIXDoc.GetParamValue(lItem, "DATA_PROVIDER_REF"))
+      ' Without a node (a new object) the dialog opens with empty names.
+      Rename("Cancel")
+      Assert.Null(WADdlgRenameObject.RenameObject(Nothing, WADdlgRenameObject.EnumRenameObjectMode.Create))
    End Sub
 
    <Fact>
