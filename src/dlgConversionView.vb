@@ -91,12 +91,12 @@ Partial Public Class dlgConversionView
     End Sub
 
     ''' <summary>
-    ''' Both directions reset the converter before switching views. The verbose control is created
-    ''' and added on first use only, and later toggles just swap visibility.
+    ''' Both directions reset the converter, where one is set, before switching views. The verbose
+    ''' control is created and added on first use only, and later toggles just swap visibility.
     ''' </summary>
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuVerbose.Click
         If Not mnuVerbose.Checked Then
-            oConverter.Reset()
+            If Not oConverter Is Nothing Then oConverter.Reset()
             If ctlVerbose Is Nothing Then
                 ctlVerbose = New WADctlConversionVerbose
                 ctlShort.Visible = False
@@ -110,9 +110,10 @@ Partial Public Class dlgConversionView
             ctlVerbose.Visible = True
             mnuVerbose.Checked = True
         Else
-            oConverter.Reset()
+            If Not oConverter Is Nothing Then oConverter.Reset()
             ctlVerbose.Visible = False
             ctlShort.Visible = True
+            mnuVerbose.Checked = False
         End If
 
     End Sub
@@ -166,11 +167,18 @@ Partial Public Class dlgConversionView
                 aWebTemplate = Nothing
             End If
         Catch ex As Exception
-            ' An exception skipped the release above. Such exceptions are caught without a
-            ' message, and this still frees the "S" lock held through aWebTemplate.
+            ' An exception skipped the release above. It is shown, the "S" lock held through
+            ' aWebTemplate is freed, and the template given up, so the wizard starts again at
+            ' step 1.
+            Message.Error(Me.Text, ex.Message)
             If Not aWebTemplate Is Nothing Then
                 wadBackend.WADBackendTemplate35Services.ReleaseLocks(aWebTemplate, "S")
             End If
+            aWebTemplate = Nothing
+            Template = Nothing
+            SetStep(1)
+            btnContinue.Visible = True
+            btnContinue.Enabled = True
         End Try
     End Sub
 

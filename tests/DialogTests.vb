@@ -423,6 +423,12 @@ Public Class DialogTests
       Dim lLocked As New List(Of String)
       OnDialog(Of dlgConversionView)(
          Sub(d)
+            ' The verbose view, on, off and on again before any template is chosen; then off.
+            For lClick As Integer = 1 To 3
+               d.mnuVerbose.PerformClick()
+            Next
+            Assert.True(d.Controls.OfType(Of com.sap.bi.et.wad.conv.WADctlConversionVerbose).Single.Visible)
+            d.mnuVerbose.PerformClick()
             PickFromServer("ZT35")
             d.btnContinue.PerformClick()
             lLocked.Add(File.ReadAllText(lLocks))
